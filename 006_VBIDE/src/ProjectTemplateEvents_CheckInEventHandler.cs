@@ -1,0 +1,11 @@
+namespace VBIDE
+{
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// Managed delegate for CheckIn; hidden from COM because it never crosses the boundary.
+    /// </summary>
+    [ComVisible(false)]
+    public delegate void ProjectTemplateEvents_CheckInEventHandler();
+}

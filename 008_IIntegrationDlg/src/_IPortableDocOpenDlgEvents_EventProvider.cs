@@ -1,0 +1,193 @@
+using System.Runtime.InteropServices;
+
+namespace IIntegrationDlg
+{
+	internal sealed partial class _IPortableDocOpenDlgEvents_EventProvider : _IPortableDocOpenDlgEvents_Event,
+		System.IDisposable
+	{
+		private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
+		/// <summary>
+		/// Each element is a sink helper advised on m_ConnectionPoint. The list and the connection
+		/// point are created and cleared together.
+		/// </summary>
+		private System.Collections.ArrayList m_aEventSinkHelpers;
+
+		private System.Runtime.InteropServices.ComTypes.IConnectionPoint m_ConnectionPoint;
+
+		/// <summary>
+		/// The GUID bytes name the event interface to look up on the container.
+		/// </summary>
+		private void Init()
+		{
+			System.Runtime.InteropServices.ComTypes.IConnectionPoint tempConnectionPoint = null;
+			System.Guid tmpGuid = new System.Guid(new byte[] { 0x83, 0xE3, 0xDC, 0x59, 0xE6, 0x01,
+				0xD4, 0x11, 0x81, 0x52, 0x00, 0xC0, 0x4F, 0x61, 0x0D, 0x7A });
+			m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid,
+				out tempConnectionPoint);
+			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)
+				tempConnectionPoint;
+			m_aEventSinkHelpers = new System.Collections.ArrayList();
+		}
+
+		public void add_OnOK(_IPortableDocOpenDlgEvents_OnOKEventHandler handler)
+		{
+			// Locks this instance so a subscribe cannot interleave with an unsubscribe that is
+			// releasing the connection point.
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+				{
+					Init();
+				}
+				_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper = new
+					_IPortableDocOpenDlgEvents_SinkHelper();
+				int tmpCookie;
+				// Stores the cookie before the helper joins the list, so any listed helper can be
+				// unadvised.
+				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
+				tmpSinkHelper.m_dwCookie = tmpCookie;
+				tmpSinkHelper.m_OnOKDelegate = handler;
+				m_aEventSinkHelpers.Add(tmpSinkHelper);
+			}
+		}
+
+		public void remove_OnOK(_IPortableDocOpenDlgEvents_OnOKEventHandler handler)
+		{
+			lock (this)
+			{
+				// Null before any add or after the last removal; either way there is nothing to
+				// unadvise.
+				if (m_aEventSinkHelpers == null) return;
+				// Count before removal: 1 means this call empties the list, releasing the
+				// connection point so the next add reconnects.
+				int iLast = m_aEventSinkHelpers.Count;
+				for (int i = 0; i < iLast; i++)
+				{
+					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
+						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
+					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(handler))
+					{
+						m_aEventSinkHelpers.RemoveAt(i);
+						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+						if (iLast <= 1)
+						{
+							Marshal.ReleaseComObject(m_ConnectionPoint);
+							m_ConnectionPoint = null;
+							m_aEventSinkHelpers = null;
+						}
+						// Stops after the first match, so duplicates of the same handler stay
+						// subscribed.
+						break;
+					}
+				}
+			}
+		}
+
+		public void add_OnCancel(_IPortableDocOpenDlgEvents_OnCancelEventHandler handler)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+				{
+					Init();
+				}
+				_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper = new
+					_IPortableDocOpenDlgEvents_SinkHelper();
+				int tmpCookie;
+				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
+				tmpSinkHelper.m_dwCookie = tmpCookie;
+				tmpSinkHelper.m_OnCancelDelegate = handler;
+				m_aEventSinkHelpers.Add(tmpSinkHelper);
+			}
+		}
+
+		public void remove_OnCancel(_IPortableDocOpenDlgEvents_OnCancelEventHandler handler)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers == null) return;
+				int iLast = m_aEventSinkHelpers.Count;
+				for (int i = 0; i < iLast; i++)
+				{
+					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
+						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
+					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))
+					{
+						m_aEventSinkHelpers.RemoveAt(i);
+						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+						if (iLast <= 1)
+						{
+							Marshal.ReleaseComObject(m_ConnectionPoint);
+							m_ConnectionPoint = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			}
+		}
+
+		public void add_OnInitDialog(_IPortableDocOpenDlgEvents_OnInitDialogEventHandler
+			handler)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+				{
+					Init();
+				}
+				_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper = new
+					_IPortableDocOpenDlgEvents_SinkHelper();
+				int tmpCookie;
+				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
+				tmpSinkHelper.m_dwCookie = tmpCookie;
+				tmpSinkHelper.m_OnInitDialogDelegate = handler;
+				m_aEventSinkHelpers.Add(tmpSinkHelper);
+			}
+		}
+
+		public void remove_OnInitDialog(_IPortableDocOpenDlgEvents_OnInitDialogEventHandler
+			handler)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers == null) return;
+				int iLast = m_aEventSinkHelpers.Count;
+				for (int i = 0; i < iLast; i++)
+				{
+					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
+						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
+					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))
+					{
+						m_aEventSinkHelpers.RemoveAt(i);
+						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+						if (iLast <= 1)
+						{
+							Marshal.ReleaseComObject(m_ConnectionPoint);
+							m_ConnectionPoint = null;
+							m_aEventSinkHelpers = null;
+						}
+						break;
+					}
+				}
+			}
+		}
+
+		public _IPortableDocOpenDlgEvents_EventProvider(object container)
+		{
+			// An object without IConnectionPointContainer fails the cast here, not at first
+			// subscription.
+			m_ConnectionPointContainer =
+				(System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)
+				container;
+		}
+
+		public void Dispose()
+		{
+			// Finalize runs the cleanup now; SuppressFinalize stops the garbage collector from
+			// running it again.
+			Finalize();
+			System.GC.SuppressFinalize(this);
+		}
+	}
+}

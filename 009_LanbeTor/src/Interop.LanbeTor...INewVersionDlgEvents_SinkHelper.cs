@@ -1,0 +1,68 @@
+using System.Runtime.InteropServices;
+
+namespace LanbeTor
+{
+	/// <summary>
+	/// Each instance holds one handler. The source calls every method on it, and the null checks
+	/// make events without a handler do nothing.
+	/// </summary>
+	[TypeLibType(TypeLibTypeFlags.FHidden)]
+	[ClassInterface(ClassInterfaceType.None)]
+	public sealed class _INewVersionDlgEvents_SinkHelper: _INewVersionDlgEvents
+	{
+
+		public _INewVersionDlgEvents_OnOKEventHandler m_OnOKDelegate;
+		public _INewVersionDlgEvents_OnCancelEventHandler m_OnCancelDelegate;
+		public _INewVersionDlgEvents_OnInitDialogEventHandler m_OnInitDialogDelegate;
+		public _INewVersionDlgEvents_OnChangeEventHandler m_OnChangeDelegate;
+
+		/// <summary>
+		/// Cookie from Advise, which the provider passes to Unadvise.
+		/// </summary>
+		public int m_dwCookie;
+
+		public void OnOK(object dialog)
+		{
+			if ((m_OnOKDelegate != null))
+			{
+				m_OnOKDelegate.Invoke(dialog);
+			}
+		}
+
+		public void OnCancel(object dialog)
+		{
+			if ((m_OnCancelDelegate != null))
+			{
+				m_OnCancelDelegate.Invoke(dialog);
+			}
+		}
+
+		public void OnInitDialog(object dialog)
+		{
+			if ((m_OnInitDialogDelegate != null))
+			{
+				m_OnInitDialogDelegate.Invoke(dialog);
+			}
+		}
+
+		/// <summary>
+		/// The changed attribute id is passed to the handler as received.
+		/// </summary>
+		public void OnChange(object dialog, IManage.AttributeID attributeId)
+		{
+			if ((m_OnChangeDelegate != null))
+			{
+				m_OnChangeDelegate.Invoke(dialog, attributeId);
+			}
+		}
+
+		internal _INewVersionDlgEvents_SinkHelper()
+		{
+			m_dwCookie = 0;
+			m_OnOKDelegate = null;
+			m_OnCancelDelegate = null;
+			m_OnInitDialogDelegate = null;
+			m_OnChangeDelegate = null;
+		}
+	}
+}

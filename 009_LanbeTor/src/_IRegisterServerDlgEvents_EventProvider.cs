@@ -1,0 +1,596 @@
+namespace LanbeTor
+{
+    using System;
+    using System.Runtime.InteropServices;
+    using System.Collections;
+
+    /// <summary>
+    /// Receives every callback of _IRegisterServerDlgEvents. Each instance is advised separately
+    /// and holds one handler, so at most one delegate field is non-null. ClassInterfaceType.None
+    /// limits what COM sees to the event interface.
+    /// </summary>
+    [ClassInterface(ClassInterfaceType.None)]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
+    public sealed class _IRegisterServerDlgEvents_SinkHelper : _IRegisterServerDlgEvents
+    {
+        public _IRegisterServerDlgEvents_OnOKEventHandler m_OnOKDelegate;
+
+        public _IRegisterServerDlgEvents_OnCancelEventHandler m_OnCancelDelegate;
+
+        public _IRegisterServerDlgEvents_OnInitDialogEventHandler m_OnInitDialogDelegate;
+
+        public _IRegisterServerDlgEvents_OnAddEventHandler m_OnAddDelegate;
+
+        public _IRegisterServerDlgEvents_OnDeleteEventHandler m_OnDeleteDelegate;
+
+        public _IRegisterServerDlgEvents_OnLogonEventHandler m_OnLogonDelegate;
+
+        public _IRegisterServerDlgEvents_OnLogoffEventHandler m_OnLogoffDelegate;
+
+        public _IRegisterServerDlgEvents_OnPropertiesEventHandler m_OnPropertiesDelegate;
+
+        /// <summary>
+        /// Cookie from Advise for this helper. It is passed back to Unadvise when its handler is
+        /// removed.
+        /// </summary>
+        public int m_dwCookie;
+
+        /// <summary>
+        /// The constructor is internal, so only this assembly creates helpers. Every field starts
+        /// out cleared, the same as the type defaults.
+        /// </summary>
+        internal _IRegisterServerDlgEvents_SinkHelper()
+        {
+            m_dwCookie = 0;
+            m_OnOKDelegate = null;
+            m_OnCancelDelegate = null;
+            m_OnInitDialogDelegate = null;
+            m_OnAddDelegate = null;
+            m_OnDeleteDelegate = null;
+            m_OnLogonDelegate = null;
+            m_OnLogoffDelegate = null;
+            m_OnPropertiesDelegate = null;
+        }
+
+        public void OnOK(System.Object source)
+        {
+            // All eight methods are called on every advised helper, so a helper made for another
+            // event finds null here and returns.
+            if (null != m_OnOKDelegate)
+            {
+                m_OnOKDelegate(source);
+            }
+        }
+
+        public void OnCancel(System.Object source)
+        {
+            if (null != m_OnCancelDelegate)
+            {
+                m_OnCancelDelegate(source);
+            }
+        }
+
+        public void OnInitDialog(System.Object source)
+        {
+            if (null != m_OnInitDialogDelegate)
+            {
+                m_OnInitDialogDelegate(source);
+            }
+        }
+
+        /// <summary>
+        /// The string goes to the handler exactly as the dialog sent it. No handler means the call
+        /// is ignored.
+        /// </summary>
+        public void OnAdd(string value)
+        {
+            if (null != m_OnAddDelegate)
+            {
+                m_OnAddDelegate(value);
+            }
+        }
+
+        public void OnDelete(string value)
+        {
+            if (null != m_OnDeleteDelegate)
+            {
+                m_OnDeleteDelegate(value);
+            }
+        }
+
+        public void OnLogon(string value)
+        {
+            if (null != m_OnLogonDelegate)
+            {
+                m_OnLogonDelegate(value);
+            }
+        }
+
+        public void OnLogoff(string value)
+        {
+            if (null != m_OnLogoffDelegate)
+            {
+                m_OnLogoffDelegate(value);
+            }
+        }
+
+        public void OnProperties(string value)
+        {
+            if (null != m_OnPropertiesDelegate)
+            {
+                m_OnPropertiesDelegate(value);
+            }
+        }
+    }
+
+    internal sealed partial class _IRegisterServerDlgEvents_EventProvider : _IRegisterServerDlgEvents_Event, IDisposable
+    {
+        /// <summary>
+        /// The helper list and the connection point are null before the first add and after the
+        /// last removal. The add methods test m_ConnectionPoint to decide whether Init must run.
+        /// </summary>
+        private System.Runtime.InteropServices.ComTypes.IConnectionPointContainer m_ConnectionPointContainer;
+
+        private System.Collections.ArrayList m_aEventSinkHelpers;
+
+        private System.Runtime.InteropServices.ComTypes.IConnectionPoint m_ConnectionPoint;
+
+        public _IRegisterServerDlgEvents_EventProvider(object connectionPointContainerObject)
+        {
+            m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)connectionPointContainerObject;
+        }
+
+        /// <summary>
+        /// Finds the connection point for this event interface and creates a fresh helper list. It
+        /// runs lazily and again after every full disconnect.
+        /// </summary>
+        private void Init()
+        {
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint temp = null;
+            System.Guid g = new System.Guid(new byte[] { 11, 222, 8, 127, 59, 197, 211, 17, 170, 133, 0, 192, 79, 104, 3, 209 });
+            // The ComTypes signature returns void, so an unsupported interface id throws rather
+            // than leaving temp null.
+            m_ConnectionPointContainer.FindConnectionPoint(ref g, out temp);
+            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)temp;
+            m_aEventSinkHelpers = new System.Collections.ArrayList();
+        }
+
+        public void add_OnOK(_IRegisterServerDlgEvents_OnOKEventHandler _Delegate)
+        {
+            // A new helper per handler, created before taking the lock. Adding one delegate twice
+            // gives two cookies and two calls per event.
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                // The connection point is null on first use and after the last removal released
+                // it.
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                // If Advise throws, the helper never reaches the list and no delegate is stored.
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                // Only this delegate field is set, so this helper forwards OnOK and nothing else.
+                _SinkHelper.m_OnOKDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Removes the first helper whose OnOK delegate equals the argument. An unknown or already
+        /// removed handler is ignored.
+        /// </summary>
+        public void remove_OnOK(_IRegisterServerDlgEvents_OnOKEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                // The list is null when nothing is subscribed, so the loop and the connection
+                // point are skipped.
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnOKDelegate && _Delegate.Equals(_SinkHelper.m_OnOKDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            // limit was read before RemoveAt, so 1 means no helper for any of the
+                            // eight events remains. The connection point is released and cleared
+                            // so a later add starts over with Init.
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            // Exactly one helper goes per call. The shifted list and stale limit
+                            // make continuing unsafe, and duplicates need further removals.
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnCancelDelegate is filled.
+        /// </summary>
+        public void add_OnCancel(_IRegisterServerDlgEvents_OnCancelEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnCancelDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnCancelDelegate. Disconnecting happens
+        /// only when this was the last helper overall.
+        /// </summary>
+        public void remove_OnCancel(_IRegisterServerDlgEvents_OnCancelEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnCancelDelegate && _Delegate.Equals(_SinkHelper.m_OnCancelDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnInitDialogDelegate is filled.
+        /// </summary>
+        public void add_OnInitDialog(_IRegisterServerDlgEvents_OnInitDialogEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnInitDialogDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnInitDialogDelegate.
+        /// </summary>
+        public void remove_OnInitDialog(_IRegisterServerDlgEvents_OnInitDialogEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnInitDialogDelegate && _Delegate.Equals(_SinkHelper.m_OnInitDialogDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK. The handler receives the string argument of OnAdd.
+        /// </summary>
+        public void add_OnAdd(_IRegisterServerDlgEvents_OnAddEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnAddDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnAddDelegate.
+        /// </summary>
+        public void remove_OnAdd(_IRegisterServerDlgEvents_OnAddEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnAddDelegate && _Delegate.Equals(_SinkHelper.m_OnAddDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnDeleteDelegate is filled.
+        /// </summary>
+        public void add_OnDelete(_IRegisterServerDlgEvents_OnDeleteEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnDeleteDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnDeleteDelegate.
+        /// </summary>
+        public void remove_OnDelete(_IRegisterServerDlgEvents_OnDeleteEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnDeleteDelegate && _Delegate.Equals(_SinkHelper.m_OnDeleteDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnLogonDelegate is filled.
+        /// </summary>
+        public void add_OnLogon(_IRegisterServerDlgEvents_OnLogonEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnLogonDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnLogonDelegate.
+        /// </summary>
+        public void remove_OnLogon(_IRegisterServerDlgEvents_OnLogonEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnLogonDelegate && _Delegate.Equals(_SinkHelper.m_OnLogonDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnLogoffDelegate is filled.
+        /// </summary>
+        public void add_OnLogoff(_IRegisterServerDlgEvents_OnLogoffEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnLogoffDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnLogoffDelegate.
+        /// </summary>
+        public void remove_OnLogoff(_IRegisterServerDlgEvents_OnLogoffEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnLogoffDelegate && _Delegate.Equals(_SinkHelper.m_OnLogoffDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Same steps as add_OnOK, but only m_OnPropertiesDelegate is filled.
+        /// </summary>
+        public void add_OnProperties(_IRegisterServerDlgEvents_OnPropertiesEventHandler _Delegate)
+        {
+            _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
+            lock (this)
+            {
+                if (null == m_ConnectionPoint)
+                {
+                    Init();
+                }
+                int cookie = 0;
+                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
+                _SinkHelper.m_dwCookie = cookie;
+                _SinkHelper.m_OnPropertiesDelegate = _Delegate;
+                m_aEventSinkHelpers.Add(_SinkHelper);
+            }
+        }
+
+        /// <summary>
+        /// Same steps as remove_OnOK, matched against m_OnPropertiesDelegate.
+        /// </summary>
+        public void remove_OnProperties(_IRegisterServerDlgEvents_OnPropertiesEventHandler _Delegate)
+        {
+            lock (this)
+            {
+                if (null != m_aEventSinkHelpers)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+
+                        if (null != _SinkHelper.m_OnPropertiesDelegate && _Delegate.Equals(_SinkHelper.m_OnPropertiesDelegate))
+                        {
+                            m_aEventSinkHelpers.RemoveAt(i);
+                            m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            if (1 == limit)
+                            {
+                                System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                                m_ConnectionPoint = null;
+                                m_aEventSinkHelpers = null;
+                            }
+
+                            break;
+                        }
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Runs the Finalize cleanup immediately, then stops the GC from finalizing this object a
+        /// second time.
+        /// </summary>
+        public void Dispose()
+        {
+            Finalize();
+            System.GC.SuppressFinalize(this);
+        }
+    }
+}
