@@ -11,7 +11,7 @@ using System.Text.RegularExpressions;
 using Microsoft.Win32;
 using log4net;
 using log4net.Config;
-using Wddx;
+using Mueller.Wddx;
 
 namespace Obdeno.SCMClient.Data
 {

@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using System.Data;
 using Obdeno.SCMClient.Data.entities;
-using Obdeno.SCMClient.Data.services;
 using Obdeno.SCMClient.Data.views;
 
 namespace Obdeno.SCMClient.Data.presenters {

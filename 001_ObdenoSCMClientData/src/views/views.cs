@@ -378,8 +378,8 @@ namespace Obdeno.SCMClient.Data.views
         /// <param name="row"></param>
         /// <param name="column"></param>
         /// <param name="text"></param>
-        /// <param name="fontBold"></param>
-        void SetLabel(int row, int column, string text, bool fontBold);
+        /// <param name="autoSize"></param>
+        void SetLabel(int row, int column, string text, bool autoSize);
 
         /// <summary>
         /// Set the label to be a link label and associate a url to it
