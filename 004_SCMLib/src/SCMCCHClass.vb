@@ -19,7 +19,7 @@ Public Class SCMCCHClass
     Private oSyncWorkerUpload As Obdeno.SCMClient.Data.SyncWorkerUpload
     Private oSyncUploadObject As Obdeno.SCMClient.Data.SyncObject
     Private oSyncDownloadObject As Obdeno.SCMClient.Data.SyncObject
-    Private oSCMServiceClient As SCMServiceClient
+    Private oSCMServiceClient As SCMServiceProxy
     Private awebSpaces As ArrayList
     Private awebSpaceFolders As ArrayList
     Private aWebspaceFiles As ArrayList = Nothing
@@ -61,7 +61,7 @@ Public Class SCMCCHClass
         ' ConnectServer returns an empty string on success and the user-facing error text
         ' otherwise.
         If connectMessage.Length > 0 Then
-            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.NoConnection, connectMessage)
+            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_URL_Error, connectMessage)
         End If
 
         Console.WriteLine("Authenticating Login Details")
@@ -81,14 +81,14 @@ Public Class SCMCCHClass
 
             ' The kind of error is told apart only by the text of the exception message.
             If ex.Message.Contains("Certificate") Then
-                Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.InvalidLogin, "The Certificate does not seem to be installed.")
+                Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_Login_Error, "The Certificate does not seem to be installed.")
             End If
 
             If ex.Message.Contains("Update Required") Then
-                Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.UpdateRequired, ex.Message)
+                Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_Version_Error, ex.Message)
             End If
 
-            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.InvalidLogin, "Login Failed")
+            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_Login_Error, "Login Failed")
         End Try
 
         Dim element As XmlNode = xml.SelectSingleNode("/Login")
@@ -105,10 +105,10 @@ Public Class SCMCCHClass
             Dim versionnode = xml.SelectSingleNode("/Version")
             ' A missing Version element is logged as 0.
             Console.WriteLine("SecureArea Version: {0}", If(versionnode IsNot Nothing, Convert.ToInt32(versionnode.InnerText), 0))
-            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Ok, String.Empty)
+            Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_Success, String.Empty)
         End If
 
-        Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.InvalidLogin, "Login Failed. The specified Username/password combination is incorrect")
+        Return New Obdeno.SCMClient.Data.LoginResult(Obdeno.SCMClient.Data.LoginResultType.Login_Login_Error, "Login Failed. The specified Username/password combination is incorrect")
     End Function
 
     Private Function ConnectServer(ByVal siteURL As String) As String
@@ -340,9 +340,9 @@ Public Class SCMCCHClass
         Dim xnode As XmlNode = WebService.InitUpload(oWebServiceSettings, syncObject.MasterFileName, syncObject.WebSpaceID, syncObject.CategoryID, oLoginProperties.AdminUsername)
 
         Dim result As New InitUploadResult(xnode)
-        ' FileNameMismatch means the intended destination folder does not exist, and nothing is
+        ' invalidCategory means the intended destination folder does not exist, and nothing is
         ' uploaded.
-        If result.Status <> InitUploadStatus.FileNameMismatch Then
+        If result.Status <> InitUploadStatus.invalidCategory Then
             Dim filesizeResult As Long = result.FileSize
             ' _sentBytes must hold the server's size before the hash check below, because
             ' CheckLocalFileHash hashes the local file using _sentBytes.

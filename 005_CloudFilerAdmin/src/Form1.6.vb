@@ -17,12 +17,6 @@ Imports System.Xml.Serialization
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public Enum LoginResultType
-        Login_Success = 0       'user is logged in successfully
-        Login_URL_Error = 1     'url or network error
-        Login_Login_Error = 2   'login validation error
-        Login_Version_Error = 3 'unsupported version
-    End Enum
     ''' <summary>
     ''' The values are not in declaration order: PROMPT is 0, so an unassigned NOTIFICATIONS field
     ''' means prompt. Keep the numbers fixed if they are stored anywhere as numbers.
