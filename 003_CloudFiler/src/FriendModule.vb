@@ -1005,11 +1005,11 @@ Module FriendModule
         Dim sHeaderValue As String, sValue As String
 
         ' Initialize Database Connection Object
-        Dim oOLEDBConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
+        Dim oOLEDBConnection As New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
 
         ' Initialize Command for Querying
-        Dim oOLEDBCommand As New System.Data.OleDb.OleDbCommand()
-        Dim oOLEDBReader As Data.OleDb.OleDbDataReader
+        Dim oOLEDBCommand As New JetOleDb.OleDbCommand()
+        Dim oOLEDBReader As JetOleDb.OleDbDataReader
 
         bFlag = False
 
@@ -1210,7 +1210,7 @@ Module FriendModule
                 oOLEDBReader.Close()
 
             Catch ex As Exception
-                oOLEDBCommand = New System.Data.OleDb.OleDbCommand("CREATE TABLE [" & sUserTable & "] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))", oOLEDBConnection)
+                oOLEDBCommand = New JetOleDb.OleDbCommand("CREATE TABLE [" & sUserTable & "] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))", oOLEDBConnection)
                 oOLEDBCommand.ExecuteNonQuery()
                 bFlag = True
             End Try
@@ -1293,12 +1293,12 @@ Module FriendModule
             sWinUser As String
 
         ' Initialize Database Connection Object
-        Dim oOLEDBConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
+        Dim oOLEDBConnection As New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
 
         ' Initialize Command for Querying
-        Dim oOLEDBCommand As New System.Data.OleDb.OleDbCommand()
-        Dim oOLEDBReader As Data.OleDb.OleDbDataReader = Nothing,
-            oOLEDBDataAdapter As Data.OleDb.OleDbDataAdapter = Nothing
+        Dim oOLEDBCommand As New JetOleDb.OleDbCommand()
+        Dim oOLEDBReader As JetOleDb.OleDbDataReader = Nothing,
+            oOLEDBDataAdapter As JetOleDb.OleDbDataAdapter = Nothing
 
         Dim oTable As New DataTable
 
@@ -1333,7 +1333,7 @@ Module FriendModule
 
                     Catch ex As Exception
                         If oOLEDBReader IsNot Nothing Then oOLEDBReader.Close()
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("CREATE TABLE [" & sSecTable & "] ([ID] COUNTER, [SecUser] TEXT(255), [SecPass] TEXT(255), [WinUser] TEXT(255))", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("CREATE TABLE [" & sSecTable & "] ([ID] COUNTER, [SecUser] TEXT(255), [SecPass] TEXT(255), [WinUser] TEXT(255))", oOLEDBConnection)
                         oOLEDBCommand.ExecuteNonQuery()
                         bSecFlag = True
                     End Try
@@ -1356,7 +1356,7 @@ Module FriendModule
                     If bSecFlag And sUserId = "" Then
 
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("INSERT INTO " & sSecTable & " ([SecUser],[SecPass],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("INSERT INTO " & sSecTable & " ([SecUser],[SecPass],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@SecUser", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@SecPass", EncodeText(inUserVal))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -1370,7 +1370,7 @@ Module FriendModule
                     If Not bSecFlag And sUserId <> "" Then
 
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("UPDATE " & sSecTable & " SET [SecUser]=?,[SecPass]=?,[WinUser]=? WHERE ID=?", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("UPDATE " & sSecTable & " SET [SecUser]=?,[SecPass]=?,[WinUser]=? WHERE ID=?", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@SecUser", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@SecPass", EncodeText(inUserVal))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -1385,7 +1385,7 @@ Module FriendModule
                     If Not bSecFlag And sUserId = "" Then
 
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("INSERT INTO " & sSecTable & " ([SecUser],[SecPass],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("INSERT INTO " & sSecTable & " ([SecUser],[SecPass],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@SecUser", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@SecPass", EncodeText(inUserVal))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -1408,7 +1408,7 @@ Module FriendModule
 
                     Catch ex As Exception
                         If oOLEDBReader IsNot Nothing Then oOLEDBReader.Close()
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("CREATE TABLE [" & sUserTable & "] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("CREATE TABLE [" & sUserTable & "] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))", oOLEDBConnection)
                         oOLEDBCommand.ExecuteNonQuery()
                         bUserFlag = True
                     End Try
@@ -1430,7 +1430,7 @@ Module FriendModule
 
                     If Not bUserFlag And sUserId = "" Then
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("INSERT INTO " & sUserTable & " ([OptionHeader],[OptionValue],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("INSERT INTO " & sUserTable & " ([OptionHeader],[OptionValue],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@OptionHeader", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@OptionValue", If(inUserVal, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -1438,7 +1438,7 @@ Module FriendModule
 
                     ElseIf bUserFlag And sUserId <> "" Then
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("UPDATE " & sUserTable & " SET [OptionHeader]=?,[OptionValue]=?,[WinUser]=? WHERE ID=?", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("UPDATE " & sUserTable & " SET [OptionHeader]=?,[OptionValue]=?,[WinUser]=? WHERE ID=?", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@OptionHeader", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@OptionValue", If(inUserVal, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -1448,7 +1448,7 @@ Module FriendModule
                     ElseIf bUserFlag And sUserId = "" Then
 
                         ' Initialize Command Object
-                        oOLEDBCommand = New System.Data.OleDb.OleDbCommand("INSERT INTO " & sUserTable & " ([OptionHeader],[OptionValue],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
+                        oOLEDBCommand = New JetOleDb.OleDbCommand("INSERT INTO " & sUserTable & " ([OptionHeader],[OptionValue],[WinUser]) VALUES (?,?,?)", oOLEDBConnection)
                         oOLEDBCommand.Parameters.AddWithValue("@OptionHeader", If(inUserHeader, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@OptionValue", If(inUserVal, ""))
                         oOLEDBCommand.Parameters.AddWithValue("@WinUser", If(sWindowsUserName, ""))
@@ -2458,11 +2458,11 @@ Module FriendModule
         Dim bUserFlag As Boolean
 
         '// Initialize Database Connection Object
-        Dim oOLEDBConnection As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
+        Dim oOLEDBConnection As New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
 
         '// Initialize Command for Querying
-        Dim oOLEDBCommand As New System.Data.OleDb.OleDbCommand()
-        Dim oOLEDBReader As System.Data.OleDb.OleDbDataReader = Nothing
+        Dim oOLEDBCommand As New JetOleDb.OleDbCommand()
+        Dim oOLEDBReader As JetOleDb.OleDbDataReader = Nothing
 
         bUserFlag = False
 

@@ -80,9 +80,9 @@ Public Class JalvoNixTypeDialog
 
     Private Sub LoadJalvoNixOption()
         ' The Jet 4.0 provider exists only for 32-bit processes.
-        Dim conn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _sConfigDBFullpath + "; Persist Security Info=False")
-        Dim sqlReader As OleDb.OleDbDataReader
-        Dim cmd = New OleDb.OleDbCommand
+        Dim conn = New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + _sConfigDBFullpath + "; Persist Security Info=False")
+        Dim sqlReader As JetOleDb.OleDbDataReader
+        Dim cmd = New JetOleDb.OleDbCommand
         Dim bDoNothing As Boolean = False
         Dim sHeader, sValue As String
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports JetOleDb
 Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Xml
@@ -224,7 +224,7 @@ Partial Public Class Form1
     ''' Fills the integration-type list from the settings database and seeds the built-in types.
     ''' </summary>
     Private Sub LoadIntegrationType()
-        Dim dbConnection As OleDbConnection = New Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
+        Dim dbConnection As OleDbConnection = New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
         Dim command As OleDbCommand
         command = New OleDbCommand()
         Try
@@ -276,7 +276,7 @@ Partial Public Class Form1
     ''' controls.
     ''' </summary>
     Private Sub LoadSystemSetting()
-        Dim dbConnection As OleDbConnection = New Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
+        Dim dbConnection As OleDbConnection = New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _sConfigDBFullpath & "; Persist Security Info=False")
         Dim command As OleDbCommand
         command = New OleDbCommand()
         Try

@@ -3,7 +3,7 @@
 Imports System
 Imports System.IO
 Imports System.IO.Directory
-Imports System.Data.OleDb
+Imports JetOleDb
 Imports System.Drawing.Text
 Imports System.Runtime.InteropServices
 

@@ -1,5 +1,5 @@
 Imports System.Data.Odbc
-Imports System.Data.OleDb
+Imports JetOleDb
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
