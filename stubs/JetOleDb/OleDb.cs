@@ -41,6 +41,7 @@ namespace JetOleDb
     public class OleDbCommand
     {
         static readonly Regex Counter = new Regex(@"\bCOUNTER\b", RegexOptions.IgnoreCase);
+        static readonly Regex Text = new Regex(@"\bTEXT\s*\(\s*\d+\s*\)", RegexOptions.IgnoreCase);
         SqliteCommand inner;
 
         public OleDbCommand() { Parameters = new OleDbParameterCollection(); }
@@ -57,9 +58,9 @@ namespace JetOleDb
         SqliteCommand Prepare()
         {
             string sql = CommandText;
-            // Jet's autonumber column type; SQLite numbers such a column itself.
+            // Jet's autonumber column type, which SQLite numbers itself; Jet compares text ignoring case.
             if (sql.TrimStart().StartsWith("CREATE TABLE", StringComparison.OrdinalIgnoreCase))
-                sql = Counter.Replace(sql, "INTEGER PRIMARY KEY AUTOINCREMENT");
+                sql = Text.Replace(Counter.Replace(sql, "INTEGER PRIMARY KEY AUTOINCREMENT"), "$0 COLLATE NOCASE");
             inner?.Dispose();
             inner = new SqliteCommand(sql, Connection.Inner);
             // OLE DB binds "?" markers by position; the parameter names are ignored.
