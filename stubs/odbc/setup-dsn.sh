@@ -15,7 +15,7 @@ gcc -shared -fPIC -O2 -DSQLITE_ODBC="\"$SQLITEODBC\"" -o /usr/local/lib/odbc/lib
     -Wl,--no-as-needed "$SQLITEODBC" -Wl,-rpath,"$(dirname "$SQLITEODBC")" -ldl
 T=$(mktemp)
 printf '[SQL Server]\nDescription=SQL Server ODBC driver stand-in on SQLite\nDriver=/usr/local/lib/odbc/libsqlsrv32.so\n' > "$T"
-odbcinst -q -d -n "SQL Server" >/dev/null 2>&1 || odbcinst -i -d -f "$T"
+odbcinst -i -d -f "$T" >/dev/null
 odbcinst -u -s -l -n "$DSN" >/dev/null 2>&1 || true
 printf '[%s]\nDescription=CloudFiler sample client list\nDriver=SQL Server\nDatabase=%s\n' "$DSN" "$DB" > "$T"
 odbcinst -i -s -l -f "$T"
