@@ -23,7 +23,7 @@ namespace CalneMex
 			m_aEventSinkHelpers = new global::System.Collections.ArrayList();
 		}
 
-		public void add_OnSend(global::CalneMex.IiManMailScriptObjEvents_OnSendEventHandler handler)
+		public event global::CalneMex.IiManMailScriptObjEvents_OnSendEventHandler OnSend { add
 		{
 			global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper;
 			int cookie;
@@ -41,12 +41,12 @@ namespace CalneMex
 				// is stored so that remove can Unadvise exactly that sink.
 				m_ConnectionPoint.Advise(helper, out cookie);
 				helper.m_dwCookie = cookie;
-				helper.m_OnSendDelegate = handler;
+				helper.m_OnSendDelegate = value;
 				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
-		public void remove_OnSend(global::CalneMex.IiManMailScriptObjEvents_OnSendEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -67,7 +67,7 @@ namespace CalneMex
 					global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper = (global::CalneMex.IiManMailScriptObjEvents_SinkHelper)m_aEventSinkHelpers[index];
 					// Only the first helper whose delegate equals the handler is removed. A
 					// handler added twice needs two removes.
-					if (helper.m_OnSendDelegate != null && helper.m_OnSendDelegate.Equals(handler))
+					if (helper.m_OnSendDelegate != null && helper.m_OnSendDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
 						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -86,9 +86,9 @@ namespace CalneMex
 				}
 				while (index < count);
 			}
-		}
+		} }
 
-		public void add_OnOpen(global::CalneMex.IiManMailScriptObjEvents_OnOpenEventHandler handler)
+		public event global::CalneMex.IiManMailScriptObjEvents_OnOpenEventHandler OnOpen { add
 		{
 			global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper;
 			int cookie;
@@ -102,12 +102,12 @@ namespace CalneMex
 				cookie = 0;
 				m_ConnectionPoint.Advise(helper, out cookie);
 				helper.m_dwCookie = cookie;
-				helper.m_OnOpenDelegate = handler;
+				helper.m_OnOpenDelegate = value;
 				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
-		public void remove_OnOpen(global::CalneMex.IiManMailScriptObjEvents_OnOpenEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -124,7 +124,7 @@ namespace CalneMex
 				do
 				{
 					global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper = (global::CalneMex.IiManMailScriptObjEvents_SinkHelper)m_aEventSinkHelpers[index];
-					if (helper.m_OnOpenDelegate != null && helper.m_OnOpenDelegate.Equals(handler))
+					if (helper.m_OnOpenDelegate != null && helper.m_OnOpenDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
 						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -140,9 +140,9 @@ namespace CalneMex
 				}
 				while (index < count);
 			}
-		}
+		} }
 
-		public void add_OnClose(global::CalneMex.IiManMailScriptObjEvents_OnCloseEventHandler handler)
+		public event global::CalneMex.IiManMailScriptObjEvents_OnCloseEventHandler OnClose { add
 		{
 			global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper;
 			int cookie;
@@ -156,12 +156,12 @@ namespace CalneMex
 				cookie = 0;
 				m_ConnectionPoint.Advise(helper, out cookie);
 				helper.m_dwCookie = cookie;
-				helper.m_OnCloseDelegate = handler;
+				helper.m_OnCloseDelegate = value;
 				m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
-		public void remove_OnClose(global::CalneMex.IiManMailScriptObjEvents_OnCloseEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -178,7 +178,7 @@ namespace CalneMex
 				do
 				{
 					global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper = (global::CalneMex.IiManMailScriptObjEvents_SinkHelper)m_aEventSinkHelpers[index];
-					if (helper.m_OnCloseDelegate != null && helper.m_OnCloseDelegate.Equals(handler))
+					if (helper.m_OnCloseDelegate != null && helper.m_OnCloseDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(index);
 						m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -194,7 +194,7 @@ namespace CalneMex
 				}
 				while (index < count);
 			}
-		}
+		} }
 
 		public IiManMailScriptObjEvents_EventProvider(object connectionPointContainer)
 		{

@@ -25,5 +25,11 @@ namespace CalneMex
         [global::System.Runtime.CompilerServices.MethodImplAttribute(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [global::System.Runtime.InteropServices.DispIdAttribute(3)]
         public virtual extern void Close();
+        
+        public virtual extern event global::CalneMex.IiManMailScriptObjEvents_OnSendEventHandler OnSend;
+        
+        public virtual extern event global::CalneMex.IiManMailScriptObjEvents_OnOpenEventHandler OnOpen;
+        
+        public virtual extern event global::CalneMex.IiManMailScriptObjEvents_OnCloseEventHandler OnClose;
     }
 }

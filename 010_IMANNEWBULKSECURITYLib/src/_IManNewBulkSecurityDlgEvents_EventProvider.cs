@@ -36,7 +36,7 @@ namespace IMANNEWBULKSECURITYLib {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
-        public void add_OnOK(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnOKEventHandler handler) {
+        public event IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnOKEventHandler OnOK { add {
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink = null;
             int dwCookie = 0;
             try {
@@ -54,7 +54,7 @@ namespace IMANNEWBULKSECURITYLib {
                 oSink.m_dwCookie = dwCookie;
                 // Only this event's delegate field is set on the sink. remove_OnCancel and
                 // remove_OnInitDialog therefore never match a sink created here.
-                oSink.m_OnOKDelegate = handler;
+                oSink.m_OnOKDelegate = value;
                 // Adding the same handler twice makes two sinks, so it runs twice and needs two
                 // removes.
                 this.m_aEventSinkHelpers.Add(oSink);
@@ -64,7 +64,7 @@ namespace IMANNEWBULKSECURITYLib {
             }
         }
 
-        public void remove_OnOK(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnOKEventHandler handler) {
+        remove {
             int count;
             int index;
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink;
@@ -80,7 +80,7 @@ namespace IMANNEWBULKSECURITYLib {
                         // same method still matches. Only the first match is removed. An unknown
                         // handler leaves everything unchanged.
                         if (((oSink.m_OnOKDelegate != null) 
-                                    && oSink.m_OnOKDelegate.Equals(handler))) {
+                                    && oSink.m_OnOKDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(oSink.m_dwCookie);
                             // count counts sinks of every event kind. The connection point is
@@ -103,9 +103,9 @@ namespace IMANNEWBULKSECURITYLib {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
 
-        public void add_OnCancel(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnCancelEventHandler handler) {
+        public event IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnCancelEventHandler OnCancel { add {
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink = null;
             int dwCookie = 0;
             try {
@@ -117,7 +117,7 @@ namespace IMANNEWBULKSECURITYLib {
                 dwCookie = 0;
                 this.m_ConnectionPoint.Advise(oSink, out dwCookie);
                 oSink.m_dwCookie = dwCookie;
-                oSink.m_OnCancelDelegate = handler;
+                oSink.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(oSink);
             }
             finally {
@@ -125,7 +125,7 @@ namespace IMANNEWBULKSECURITYLib {
             }
         }
 
-        public void remove_OnCancel(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnCancelEventHandler handler) {
+        remove {
             int count;
             int index;
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink;
@@ -137,7 +137,7 @@ namespace IMANNEWBULKSECURITYLib {
                         oSink = ((IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         // Same matching rule as remove_OnOK, applied to the OnCancel field.
                         if (((oSink.m_OnCancelDelegate != null) 
-                                    && oSink.m_OnCancelDelegate.Equals(handler))) {
+                                    && oSink.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(oSink.m_dwCookie);
                             if ((count > 1)) {
@@ -156,9 +156,9 @@ namespace IMANNEWBULKSECURITYLib {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
 
-        public void add_OnInitDialog(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnInitDialogEventHandler handler) {
+        public event IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink = null;
             int dwCookie = 0;
             try {
@@ -170,7 +170,7 @@ namespace IMANNEWBULKSECURITYLib {
                 dwCookie = 0;
                 this.m_ConnectionPoint.Advise(oSink, out dwCookie);
                 oSink.m_dwCookie = dwCookie;
-                oSink.m_OnInitDialogDelegate = handler;
+                oSink.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(oSink);
             }
             finally {
@@ -178,7 +178,7 @@ namespace IMANNEWBULKSECURITYLib {
             }
         }
 
-        public void remove_OnInitDialog(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             int count;
             int index;
             IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink;
@@ -190,7 +190,7 @@ namespace IMANNEWBULKSECURITYLib {
                         oSink = ((IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         // Same matching rule as remove_OnOK, applied to the OnInitDialog field.
                         if (((oSink.m_OnInitDialogDelegate != null) 
-                                    && oSink.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && oSink.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(oSink.m_dwCookie);
                             if ((count > 1)) {
@@ -209,7 +209,7 @@ namespace IMANNEWBULKSECURITYLib {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
 
         public _IManNewBulkSecurityDlgEvents_EventProvider(object objectWithConnectionPoints) {
             // Throws InvalidCastException if the object is not a connection point container. No
@@ -218,7 +218,7 @@ namespace IMANNEWBULKSECURITYLib {
         }
 
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Suppressing finalization after the explicit call keeps the cleanup from running a
             // second time at collection.
             System.GC.SuppressFinalize(this);
