@@ -20,5 +20,6 @@ namespace VBIDE
         public virtual extern int ConnectEvents([In, MarshalAs(UnmanagedType.IDispatch)] object pdspSink);
         [DispId(0x69), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void DisconnectEvents([In] int hConnection);
+        public virtual extern event MenuLineEvents_AfterClickEventHandler AfterClick;
     }
 }

@@ -58,5 +58,9 @@ namespace VBIDE
         public virtual extern int ConnectEvents([In, MarshalAs(UnmanagedType.IDispatch)] object pdspSink);
         [DispId(0x72), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void DisconnectEvents([In] int hConnection);
+        public virtual extern event ProjectTemplateEvents_CheckInEventHandler CheckIn;
+        public virtual extern event ProjectTemplateEvents_CheckOutEventHandler CheckOut;
+        public virtual extern event ProjectTemplateEvents_FetchEventHandler Fetch;
+        public virtual extern event ProjectTemplateEvents_UncheckOutEventHandler UncheckOut;
     }
 }

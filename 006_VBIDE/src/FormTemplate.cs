@@ -1,0 +1,14 @@
+namespace VBIDE
+{
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// Form template returned by ProjectTemplate.AddFormTemplate. Its GUID is not carried by these declarations.
+    /// </summary>
+    [TypeLibType((short) 0x1040)]
+    public interface FormTemplate
+    {
+    }
+}
