@@ -96,6 +96,9 @@ namespace IIntegrationDlg {
         [DispId(2)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern int Window();
+        public virtual extern event _IAddToFavoritesDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IAddToFavoritesDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IAddToFavoritesDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -313,6 +316,9 @@ namespace IIntegrationDlg {
             [param: MarshalAs(UnmanagedType.IDispatch)]
             set;
         }
+        public virtual extern event _IBrowseFoldersDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IBrowseFoldersDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IBrowseFoldersDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -337,6 +343,9 @@ namespace IIntegrationDlg {
         [DispId(2)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern int Window();
+        public virtual extern event _IConfigCommonDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IConfigCommonDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IConfigCommonDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -361,5 +370,8 @@ namespace IIntegrationDlg {
         [DispId(2)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern int Window();
+        public virtual extern event _IDocListDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IDocListDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IDocListDlgEvents_OnCancelEventHandler OnCancel;
     }
 }

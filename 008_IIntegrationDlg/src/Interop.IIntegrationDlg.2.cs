@@ -41,7 +41,7 @@ namespace IIntegrationDlg
         #region " IDocOpenDlgEvents_Event Implementation "
 
         // Adds a new event handler
-        public void add_OnOK(_IDocOpenDlgEvents_OnOKEventHandler NewEvent)
+        public event _IDocOpenDlgEvents_OnOKEventHandler OnOK { add
         {
 			// Locks the provider itself. This serializes add and remove across all three events so
 			// that Init, Advise and the list stay in step.
@@ -60,13 +60,13 @@ namespace IIntegrationDlg
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
 				// Only the OnOK delegate is set on this sink.
-				EventSink.m_OnOKDelegate = NewEvent;
+				EventSink.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
         // Removes an existing event handler
-        public void remove_OnOK(_IDocOpenDlgEvents_OnOKEventHandler RemoveEvent)
+        remove
         {
 			lock (this) 
 			{
@@ -84,7 +84,7 @@ namespace IIntegrationDlg
 						// delegate for the same method still matches. Only the first matching sink
 						// is removed.
 						if (((EventSink.m_OnOKDelegate != null) 
-									&& (EventSink.m_OnOKDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnOKDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -102,10 +102,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnCancel(_IDocOpenDlgEvents_OnCancelEventHandler NewEvent)
+		public event _IDocOpenDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this) 
 			{
@@ -118,13 +118,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnCancelDelegate = NewEvent;
+				EventSink.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnCancel(_IDocOpenDlgEvents_OnCancelEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -137,7 +137,7 @@ namespace IIntegrationDlg
 					{
 						_IDocOpenDlgEvents_SinkHelper EventSink = ((_IDocOpenDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnCancelDelegate != null) 
-									&& (EventSink.m_OnCancelDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnCancelDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -154,10 +154,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnInitDialog(_IDocOpenDlgEvents_OnInitDialogEventHandler NewEvent)
+		public event _IDocOpenDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this) 
 			{
@@ -170,13 +170,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnInitDialogDelegate = NewEvent;
+				EventSink.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnInitDialog(_IDocOpenDlgEvents_OnInitDialogEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -189,7 +189,7 @@ namespace IIntegrationDlg
 					{
 						_IDocOpenDlgEvents_SinkHelper EventSink = ((_IDocOpenDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnInitDialogDelegate != null) 
-									&& (EventSink.m_OnInitDialogDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnInitDialogDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -206,7 +206,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 		#endregion // IDocOpenDlgEvents_Event Implementation
 
 		#region " Constructor(s)/Destructor(s) "
@@ -225,7 +225,7 @@ namespace IIntegrationDlg
 		/// </summary>
 		public void Dispose()
 		{
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 
@@ -265,7 +265,7 @@ namespace IIntegrationDlg
         #region " IImportLinksDlgEvents_Event Implementation "
 
         // Adds a new event handler
-        public void add_OnOK(_IImportLinksDlgEvents_OnOKEventHandler NewEvent)
+        public event _IImportLinksDlgEvents_OnOKEventHandler OnOK { add
         {
 			// One sink and one Advise per handler. Advise runs before the list add, so a failed
 			// Advise records nothing.
@@ -279,13 +279,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnOKDelegate = NewEvent;
+				EventSink.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
         // Removes an existing event handler
-        public void remove_OnOK(_IImportLinksDlgEvents_OnOKEventHandler RemoveEvent)
+        remove
         {
 			lock (this) 
 			{
@@ -298,7 +298,7 @@ namespace IIntegrationDlg
 					{
 						_IImportLinksDlgEvents_SinkHelper EventSink = ((_IImportLinksDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnOKDelegate != null) 
-									&& (EventSink.m_OnOKDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnOKDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -315,10 +315,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnCancel(_IImportLinksDlgEvents_OnCancelEventHandler NewEvent)
+		public event _IImportLinksDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this) 
 			{
@@ -330,13 +330,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnCancelDelegate = NewEvent;
+				EventSink.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnCancel(_IImportLinksDlgEvents_OnCancelEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -347,7 +347,7 @@ namespace IIntegrationDlg
 					{
 						_IImportLinksDlgEvents_SinkHelper EventSink = ((_IImportLinksDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnCancelDelegate != null) 
-									&& (EventSink.m_OnCancelDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnCancelDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -362,10 +362,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnInitDialog(_IImportLinksDlgEvents_OnInitDialogEventHandler NewEvent)
+		public event _IImportLinksDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this) 
 			{
@@ -377,13 +377,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnInitDialogDelegate = NewEvent;
+				EventSink.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnInitDialog(_IImportLinksDlgEvents_OnInitDialogEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -394,7 +394,7 @@ namespace IIntegrationDlg
 					{
 						_IImportLinksDlgEvents_SinkHelper EventSink = ((_IImportLinksDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnInitDialogDelegate != null) 
-									&& (EventSink.m_OnInitDialogDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnInitDialogDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -409,7 +409,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 		#endregion // IImportLinksDlgEvents_Event Implementation
 
 		#region " Constructor(s)/Destructor(s) "
@@ -428,7 +428,7 @@ namespace IIntegrationDlg
 		/// </summary>
 		public void Dispose()
 		{
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 
@@ -469,7 +469,7 @@ namespace IIntegrationDlg
         #region " IAddToFavoritesDlgEvents_Event Implementation "
 
         // Adds a new event handler
-        public void add_OnOK(_IAddToFavoritesDlgEvents_OnOKEventHandler NewEvent)
+        public event _IAddToFavoritesDlgEvents_OnOKEventHandler OnOK { add
         {
 			// One sink and one Advise per handler. Advise runs before the list add, so a failed
 			// Advise records nothing.
@@ -483,13 +483,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnOKDelegate = NewEvent;
+				EventSink.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
         // Removes an existing event handler
-        public void remove_OnOK(_IAddToFavoritesDlgEvents_OnOKEventHandler RemoveEvent)
+        remove
         {
 			lock (this) 
 			{
@@ -502,7 +502,7 @@ namespace IIntegrationDlg
 					{
 						_IAddToFavoritesDlgEvents_SinkHelper EventSink = ((_IAddToFavoritesDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnOKDelegate != null) 
-									&& (EventSink.m_OnOKDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnOKDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -520,10 +520,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnCancel(_IAddToFavoritesDlgEvents_OnCancelEventHandler NewEvent)
+		public event _IAddToFavoritesDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this) 
 			{
@@ -535,13 +535,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnCancelDelegate = NewEvent;
+				EventSink.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnCancel(_IAddToFavoritesDlgEvents_OnCancelEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -552,7 +552,7 @@ namespace IIntegrationDlg
 					{
 						_IAddToFavoritesDlgEvents_SinkHelper EventSink = ((_IAddToFavoritesDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnCancelDelegate != null) 
-									&& (EventSink.m_OnCancelDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnCancelDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -567,10 +567,10 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		// Adds a new event handler
-		public void add_OnInitDialog(_IAddToFavoritesDlgEvents_OnInitDialogEventHandler NewEvent)
+		public event _IAddToFavoritesDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this) 
 			{
@@ -582,13 +582,13 @@ namespace IIntegrationDlg
 				int Cookie = 0;
 				m_ConnectionPoint.Advise(EventSink, out Cookie);
 				EventSink.m_dwCookie = Cookie;
-				EventSink.m_OnInitDialogDelegate = NewEvent;
+				EventSink.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(EventSink);
 			}
 		}
         
 		// Removes an existing event handler
-		public void remove_OnInitDialog(_IAddToFavoritesDlgEvents_OnInitDialogEventHandler RemoveEvent)
+		remove
 		{
 			lock (this) 
 			{
@@ -599,7 +599,7 @@ namespace IIntegrationDlg
 					{
 						_IAddToFavoritesDlgEvents_SinkHelper EventSink = ((_IAddToFavoritesDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
 						if (((EventSink.m_OnInitDialogDelegate != null) 
-									&& (EventSink.m_OnInitDialogDelegate.Equals(RemoveEvent) == true)))
+									&& (EventSink.m_OnInitDialogDelegate.Equals(value) == true)))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
@@ -614,7 +614,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 		#endregion // IAddToFavoritesDlgEvents_Event Implementation
 
 		#region " Constructor(s)/Destructor(s) "
@@ -633,7 +633,7 @@ namespace IIntegrationDlg
 		/// </summary>
 		public void Dispose()
 		{
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 

@@ -2,24 +2,11 @@
 
 namespace IIntegrationDlg {
     /// <summary>
-    /// These delegates are ComVisible(false) so they are left out of any COM type export; they
-    /// exist only for managed subscribers. All event delegates take no arguments and return
-    /// nothing.
-    /// </summary>
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IDocListDlgEvents_OnInitDialogEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IDocListDlgEvents_OnOKEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IDocListDlgEvents_OnCancelEventHandler();
-
-    /// <summary>
     /// Managed view of the document list dialog's events. Each add or remove on the implementing
     /// provider advises or unadvises one connection on the dialog's connection point.
     /// </summary>
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    [System.Runtime.InteropServices.ComEventInterfaceAttribute(typeof(_IDocListDlgEvents), typeof(_IDocListDlgEvents_EventProvider))]
     public interface _IDocListDlgEvents_Event {
 
         event _IDocListDlgEvents_OnOKEventHandler OnOK;
@@ -29,20 +16,12 @@ namespace IIntegrationDlg {
         event _IDocListDlgEvents_OnCancelEventHandler OnCancel;
     }
     
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IOrganizeFavoritesDlgEvents_OnInitDialogEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IOrganizeFavoritesDlgEvents_OnOKEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _IOrganizeFavoritesDlgEvents_OnCancelEventHandler();
-
     /// <summary>
     /// Managed view of the organize favorites dialog's events. It follows the same pattern as the
     /// document list interface.
     /// </summary>
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    [System.Runtime.InteropServices.ComEventInterfaceAttribute(typeof(_IOrganizeFavoritesDlgEvents), typeof(_IOrganizeFavoritesDlgEvents_EventProvider))]
     public interface _IOrganizeFavoritesDlgEvents_Event {
 
         event _IOrganizeFavoritesDlgEvents_OnOKEventHandler OnOK;
@@ -52,20 +31,12 @@ namespace IIntegrationDlg {
         event _IOrganizeFavoritesDlgEvents_OnCancelEventHandler OnCancel;
     }
     
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _ISaveEmailDlgEvents_OnInitDialogEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _ISaveEmailDlgEvents_OnOKEventHandler();
-    
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    public delegate void _ISaveEmailDlgEvents_OnCancelEventHandler();
-
     /// <summary>
     /// Managed view of the save e-mail dialog's events. It follows the same pattern as the other
     /// two dialogs.
     /// </summary>
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
+    [System.Runtime.InteropServices.ComEventInterfaceAttribute(typeof(_ISaveEmailDlgEvents), typeof(_ISaveEmailDlgEvents_EventProvider))]
     public interface _ISaveEmailDlgEvents_Event {
 
         event _ISaveEmailDlgEvents_OnOKEventHandler OnOK;
@@ -73,27 +44,6 @@ namespace IIntegrationDlg {
         event _ISaveEmailDlgEvents_OnInitDialogEventHandler OnInitDialog;
         
         event _ISaveEmailDlgEvents_OnCancelEventHandler OnCancel;
-    }
-
-    /// <summary>
-    /// One helper per subscription. Only the delegate field for the subscribed event is set and the
-    /// other two stay null. That is how a remove for one event skips helpers that belong to another
-    /// event.
-    /// </summary>
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    internal sealed class _IDocListDlgEvents_SinkHelper {
-        
-        public _IDocListDlgEvents_OnOKEventHandler m_OnOKDelegate;
-        
-        public _IDocListDlgEvents_OnInitDialogEventHandler m_OnInitDialogDelegate;
-        
-        public _IDocListDlgEvents_OnCancelEventHandler m_OnCancelDelegate;
-        
-        /// <summary>
-        /// Cookie returned by Advise. Unadvise needs this exact value to drop the matching
-        /// connection, so it must stay with its helper until removal.
-        /// </summary>
-        public int m_dwCookie;
     }
 
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
@@ -298,22 +248,6 @@ namespace IIntegrationDlg {
         }
     }
 
-    /// <summary>
-    /// One helper per subscription. Only the field for its own event is set, and the cookie links
-    /// it to its connection.
-    /// </summary>
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    internal sealed class _IOrganizeFavoritesDlgEvents_SinkHelper {
-        
-        public _IOrganizeFavoritesDlgEvents_OnOKEventHandler m_OnOKDelegate;
-        
-        public _IOrganizeFavoritesDlgEvents_OnInitDialogEventHandler m_OnInitDialogDelegate;
-        
-        public _IOrganizeFavoritesDlgEvents_OnCancelEventHandler m_OnCancelDelegate;
-        
-        public int m_dwCookie;
-    }
-
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]
     internal sealed partial class _IOrganizeFavoritesDlgEvents_EventProvider : _IOrganizeFavoritesDlgEvents_Event, System.IDisposable {
         
@@ -481,21 +415,6 @@ namespace IIntegrationDlg {
             typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
-    }
-
-    /// <summary>
-    /// One helper per subscription, with one delegate field set and the cookie from Advise.
-    /// </summary>
-    [System.Runtime.InteropServices.ComVisibleAttribute(false)]
-    internal sealed class _ISaveEmailDlgEvents_SinkHelper {
-        
-        public _ISaveEmailDlgEvents_OnOKEventHandler m_OnOKDelegate;
-        
-        public _ISaveEmailDlgEvents_OnInitDialogEventHandler m_OnInitDialogDelegate;
-        
-        public _ISaveEmailDlgEvents_OnCancelEventHandler m_OnCancelDelegate;
-        
-        public int m_dwCookie;
     }
 
     [System.Runtime.InteropServices.ComVisibleAttribute(false)]

@@ -179,7 +179,7 @@ namespace IIntegrationDlg {
         /// time.
         /// </summary>
         public void Dispose() {
-            Finalize( );
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
@@ -324,7 +324,7 @@ namespace IIntegrationDlg {
         public void Dispose() {
             // Same as the favourites Dispose: Finalize runs once, then the finalizer is
             // suppressed.
-            Finalize( );
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
 	}

@@ -516,10 +516,10 @@ public class DocOpenDlgClass : IDualDocOpenDlg5, DocOpenDlg, _IDocOpenDlgEvents_
     }
 
     /// <summary>
-    /// IManContentList is new in version 4 and has only a getter, so it reflects state the COM
+    /// PelveVioContentList is new in version 4 and has only a getter, so it reflects state the COM
     /// object holds and cannot be assigned from managed code.
     /// </summary>
-    extern object IDualDocOpenDlg4.IManContentList
+    extern object IDualDocOpenDlg4.PelveVioContentList
     {
         [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)]
@@ -543,6 +543,9 @@ public class DocOpenDlgClass : IDualDocOpenDlg5, DocOpenDlg, _IDocOpenDlgEvents_
     }
 
     #endregion
+    public virtual extern event _IDocOpenDlgEvents_OnOKEventHandler OnOK;
+    public virtual extern event _IDocOpenDlgEvents_OnCancelEventHandler OnCancel;
+    public virtual extern event _IDocOpenDlgEvents_OnInitDialogEventHandler OnInitDialog;
 }
 
 /// <summary>
@@ -564,6 +567,9 @@ public class FavoritesDlgClass : IDualFavoritesDlg, FavoritesDlg, _IFavoritesDlg
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
     [System.Runtime.InteropServices.DispId(1)]
     public virtual extern void Show(int ParentWnd);
+    public virtual extern event _IFavoritesDlgEvents_OnOKEventHandler OnOK;
+    public virtual extern event _IFavoritesDlgEvents_OnCancelEventHandler OnCancel;
+    public virtual extern event _IFavoritesDlgEvents_OnInitDialogEventHandler OnInitDialog;
 }
 
 /// <summary>

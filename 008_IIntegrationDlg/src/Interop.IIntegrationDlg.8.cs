@@ -222,6 +222,9 @@ namespace IIntegrationDlg
         public virtual extern void Show(int hParentWnd);
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern int Window();
+        public virtual extern event _IImportLinksDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IImportLinksDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IImportLinksDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     [ClassInterface(ClassInterfaceType.None), Guid("A7326E15-BE23-4806-AD1A-8130158C3C62"), ComSourceInterfaces("IIntegrationDlg._IOrganizeFavoritesDlgEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate), ComImport]
@@ -229,6 +232,9 @@ namespace IIntegrationDlg
     {
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Show(int ParentWnd);
+        public virtual extern event _IOrganizeFavoritesDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IOrganizeFavoritesDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IOrganizeFavoritesDlgEvents_OnCancelEventHandler OnCancel;
     }
 
     /// <summary>
@@ -262,6 +268,9 @@ namespace IIntegrationDlg
         extern bool IPortableDualDocOpenDlg.SingleSel { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In] set; }
         extern object IPortableDualDocOpenDlg.CommandList { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
         extern object IPortableDualDocOpenDlg.CommandSelected { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.Struct)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.Struct)] set; }
+        public virtual extern event _IPortableDocOpenDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IPortableDocOpenDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IPortableDocOpenDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComImport, Guid("6A59C0DA-A14E-11D4-B969-00C04F093D23"), ComSourceInterfaces("IIntegrationDlg._ISaveEmailDlgEvents\0\0")]
@@ -271,6 +280,9 @@ namespace IIntegrationDlg
         public virtual extern void Show(int hParentWnd);
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern int Window();
+        public virtual extern event _ISaveEmailDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ISaveEmailDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _ISaveEmailDlgEvents_OnCancelEventHandler OnCancel;
     }
 
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("FCA03F43-07D2-4CA6-A427-1037C8355D90"), ComImport, ComSourceInterfaces("IIntegrationDlg._ISendOptionsDlgEvents\0\0")]
@@ -280,6 +292,9 @@ namespace IIntegrationDlg
         public virtual extern void Show(int hParentWnd);
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern int Window();
+        public virtual extern event _ISendOptionsDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ISendOptionsDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ISendOptionsDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     /// <summary>

@@ -30,8 +30,7 @@ namespace IIntegrationDlg
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
-		public void add_OnOK(_IBrowseFoldersDlgEvents_OnOKEventHandler
-			handler)
+		public event _IBrowseFoldersDlgEvents_OnOKEventHandler OnOK { add
 		{
 			lock (this)
 			{
@@ -47,13 +46,12 @@ namespace IIntegrationDlg
 				// added.
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnOKDelegate = handler;
+				tmpSinkHelper.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnOK(_IBrowseFoldersDlgEvents_OnOKEventHandler
-			handler)
+		remove
 		{
 			lock (this)
 			{
@@ -67,7 +65,7 @@ namespace IIntegrationDlg
 						(_IBrowseFoldersDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
 					// Delegate equality compares target and method, so a new delegate for the same
 					// method on the same object matches.
-					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -81,10 +79,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnCancel(_IBrowseFoldersDlgEvents_OnCancelEventHandler
-			handler)
+		public event _IBrowseFoldersDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this)
 			{
@@ -97,13 +94,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnCancelDelegate = handler;
+				tmpSinkHelper.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnCancel(_IBrowseFoldersDlgEvents_OnCancelEventHandler
-			handler)
+		remove
 		{
 			lock (this)
 			{
@@ -113,7 +109,7 @@ namespace IIntegrationDlg
 				{
 					_IBrowseFoldersDlgEvents_SinkHelper tmpSinkHelper =
 						(_IBrowseFoldersDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -127,10 +123,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnInitDialog(_IBrowseFoldersDlgEvents_OnInitDialogEventHandler
-			handler)
+		public event _IBrowseFoldersDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this)
 			{
@@ -143,13 +138,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnInitDialogDelegate = handler;
+				tmpSinkHelper.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnInitDialog(_IBrowseFoldersDlgEvents_OnInitDialogEventHandler
-			handler)
+		remove
 		{
 			lock (this)
 			{
@@ -159,7 +153,7 @@ namespace IIntegrationDlg
 				{
 					_IBrowseFoldersDlgEvents_SinkHelper tmpSinkHelper =
 						(_IBrowseFoldersDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -173,7 +167,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		public _IBrowseFoldersDlgEvents_EventProvider(object container)
 		{
@@ -187,7 +181,7 @@ namespace IIntegrationDlg
 		{
 			// SuppressFinalize keeps the finalizer from repeating the cleanup that Finalize has
 			// just run.
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}

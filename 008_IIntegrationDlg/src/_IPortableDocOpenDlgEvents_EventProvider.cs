@@ -29,7 +29,7 @@ namespace IIntegrationDlg
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
-		public void add_OnOK(_IPortableDocOpenDlgEvents_OnOKEventHandler handler)
+		public event _IPortableDocOpenDlgEvents_OnOKEventHandler OnOK { add
 		{
 			// Locks this instance so a subscribe cannot interleave with an unsubscribe that is
 			// releasing the connection point.
@@ -46,12 +46,12 @@ namespace IIntegrationDlg
 				// unadvised.
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnOKDelegate = handler;
+				tmpSinkHelper.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnOK(_IPortableDocOpenDlgEvents_OnOKEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -65,7 +65,7 @@ namespace IIntegrationDlg
 				{
 					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
 						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -81,9 +81,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnCancel(_IPortableDocOpenDlgEvents_OnCancelEventHandler handler)
+		public event _IPortableDocOpenDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this)
 			{
@@ -96,12 +96,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnCancelDelegate = handler;
+				tmpSinkHelper.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnCancel(_IPortableDocOpenDlgEvents_OnCancelEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -111,7 +111,7 @@ namespace IIntegrationDlg
 				{
 					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
 						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -125,10 +125,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnInitDialog(_IPortableDocOpenDlgEvents_OnInitDialogEventHandler
-			handler)
+		public event _IPortableDocOpenDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this)
 			{
@@ -141,13 +140,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnInitDialogDelegate = handler;
+				tmpSinkHelper.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnInitDialog(_IPortableDocOpenDlgEvents_OnInitDialogEventHandler
-			handler)
+		remove
 		{
 			lock (this)
 			{
@@ -157,7 +155,7 @@ namespace IIntegrationDlg
 				{
 					_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
 						(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -171,7 +169,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		public _IPortableDocOpenDlgEvents_EventProvider(object container)
 		{
@@ -186,7 +184,7 @@ namespace IIntegrationDlg
 		{
 			// Finalize runs the cleanup now; SuppressFinalize stops the garbage collector from
 			// running it again.
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}

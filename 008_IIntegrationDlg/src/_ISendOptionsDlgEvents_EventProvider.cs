@@ -30,7 +30,7 @@ namespace IIntegrationDlg
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 
-		public void add_OnOK(_ISendOptionsDlgEvents_OnOKEventHandler handler)
+		public event _ISendOptionsDlgEvents_OnOKEventHandler OnOK { add
 		{
 			lock (this)
 			{
@@ -45,12 +45,12 @@ namespace IIntegrationDlg
 				// the helper. Adding the same handler twice advises twice and needs two removals.
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnOKDelegate = handler;
+				tmpSinkHelper.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnOK(_ISendOptionsDlgEvents_OnOKEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -63,7 +63,7 @@ namespace IIntegrationDlg
 				{
 					_ISendOptionsDlgEvents_SinkHelper tmpSinkHelper =
 						(_ISendOptionsDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnOKDelegate != null && tmpSinkHelper.m_OnOKDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -78,9 +78,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnCancel(_ISendOptionsDlgEvents_OnCancelEventHandler handler)
+		public event _ISendOptionsDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this)
 			{
@@ -93,12 +93,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnCancelDelegate = handler;
+				tmpSinkHelper.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnCancel(_ISendOptionsDlgEvents_OnCancelEventHandler handler)
+		remove
 		{
 			lock (this)
 			{
@@ -108,7 +108,7 @@ namespace IIntegrationDlg
 				{
 					_ISendOptionsDlgEvents_SinkHelper tmpSinkHelper =
 						(_ISendOptionsDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnCancelDelegate != null && tmpSinkHelper.m_OnCancelDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -122,10 +122,9 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnInitDialog(_ISendOptionsDlgEvents_OnInitDialogEventHandler
-			handler)
+		public event _ISendOptionsDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this)
 			{
@@ -138,13 +137,12 @@ namespace IIntegrationDlg
 				int tmpCookie;
 				m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
 				tmpSinkHelper.m_dwCookie = tmpCookie;
-				tmpSinkHelper.m_OnInitDialogDelegate = handler;
+				tmpSinkHelper.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(tmpSinkHelper);
 			}
 		}
 
-		public void remove_OnInitDialog(_ISendOptionsDlgEvents_OnInitDialogEventHandler
-			handler)
+		remove
 		{
 			lock (this)
 			{
@@ -154,7 +152,7 @@ namespace IIntegrationDlg
 				{
 					_ISendOptionsDlgEvents_SinkHelper tmpSinkHelper =
 						(_ISendOptionsDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
-					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))
+					if (tmpSinkHelper.m_OnInitDialogDelegate != null && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(i);
 						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
@@ -168,7 +166,7 @@ namespace IIntegrationDlg
 					}
 				}
 			}
-		}
+		} }
 
 		public _ISendOptionsDlgEvents_EventProvider(object container)
 		{
@@ -181,7 +179,7 @@ namespace IIntegrationDlg
 
 		public void Dispose()
 		{
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}

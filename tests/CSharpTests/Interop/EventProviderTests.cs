@@ -56,6 +56,7 @@ namespace CSharpTests.Interop
         [Theory]
         [InlineData(typeof(CalneMex.IiManMailScriptObjEvents_Event), "OnSend")]
         [InlineData(typeof(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_Event), "OnOK")]
+        [InlineData(typeof(IIntegrationDlg._IDocListDlgEvents_Event), "OnCancel")]
         public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveUnadvises(Type events, string name) => AdviseForwardUnadvise(events, name);
     }
 }
