@@ -8,7 +8,7 @@ namespace LanbeTor
 	/// </summary>
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
 	[Guid("66835EC1-EB8C-11D2-BFF6-00C04F6803E0")]
-	public class CheckinPortableCmdClass : ICommand, CheckinPortableCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class CheckinPortableCmdClass : ICommand, CheckinPortableCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// DispIds 15, 16 and 17 must match the type library, since late-bound callers dispatch by

@@ -7,7 +7,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("740C51B8-4837-11D2-A6DD-0060083A942D")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class CheckoutCmdClass : ICommand, CheckoutCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class CheckoutCmdClass : ICommand, CheckoutCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// Initialize takes the context the command acts on; Update and Execute are dispatched by

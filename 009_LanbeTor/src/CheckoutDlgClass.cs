@@ -15,5 +15,8 @@ namespace LanbeTor
 		/// </summary>
 		[DispId(1)]
 		public extern virtual void Show([In] int ParentWindow);
+		public virtual extern event _ICheckoutDlgEvents_OnOKEventHandler OnOK;
+		public virtual extern event _ICheckoutDlgEvents_OnCancelEventHandler OnCancel;
+		public virtual extern event _ICheckoutDlgEvents_OnInitDialogEventHandler OnInitDialog;
 	}
 }

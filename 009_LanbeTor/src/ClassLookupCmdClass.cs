@@ -7,7 +7,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("C985EC30-7A82-11D2-A6E4-0060083A942D")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class ClassLookupCmdClass : ICommand, ClassLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class ClassLookupCmdClass : ICommand, ClassLookupCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// Same dispatch ids as the other command classes; changing them breaks late-bound calls

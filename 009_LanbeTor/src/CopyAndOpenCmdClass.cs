@@ -8,7 +8,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("5FD5D335-308B-11D3-AD30-00C04F6803D0")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class CopyAndOpenCmdClass : ICommand, CopyAndOpenCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class CopyAndOpenCmdClass : ICommand, CopyAndOpenCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// Initialize must receive the context before Update or Execute act on it.

@@ -7,7 +7,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("5AECD704-7FE5-11D2-A6E4-0060083A942D")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class CopyCmdClass : ICommand, CopyCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class CopyCmdClass : ICommand, CopyCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		public extern virtual void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);

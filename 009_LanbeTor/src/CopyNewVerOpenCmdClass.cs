@@ -8,7 +8,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("B71E246D-2CDD-11D4-AAE0-00C04F6803D1")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class CopyNewVerOpenCmdClass : ICommand, CopyNewVerOpenCmd, _ICommandEvents_Event, ICommand2, _ICommandEvents
+	public class CopyNewVerOpenCmdClass : ICommand, CopyNewVerOpenCmd, ICommand2, _ICommandEvents
 	{
 		[DispId(15)]
 		public extern virtual void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);

@@ -8,7 +8,7 @@ namespace LanbeTor
 	/// </summary>
 	[Guid("D1F90551-2AA7-11D4-AADC-00C04F6803D1")]
 	[ComImport(), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((System.Int16)0x2)]
-	public class CopyNewVersionCmdClass : ICommand, CopyNewVersionCmd, _ICommandEvents_Event, ICommand2, _ICommandEvents
+	public class CopyNewVersionCmdClass : ICommand, CopyNewVersionCmd, ICommand2, _ICommandEvents
 	{
 		[DispId(15)]
 		public extern virtual void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);

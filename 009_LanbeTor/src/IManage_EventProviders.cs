@@ -32,7 +32,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_ISynchronizeDlgEvents_OnOKEventHandler handler) {
+        public event _ISynchronizeDlgEvents_OnOKEventHandler OnOK { add {
             // All add and remove methods lock the same provider because they share the one
             // connection point and sink list.
             lock (this) {
@@ -49,12 +49,12 @@ namespace LanbeTor {
                 helper.m_dwCookie = cookie;
                 // A sink carries exactly one delegate. Its other event slots stay null, so it
                 // ignores those notifications.
-                helper.m_OnOKDelegate = handler;
+                helper.m_OnOKDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnOK(_ISynchronizeDlgEvents_OnOKEventHandler handler) {
+        remove {
             lock (this) {
                 // The list is null when nothing was ever added or the last subscription is gone.
                 // Removing then, or removing a handler that was never added, does nothing.
@@ -67,7 +67,7 @@ namespace LanbeTor {
                         // Sinks made for other events have a null slot here and are skipped.
                         // Equals matches delegates by target and method, not by reference.
                         if (((helper.m_OnOKDelegate != null) 
-                                    && helper.m_OnOKDelegate.Equals(handler))) {
+                                    && helper.m_OnOKDelegate.Equals(value))) {
                             // Only the first matching subscription is dropped, so a handler added
                             // twice needs two removes.
                             this.m_aEventSinkHelpers.RemoveAt(index);
@@ -85,9 +85,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_ISynchronizeDlgEvents_OnCancelEventHandler handler) {
+        public event _ISynchronizeDlgEvents_OnCancelEventHandler OnCancel { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -96,19 +96,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnCancelDelegate = handler;
+                helper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnCancel(_ISynchronizeDlgEvents_OnCancelEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _ISynchronizeDlgEvents_SinkHelper helper = ((_ISynchronizeDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnCancelDelegate != null) 
-                                    && helper.m_OnCancelDelegate.Equals(handler))) {
+                                    && helper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -121,9 +121,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_ISynchronizeDlgEvents_OnInitDialogEventHandler handler) {
+        public event _ISynchronizeDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -132,19 +132,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnInitDialogDelegate = handler;
+                helper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnInitDialog(_ISynchronizeDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _ISynchronizeDlgEvents_SinkHelper helper = ((_ISynchronizeDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnInitDialogDelegate != null) 
-                                    && helper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && helper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -157,7 +157,7 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
         /// <summary>
         /// The cast throws if pContainer does not implement IConnectionPointContainer. No other COM
@@ -169,7 +169,7 @@ namespace LanbeTor {
         
         public void Dispose() {
             // Runs the type's cleanup explicitly.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Once cleanup has run, the garbage collector is kept from running the finalizer a
             // second time.
             System.GC.SuppressFinalize(this);
@@ -252,7 +252,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_IHistoryDlgEvents_OnOKEventHandler handler) {
+        public event _IHistoryDlgEvents_OnOKEventHandler OnOK { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -263,12 +263,12 @@ namespace LanbeTor {
                 // Unadvise.
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnOKDelegate = handler;
+                helper.m_OnOKDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnOK(_IHistoryDlgEvents_OnOKEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
@@ -276,7 +276,7 @@ namespace LanbeTor {
                         _IHistoryDlgEvents_SinkHelper helper = ((_IHistoryDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         // A null slot marks a sink that belongs to a different history event.
                         if (((helper.m_OnOKDelegate != null) 
-                                    && helper.m_OnOKDelegate.Equals(handler))) {
+                                    && helper.m_OnOKDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             // cnt is the count before removal, so this branch runs when the last
@@ -292,9 +292,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_IHistoryDlgEvents_OnCancelEventHandler handler) {
+        public event _IHistoryDlgEvents_OnCancelEventHandler OnCancel { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -303,19 +303,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnCancelDelegate = handler;
+                helper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnCancel(_IHistoryDlgEvents_OnCancelEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _IHistoryDlgEvents_SinkHelper helper = ((_IHistoryDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnCancelDelegate != null) 
-                                    && helper.m_OnCancelDelegate.Equals(handler))) {
+                                    && helper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -328,9 +328,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_IHistoryDlgEvents_OnInitDialogEventHandler handler) {
+        public event _IHistoryDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -339,19 +339,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnInitDialogDelegate = handler;
+                helper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnInitDialog(_IHistoryDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _IHistoryDlgEvents_SinkHelper helper = ((_IHistoryDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnInitDialogDelegate != null) 
-                                    && helper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && helper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -364,14 +364,14 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
         public _IHistoryDlgEvents_EventProvider(System.Object pContainer) {
             this.m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(pContainer));
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
@@ -443,7 +443,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_IUsrGrpSecurityDlgEvents_OnOKEventHandler handler) {
+        public event _IUsrGrpSecurityDlgEvents_OnOKEventHandler OnOK { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -453,19 +453,19 @@ namespace LanbeTor {
                 // The cookie from Advise is the key that the matching remove passes to Unadvise.
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnOKDelegate = handler;
+                helper.m_OnOKDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnOK(_IUsrGrpSecurityDlgEvents_OnOKEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _IUsrGrpSecurityDlgEvents_SinkHelper helper = ((_IUsrGrpSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnOKDelegate != null) 
-                                    && helper.m_OnOKDelegate.Equals(handler))) {
+                                    && helper.m_OnOKDelegate.Equals(value))) {
                             // Only the first sink with an equal delegate is removed. The loop
                             // stops right away, so shifting indexes do not matter.
                             this.m_aEventSinkHelpers.RemoveAt(index);
@@ -482,9 +482,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_IUsrGrpSecurityDlgEvents_OnCancelEventHandler handler) {
+        public event _IUsrGrpSecurityDlgEvents_OnCancelEventHandler OnCancel { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -493,19 +493,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnCancelDelegate = handler;
+                helper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnCancel(_IUsrGrpSecurityDlgEvents_OnCancelEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _IUsrGrpSecurityDlgEvents_SinkHelper helper = ((_IUsrGrpSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnCancelDelegate != null) 
-                                    && helper.m_OnCancelDelegate.Equals(handler))) {
+                                    && helper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -518,9 +518,9 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_IUsrGrpSecurityDlgEvents_OnInitDialogEventHandler handler) {
+        public event _IUsrGrpSecurityDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             lock (this) {
                 if ((this.m_ConnectionPoint == null)) {
                     this.Init();
@@ -529,19 +529,19 @@ namespace LanbeTor {
                 int cookie = 0;
                 this.m_ConnectionPoint.Advise(helper, out cookie);
                 helper.m_dwCookie = cookie;
-                helper.m_OnInitDialogDelegate = handler;
+                helper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(helper);
             }
         }
         
-        public void remove_OnInitDialog(_IUsrGrpSecurityDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             lock (this) {
                 if ((this.m_aEventSinkHelpers != null)) {
                     int cnt = this.m_aEventSinkHelpers.Count;
                     for (int index = 0; (index < cnt); index = (index + 1)) {
                         _IUsrGrpSecurityDlgEvents_SinkHelper helper = ((_IUsrGrpSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
                         if (((helper.m_OnInitDialogDelegate != null) 
-                                    && helper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && helper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(index);
                             this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                             if ((cnt <= 1)) {
@@ -554,14 +554,14 @@ namespace LanbeTor {
                     }
                 }
             }
-        }
+        } }
         
         public _IUsrGrpSecurityDlgEvents_EventProvider(System.Object pContainer) {
             this.m_ConnectionPointContainer = ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(pContainer));
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

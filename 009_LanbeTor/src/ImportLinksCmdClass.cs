@@ -9,7 +9,7 @@ namespace LanbeTor
     /// None, only the listed interfaces are available to callers.
     /// </summary>
     [Guid("8348B4F1-0485-11D6-BB9D-00C04F610D7A"), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((short) 2)]
-    public class ImportLinksCmdClass : ICommand, ImportLinksCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class ImportLinksCmdClass : ICommand, ImportLinksCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Execute, Initialize and Update are bound to DispIds 17, 15 and 16 for late-bound

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// arrive through _ICommandEvents_Event.
     /// </summary>
     [ComImport, TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), Guid("F3400760-35DA-11D5-9EF4-00C04F093CD7"), ComSourceInterfaces(typeof(_ICommandEvents))]
-    public class ImportNewVersionCmdClass : ICommand, ImportNewVersionCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class ImportNewVersionCmdClass : ICommand, ImportNewVersionCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// The runtime supplies the body and forwards the call to COM. Late binding finds it by

@@ -36,7 +36,7 @@ namespace LanbeTor
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
-		public void add_OnOK(_ICheckoutDlgEvents_OnOKEventHandler h)
+		public event _ICheckoutDlgEvents_OnOKEventHandler OnOK { add
 		{
 			// The lock serialises adds and removes, so the lazy Init and the sink list stay
 			// consistent across threads.
@@ -55,12 +55,12 @@ namespace LanbeTor
 				m_ConnectionPoint.Advise(l_EventSinkHelper, out l_iCookie);
 
 				l_EventSinkHelper.m_dwCookie = l_iCookie;
-				l_EventSinkHelper.m_OnOKDelegate = h;
+				l_EventSinkHelper.m_OnOKDelegate = value;
 				m_aEventSinkHelpers.Add(l_EventSinkHelper);
 			}
 		}
 
-		public void remove_OnOK(_ICheckoutDlgEvents_OnOKEventHandler h)
+		remove
 		{
 			lock (this)
 			{
@@ -74,7 +74,7 @@ namespace LanbeTor
 						_ICheckoutDlgEvents_SinkHelper l_EventSinkHelper = (_ICheckoutDlgEvents_SinkHelper)m_aEventSinkHelpers[l_iSinkIndex];
 						// Delegate equality compares target and method. Only the first match is
 						// removed, so a handler added twice needs two removes.
-						if (((l_EventSinkHelper.m_OnOKDelegate != null) && l_EventSinkHelper.m_OnOKDelegate.Equals(h)))
+						if (((l_EventSinkHelper.m_OnOKDelegate != null) && l_EventSinkHelper.m_OnOKDelegate.Equals(value)))
 						{
 							m_aEventSinkHelpers.RemoveAt(l_iSinkIndex);
 							m_ConnectionPoint.Unadvise(l_EventSinkHelper.m_dwCookie);
@@ -94,9 +94,9 @@ namespace LanbeTor
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnCancel(_ICheckoutDlgEvents_OnCancelEventHandler h)
+		public event _ICheckoutDlgEvents_OnCancelEventHandler OnCancel { add
 		{
 			lock (this)
 			{
@@ -111,12 +111,12 @@ namespace LanbeTor
 				m_ConnectionPoint.Advise(l_EventSinkHelper, out l_iCookie);
 
 				l_EventSinkHelper.m_dwCookie = l_iCookie;
-				l_EventSinkHelper.m_OnCancelDelegate = h;
+				l_EventSinkHelper.m_OnCancelDelegate = value;
 				m_aEventSinkHelpers.Add(l_EventSinkHelper);
 			}
 		}
 
-		public void remove_OnCancel(_ICheckoutDlgEvents_OnCancelEventHandler h)
+		remove
 		{
 			lock (this)
 			{
@@ -127,7 +127,7 @@ namespace LanbeTor
 					{
 
 						_ICheckoutDlgEvents_SinkHelper l_EventSinkHelper = (_ICheckoutDlgEvents_SinkHelper)m_aEventSinkHelpers[l_iSinkIndex];
-						if (((l_EventSinkHelper.m_OnCancelDelegate != null) && l_EventSinkHelper.m_OnCancelDelegate.Equals(h)))
+						if (((l_EventSinkHelper.m_OnCancelDelegate != null) && l_EventSinkHelper.m_OnCancelDelegate.Equals(value)))
 						{
 							m_aEventSinkHelpers.RemoveAt(l_iSinkIndex);
 							m_ConnectionPoint.Unadvise(l_EventSinkHelper.m_dwCookie);
@@ -144,9 +144,9 @@ namespace LanbeTor
 					}
 				}
 			}
-		}
+		} }
 
-		public void add_OnInitDialog(_ICheckoutDlgEvents_OnInitDialogEventHandler h)
+		public event _ICheckoutDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{
 			lock (this)
 			{
@@ -161,12 +161,12 @@ namespace LanbeTor
 				m_ConnectionPoint.Advise(l_EventSinkHelper, out l_iCookie);
 
 				l_EventSinkHelper.m_dwCookie = l_iCookie;
-				l_EventSinkHelper.m_OnInitDialogDelegate = h;
+				l_EventSinkHelper.m_OnInitDialogDelegate = value;
 				m_aEventSinkHelpers.Add(l_EventSinkHelper);
 			}
 		}
 
-		public void remove_OnInitDialog(_ICheckoutDlgEvents_OnInitDialogEventHandler h)
+		remove
 		{
 			lock (this)
 			{
@@ -177,7 +177,7 @@ namespace LanbeTor
 					{
 
 						_ICheckoutDlgEvents_SinkHelper l_EventSinkHelper = (_ICheckoutDlgEvents_SinkHelper)m_aEventSinkHelpers[l_iSinkIndex];
-						if (((l_EventSinkHelper.m_OnInitDialogDelegate != null) && l_EventSinkHelper.m_OnInitDialogDelegate.Equals(h)))
+						if (((l_EventSinkHelper.m_OnInitDialogDelegate != null) && l_EventSinkHelper.m_OnInitDialogDelegate.Equals(value)))
 						{
 							m_aEventSinkHelpers.RemoveAt(l_iSinkIndex);
 							m_ConnectionPoint.Unadvise(l_EventSinkHelper.m_dwCookie);
@@ -194,7 +194,7 @@ namespace LanbeTor
 					}
 				}
 			}
-		}
+		} }
 
 		public _ICheckoutDlgEvents_EventProvider(object connectionPointContainer)
 		{
@@ -205,7 +205,7 @@ namespace LanbeTor
 
 		public void Dispose()
 		{
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}

@@ -75,7 +75,7 @@ namespace LanbeTor
 	/// the doubled "\0\0" terminator is the form the runtime expects for that list.
 	/// </summary>
 	[Guid("5C65DA6C-9154-11D2-A6E6-0060083A942D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class PropertiesCmdClass : ICommand, PropertiesCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class PropertiesCmdClass : ICommand, PropertiesCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// DispIds 15, 16 and 17 for Initialize, Update and Execute are the same in every command
@@ -108,7 +108,7 @@ namespace LanbeTor
 	}
 
 	[Guid("5C65DA6E-9154-11D2-A6E6-0060083A942D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class PurgeCmdClass : ICommand, PurgeCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class PurgeCmdClass : ICommand, PurgeCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -133,7 +133,7 @@ namespace LanbeTor
 	}
 
 	[Guid("A91E7B69-A4C1-11D2-A6E8-0060083A942D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class QuickViewCmdClass : ICommand, QuickViewCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class QuickViewCmdClass : ICommand, QuickViewCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -182,7 +182,7 @@ namespace LanbeTor
 	/// receive server names rather than a dialog interface.
 	/// </summary>
 	[Guid("9CBA2693-C53C-11D3-AA85-00C04F6803D1"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._IRegisterServerDlgEvents\0\0"), ComImport]
-	public class RegisterServerCmdClass : ICommand, RegisterServerCmd, _IRegisterServerDlgEvents_Event, ICommand2, IRegisterServerDlgCPSink
+	public class RegisterServerCmdClass : ICommand, RegisterServerCmd, ICommand2, IRegisterServerDlgCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -245,7 +245,7 @@ namespace LanbeTor
 	}
 
 	[Guid("5AECD702-7FE5-11D2-A6E4-0060083A942D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class RelatedDocsCmdClass : ICommand, RelatedDocsCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class RelatedDocsCmdClass : ICommand, RelatedDocsCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -283,7 +283,7 @@ namespace LanbeTor
 	}
 
 	[Guid("25788508-989C-11D4-8106-00C04F610E2C"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class SaveAsOptionCmdClass : ICommand, SaveAsOptionCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class SaveAsOptionCmdClass : ICommand, SaveAsOptionCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -308,7 +308,7 @@ namespace LanbeTor
 	}
 
 	[Guid("09CEF501-A470-11D4-B96C-00C04F093D23"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class SaveEmailCmdClass : ICommand, SaveEmailCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class SaveEmailCmdClass : ICommand, SaveEmailCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -333,7 +333,7 @@ namespace LanbeTor
 	}
 
 	[Guid("740C51BC-4837-11D2-A6DD-0060083A942D"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class SearchCmdClass : ICommand, SearchCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class SearchCmdClass : ICommand, SearchCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
@@ -396,10 +396,14 @@ namespace LanbeTor
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		[DispId(19)]
 		public virtual extern void SetFullTextOptionsByID([In] IManage.imFullTextSearchLocation id, [In][MarshalAs(UnmanagedType.Struct)] object newVal, [In] bool flag);
+		public virtual extern event _ISearchDlgEvents_OnOKEventHandler OnOK;
+		public virtual extern event _ISearchDlgEvents_OnCancelEventHandler OnCancel;
+		public virtual extern event _ISearchDlgEvents_OnInitDialogEventHandler OnInitDialog;
+		public virtual extern event _ISearchDlgEvents_OnChangeEventHandler OnChange;
 	}
 
 	[Guid("A81AC2D6-F286-11D2-AD21-00C04F6803D0"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-	public class SecTemplateCmdClass : ICommand, SecTemplateCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class SecTemplateCmdClass : ICommand, SecTemplateCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]

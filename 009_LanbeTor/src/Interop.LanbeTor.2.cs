@@ -51,7 +51,7 @@ namespace LanbeTor {
         /// <summary>
         ///ADD PreOnOKEventHandler
         ///</summary>
-        public void add_PreOnOK(_ICommandEvents_PreOnOKEventHandler handler) {
+        public event _ICommandEvents_PreOnOKEventHandler PreOnOK { add {
             // Event registration services for the sink handling of the events.
             // When the event method "PreOnOK" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -85,7 +85,7 @@ namespace LanbeTor {
                 aSink.m_dwCookie = cookie;
                 // Only this delegate field is set on the sink, and it is the field remove_PreOnOK
                 // matches on.
-                aSink.m_PreOnOKDelegate = handler;
+                aSink.m_PreOnOKDelegate = value;
                 // Sinks are listed only after Advise has succeeded, so every sink in the list
                 // holds a live cookie.
                 m_aEventSinkHelpers.Add(aSink);
@@ -100,7 +100,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE PreOnOKEventHandler
         ///</summary>
-        public void remove_PreOnOK(_ICommandEvents_PreOnOKEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "PreOnOK" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -126,7 +126,7 @@ namespace LanbeTor {
                         // PreOnOK field is set can match, so sinks made for other events are never
                         // removed here. A null handler matches no sink.
                         if (((aSink.m_PreOnOKDelegate != null) 
-                                    && aSink.m_PreOnOKDelegate.Equals(handler))) {
+                                    && aSink.m_PreOnOKDelegate.Equals(value))) {
                             // Only the first matching sink is removed. A handler added twice needs
                             // two removals.
                             m_aEventSinkHelpers.RemoveAt(index);
@@ -156,12 +156,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD _ICommandEvents_PostOnOKEventHandler
         ///</summary>
-        public void add_PostOnOK(_ICommandEvents_PostOnOKEventHandler handler) {
+        public event _ICommandEvents_PostOnOKEventHandler PostOnOK { add {
             // Event registration services for the sink handling of the events.
             // When the event method "PostOnOK" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -185,7 +185,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only the PostOnOK field is set, and remove_PostOnOK matches on it.
-                aSink.m_PostOnOKDelegate = handler;
+                aSink.m_PostOnOKDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -198,7 +198,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE PostOnOKEventHandler
         ///</summary>
-        public void remove_PostOnOK(_ICommandEvents_PostOnOKEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "PostOnOK" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -219,7 +219,7 @@ namespace LanbeTor {
                         // A match needs the PostOnOK field set and equal to the handler. A null
                         // handler never matches.
                         if (((aSink.m_PostOnOKDelegate != null) 
-                                    && aSink.m_PostOnOKDelegate.Equals(handler))) {
+                                    && aSink.m_PostOnOKDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the shared connection point stays open.
@@ -241,12 +241,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD OnCancelEventHandler
         ///</summary>
-        public void add_OnCancel(_ICommandEvents_OnCancelEventHandler handler) {
+        public event _ICommandEvents_OnCancelEventHandler OnCancel { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -270,7 +270,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only the OnCancel field is set, and remove_OnCancel matches on it.
-                aSink.m_OnCancelDelegate = handler;
+                aSink.m_OnCancelDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -283,7 +283,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnCancel EventHandler
         ///</summary>
-        public void remove_OnCancel(_ICommandEvents_OnCancelEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -303,7 +303,7 @@ namespace LanbeTor {
                         // Only sinks made by add_OnCancel can match here. Each call removes at
                         // most one.
                         if (((aSink.m_OnCancelDelegate != null) 
-                                    && aSink.m_OnCancelDelegate.Equals(handler))) {
+                                    && aSink.m_OnCancelDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // count is the size before RemoveAt. Example: 2 sinks leave 1 still
@@ -326,12 +326,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD OnInitDialogEventHandler
         ///</summary>
-        public void add_OnInitDialog(_ICommandEvents_OnInitDialogEventHandler handler) {
+        public event _ICommandEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -354,7 +354,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only the OnInitDialog field is set, and remove_OnInitDialog matches on it.
-                aSink.m_OnInitDialogDelegate = handler;
+                aSink.m_OnInitDialogDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -367,7 +367,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnInitDialog EventHandler
         ///</summary>
-        public void remove_OnInitDialog(_ICommandEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -387,7 +387,7 @@ namespace LanbeTor {
                         // Only sinks made by add_OnInitDialog can match. A handler added twice is
                         // removed one sink per call.
                         if (((aSink.m_OnInitDialogDelegate != null) 
-                                    && aSink.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && aSink.m_OnInitDialogDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -409,7 +409,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// No connection point is looked up here. That waits for the first add.
@@ -425,7 +425,7 @@ namespace LanbeTor {
         /// cleanup runs only once.
         /// </summary>
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }
@@ -539,7 +539,7 @@ namespace LanbeTor {
         /// <summary>
         ///ADD _ILoginDlgEvents_OnOKEventHandler
         ///</summary>
-        public void add_OnOK(_ILoginDlgEvents_OnOKEventHandler handler) {
+        public event _ILoginDlgEvents_OnOKEventHandler OnOK { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnOK" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -564,7 +564,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnOKDelegate is set, so this sink reacts only to OnOK.
-                aSink.m_OnOKDelegate = handler;
+                aSink.m_OnOKDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -577,7 +577,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnOKEventHandler
         ///</summary>
-        public void remove_OnOK(_ILoginDlgEvents_OnOKEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnOK" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -598,7 +598,7 @@ namespace LanbeTor {
                         // A null handler matches nothing. Only sinks holding an OnOK handler are
                         // compared.
                         if (((aSink.m_OnOKDelegate != null) 
-                                    && aSink.m_OnOKDelegate.Equals(handler))) {
+                                    && aSink.m_OnOKDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -620,12 +620,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD _ILoginDlgEvents_OnCancelEventHandler
         ///</summary>
-        public void add_OnCancel(_ILoginDlgEvents_OnCancelEventHandler handler) {
+        public event _ILoginDlgEvents_OnCancelEventHandler OnCancel { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -648,7 +648,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnCancelDelegate is set, so this sink reacts only to OnCancel.
-                aSink.m_OnCancelDelegate = handler;
+                aSink.m_OnCancelDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -661,7 +661,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnCancel EventHandler
         ///</summary>
-        public void remove_OnCancel(_ILoginDlgEvents_OnCancelEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -681,7 +681,7 @@ namespace LanbeTor {
                         // Only sinks made by add_OnCancel can match, and each call removes at most
                         // one.
                         if (((aSink.m_OnCancelDelegate != null) 
-                                    && aSink.m_OnCancelDelegate.Equals(handler))) {
+                                    && aSink.m_OnCancelDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // count is the size before removal. Example: 3 sinks leave 2, so the
@@ -703,12 +703,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD _ILoginDlgEvents_OnInitDialogEventHandler
         ///</summary>
-        public void add_OnInitDialog(_ILoginDlgEvents_OnInitDialogEventHandler handler) {
+        public event _ILoginDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -731,7 +731,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnInitDialogDelegate is set, so this sink reacts only to OnInitDialog.
-                aSink.m_OnInitDialogDelegate = handler;
+                aSink.m_OnInitDialogDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -744,7 +744,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnInitDialog EventHandler
         ///</summary>
-        public void remove_OnInitDialog(_ILoginDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -763,7 +763,7 @@ namespace LanbeTor {
                         aSink = ((_ILoginDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
                         // Only sinks made by add_OnInitDialog can match.
                         if (((aSink.m_OnInitDialogDelegate != null) 
-                                    && aSink.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && aSink.m_OnInitDialogDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -785,7 +785,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
 
         public _ILoginDlgEvents_EventProvider(object container) {
             // The cast throws InvalidCastException if container is not an
@@ -795,7 +795,7 @@ namespace LanbeTor {
 
         public void Dispose() {
             // Runs Finalize now and suppresses the later GC call, so the cleanup runs once.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }
@@ -904,7 +904,7 @@ namespace LanbeTor {
         /// <summary>
         ///ADD _ISecTemplateDlgEvents_OnOKEventHandler
         ///</summary>
-        public void add_OnOK(_ISecTemplateDlgEvents_OnOKEventHandler handler) {
+        public event _ISecTemplateDlgEvents_OnOKEventHandler OnOK { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnOK" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -928,7 +928,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnOKDelegate is set, and remove_OnOK matches on it.
-                aSink.m_OnOKDelegate = handler;
+                aSink.m_OnOKDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -941,7 +941,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnOKEventHandler
         ///</summary>
-        public void remove_OnOK(_ISecTemplateDlgEvents_OnOKEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnOK" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -961,7 +961,7 @@ namespace LanbeTor {
                         aSink = ((_ISecTemplateDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
                         // A null handler matches nothing. Only OnOK sinks are compared.
                         if (((aSink.m_OnOKDelegate != null) 
-                                    && aSink.m_OnOKDelegate.Equals(handler))) {
+                                    && aSink.m_OnOKDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -983,12 +983,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD _ISecTemplateDlgEvents_OnCancelEventHandler
         ///</summary>
-        public void add_OnCancel(_ISecTemplateDlgEvents_OnCancelEventHandler handler) {
+        public event _ISecTemplateDlgEvents_OnCancelEventHandler OnCancel { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -1011,7 +1011,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnCancelDelegate is set, and remove_OnCancel matches on it.
-                aSink.m_OnCancelDelegate = handler;
+                aSink.m_OnCancelDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -1024,7 +1024,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnCancel EventHandler
         ///</summary>
-        public void remove_OnCancel(_ISecTemplateDlgEvents_OnCancelEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnCancel" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -1043,7 +1043,7 @@ namespace LanbeTor {
                         aSink = ((_ISecTemplateDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
                         // Only sinks made by add_OnCancel can match, and one is removed per call.
                         if (((aSink.m_OnCancelDelegate != null) 
-                                    && aSink.m_OnCancelDelegate.Equals(handler))) {
+                                    && aSink.m_OnCancelDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -1064,12 +1064,12 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         ///ADD _ISecTemplateDlgEvents_OnInitDialogEventHandler
         ///</summary>
-        public void add_OnInitDialog(_ISecTemplateDlgEvents_OnInitDialogEventHandler handler) {
+        public event _ISecTemplateDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is added, create a new sink for the event
             // and add the sink to the sink collection.
@@ -1092,7 +1092,7 @@ namespace LanbeTor {
                 m_ConnectionPoint.Advise(aSink, out cookie);
                 aSink.m_dwCookie = cookie;
                 // Only m_OnInitDialogDelegate is set, and remove_OnInitDialog matches on it.
-                aSink.m_OnInitDialogDelegate = handler;
+                aSink.m_OnInitDialogDelegate = value;
                 m_aEventSinkHelpers.Add(aSink);
             }
             finally {
@@ -1105,7 +1105,7 @@ namespace LanbeTor {
         /// <summary>
         ///REMOVE OnInitDialog EventHandler
         ///</summary>
-        public void remove_OnInitDialog(_ISecTemplateDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Event registration services for the sink handling of the events.
             // When the event method "OnInitDialog" is removed, traverse through the list of currently added sinks
             // to find the one associated with the event. Call the Unadvise method of the Connection Point 
@@ -1124,7 +1124,7 @@ namespace LanbeTor {
                         aSink = ((_ISecTemplateDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
                         // Only sinks made by add_OnInitDialog can match.
                         if (((aSink.m_OnInitDialogDelegate != null) 
-                                    && aSink.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && aSink.m_OnInitDialogDelegate.Equals(value))) {
                             m_aEventSinkHelpers.RemoveAt(index);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // Other sinks remain, so the connection is kept.
@@ -1146,7 +1146,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
 
         public _ISecTemplateDlgEvents_EventProvider(object container) {
             // The cast throws InvalidCastException if container is not an
@@ -1156,7 +1156,7 @@ namespace LanbeTor {
 
         public void Dispose() {
             // Runs Finalize now and suppresses the later GC call, so the cleanup runs once.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }

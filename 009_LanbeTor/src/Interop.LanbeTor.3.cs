@@ -45,7 +45,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_IFindListDlgEvents_OnOKEventHandler value) {
+        public event _IFindListDlgEvents_OnOKEventHandler OnOK { add {
             _IFindListDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -76,7 +76,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnOK(_IFindListDlgEvents_OnOKEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _IFindListDlgEvents_SinkHelper oSinkHelper;
@@ -128,9 +128,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_IFindListDlgEvents_OnCancelEventHandler value) {
+        public event _IFindListDlgEvents_OnCancelEventHandler OnCancel { add {
             _IFindListDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -152,7 +152,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnCancel(_IFindListDlgEvents_OnCancelEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _IFindListDlgEvents_SinkHelper oSinkHelper;
@@ -186,9 +186,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_IFindListDlgEvents_OnInitDialogEventHandler value) {
+        public event _IFindListDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             _IFindListDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -210,7 +210,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnInitDialog(_IFindListDlgEvents_OnInitDialogEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _IFindListDlgEvents_SinkHelper oSinkHelper;
@@ -244,7 +244,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         /// Only stores the container. The cast throws InvalidCastException if the object does not
@@ -255,7 +255,7 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Suppressing finalization after the explicit call keeps the finalizer from running
             // again when the object is collected.
             System.GC.SuppressFinalize(this);
@@ -374,7 +374,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_INewProfileDlgEvents_OnOKEventHandler value) {
+        public event _INewProfileDlgEvents_OnOKEventHandler OnOK { add {
             _INewProfileDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -401,7 +401,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnOK(_INewProfileDlgEvents_OnOKEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _INewProfileDlgEvents_SinkHelper oSinkHelper;
@@ -445,9 +445,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_INewProfileDlgEvents_OnCancelEventHandler value) {
+        public event _INewProfileDlgEvents_OnCancelEventHandler OnCancel { add {
             _INewProfileDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -469,7 +469,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnCancel(_INewProfileDlgEvents_OnCancelEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _INewProfileDlgEvents_SinkHelper oSinkHelper;
@@ -503,9 +503,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_INewProfileDlgEvents_OnInitDialogEventHandler value) {
+        public event _INewProfileDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             _INewProfileDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -527,7 +527,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnInitDialog(_INewProfileDlgEvents_OnInitDialogEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _INewProfileDlgEvents_SinkHelper oSinkHelper;
@@ -561,9 +561,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnChange(_INewProfileDlgEvents_OnChangeEventHandler value) {
+        public event _INewProfileDlgEvents_OnChangeEventHandler OnChange { add {
             _INewProfileDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -585,7 +585,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnChange(_INewProfileDlgEvents_OnChangeEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _INewProfileDlgEvents_SinkHelper oSinkHelper;
@@ -621,9 +621,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_PostOnInitDialog(_INewProfileDlgEvents_PostOnInitDialogEventHandler value) {
+        public event _INewProfileDlgEvents_PostOnInitDialogEventHandler PostOnInitDialog { add {
             _INewProfileDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -645,7 +645,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_PostOnInitDialog(_INewProfileDlgEvents_PostOnInitDialogEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _INewProfileDlgEvents_SinkHelper oSinkHelper;
@@ -681,7 +681,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         /// Stores the container only. The cast throws if it is not an IConnectionPointContainer,
@@ -692,7 +692,7 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Stops the finalizer from running again after the explicit call.
             System.GC.SuppressFinalize(this);
         }
@@ -778,7 +778,7 @@ namespace LanbeTor {
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
-        public void add_OnOK(_ICheckedoutInfoDlgEvents_OnOKEventHandler value) {
+        public event _ICheckedoutInfoDlgEvents_OnOKEventHandler OnOK { add {
             _ICheckedoutInfoDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -803,7 +803,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnOK(_ICheckedoutInfoDlgEvents_OnOKEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _ICheckedoutInfoDlgEvents_SinkHelper oSinkHelper;
@@ -847,9 +847,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnCancel(_ICheckedoutInfoDlgEvents_OnCancelEventHandler value) {
+        public event _ICheckedoutInfoDlgEvents_OnCancelEventHandler OnCancel { add {
             _ICheckedoutInfoDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -871,7 +871,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnCancel(_ICheckedoutInfoDlgEvents_OnCancelEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _ICheckedoutInfoDlgEvents_SinkHelper oSinkHelper;
@@ -905,9 +905,9 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
-        public void add_OnInitDialog(_ICheckedoutInfoDlgEvents_OnInitDialogEventHandler value) {
+        public event _ICheckedoutInfoDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             _ICheckedoutInfoDlgEvents_SinkHelper oSink;
             int dwCookie;
             bool _calllockheld = false;
@@ -929,7 +929,7 @@ namespace LanbeTor {
             }
         }
         
-        public void remove_OnInitDialog(_ICheckedoutInfoDlgEvents_OnInitDialogEventHandler value) {
+        remove {
             int iEventSinkHelperIndex;
             int limit;
             _ICheckedoutInfoDlgEvents_SinkHelper oSinkHelper;
@@ -963,7 +963,7 @@ namespace LanbeTor {
                     System.Threading.Monitor.Exit(this);
                 }
             }
-        }
+        } }
         
         /// <summary>
         /// Stores the container only. The cast throws if it is not an IConnectionPointContainer.
@@ -973,7 +973,7 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Stops the finalizer from running again after the explicit call.
             System.GC.SuppressFinalize(this);
         }

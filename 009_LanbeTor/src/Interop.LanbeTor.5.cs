@@ -43,7 +43,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AddEmailToContactsCmdClass : ICommand, AddEmailToContactsCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class AddEmailToContactsCmdClass : ICommand, AddEmailToContactsCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -94,7 +94,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AddToFolderCmdClass : ICommand, AddToFolderCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class AddToFolderCmdClass : ICommand, AddToFolderCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -145,7 +145,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AppLookupCmdClass : ICommand, AppLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class AppLookupCmdClass : ICommand, AppLookupCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -228,7 +228,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AttachDocCmdClass : ICommand, AttachDocCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class AttachDocCmdClass : ICommand, AttachDocCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -279,7 +279,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AuthorLookupCmdClass : ICommand, AuthorLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class AuthorLookupCmdClass : ICommand, AuthorLookupCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -330,7 +330,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class BrowseFoldersCmdClass : ICommand, BrowseFoldersCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class BrowseFoldersCmdClass : ICommand, BrowseFoldersCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -406,7 +406,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class CheckedoutInfoCmdClass : ICommand, CheckedoutInfoCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class CheckedoutInfoCmdClass : ICommand, CheckedoutInfoCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -466,6 +466,9 @@ namespace LanbeTor
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         public virtual extern void Show([System.Runtime.InteropServices.InAttribute()] int ParentWindow);
+        public virtual extern event _ICheckedoutInfoDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ICheckedoutInfoDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICheckedoutInfoDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -476,7 +479,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(((short)(0)))]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class CheckinCmdClass : ICommand, CheckinCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class CheckinCmdClass : ICommand, CheckinCmd, ICommand2, ICommandCPSink
     {
         
         /// <summary>
@@ -536,6 +539,9 @@ namespace LanbeTor
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         public virtual extern void Show([System.Runtime.InteropServices.InAttribute()] int ParentWindow);
+        public virtual extern event _ICheckinDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ICheckinDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICheckinDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -883,7 +889,7 @@ namespace LanbeTor
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             // Keeps the finalizer from running again later for an instance Dispose has already
             // torn down.
             System.GC.SuppressFinalize(this);

@@ -22,7 +22,7 @@ namespace LanbeTor
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("C985EC48-7A82-11D2-A6E4-0060083A942D")]
 	[TypeLibType((short)2)]
-	public class Custom10LookupCmdClass : ICommand, Custom10LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom10LookupCmdClass : ICommand, Custom10LookupCmd, ICommand2, ICommandCPSink
 	{
 		/// <summary>
 		/// DispIds 15 to 17 must match the ones the type library gives these ICommand members.
@@ -69,7 +69,7 @@ namespace LanbeTor
 	[Guid("C985EC4A-7A82-11D2-A6E4-0060083A942D")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType((short)2)]
-	public class Custom11LookupCmdClass : ICommand, Custom11LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom11LookupCmdClass : ICommand, Custom11LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -97,7 +97,7 @@ namespace LanbeTor
 	[TypeLibType((short)2)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("C985EC4C-7A82-11D2-A6E4-0060083A942D")]
-	public class Custom12LookupCmdClass : ICommand, Custom12LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom12LookupCmdClass : ICommand, Custom12LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -125,7 +125,7 @@ namespace LanbeTor
 	[TypeLibType((short)2)]
 	[Guid("C985EC36-7A82-11D2-A6E4-0060083A942D")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom1LookupCmdClass : ICommand, Custom1LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom1LookupCmdClass : ICommand, Custom1LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -153,7 +153,7 @@ namespace LanbeTor
 	[Guid("C985EC4E-7A82-11D2-A6E4-0060083A942D")]
 	[TypeLibType((short)2)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom29LookupCmdClass : ICommand, Custom29LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom29LookupCmdClass : ICommand, Custom29LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -181,7 +181,7 @@ namespace LanbeTor
 	[Guid("C985EC38-7A82-11D2-A6E4-0060083A942D")]
 	[TypeLibType((short)2)]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom2LookupCmdClass : ICommand, Custom2LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom2LookupCmdClass : ICommand, Custom2LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -209,7 +209,7 @@ namespace LanbeTor
 	[TypeLibType((short)2)]
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom30LookupCmdClass : ICommand, Custom30LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom30LookupCmdClass : ICommand, Custom30LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -237,7 +237,7 @@ namespace LanbeTor
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[Guid("C985EC3A-7A82-11D2-A6E4-0060083A942D")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom3LookupCmdClass : ICommand, Custom3LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom3LookupCmdClass : ICommand, Custom3LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -265,7 +265,7 @@ namespace LanbeTor
 	[Guid("C985EC3C-7A82-11D2-A6E4-0060083A942D")]
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom4LookupCmdClass : ICommand, Custom4LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom4LookupCmdClass : ICommand, Custom4LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -293,7 +293,7 @@ namespace LanbeTor
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[ClassInterface(ClassInterfaceType.None)]
 	[TypeLibType((short)2)]
-	public class Custom5LookupCmdClass : ICommand, Custom5LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom5LookupCmdClass : ICommand, Custom5LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -321,7 +321,7 @@ namespace LanbeTor
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[Guid("C985EC40-7A82-11D2-A6E4-0060083A942D")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom6LookupCmdClass : ICommand, Custom6LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom6LookupCmdClass : ICommand, Custom6LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -349,7 +349,7 @@ namespace LanbeTor
 	[ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
 	[Guid("C985EC42-7A82-11D2-A6E4-0060083A942D")]
 	[ClassInterface(ClassInterfaceType.None)]
-	public class Custom7LookupCmdClass : ICommand, Custom7LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom7LookupCmdClass : ICommand, Custom7LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -377,7 +377,7 @@ namespace LanbeTor
 	[TypeLibType((short)2)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[Guid("C985EC44-7A82-11D2-A6E4-0060083A942D")]
-	public class Custom8LookupCmdClass : ICommand, Custom8LookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+	public class Custom8LookupCmdClass : ICommand, Custom8LookupCmd, ICommand2, ICommandCPSink
 	{
 		[DispId(15)]
 		[MethodImpl(MethodImplOptions.InternalCall)]

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// FCanCreate. The Guid must match the registered class exactly or creation fails.
     /// </summary>
     [ComImport, Guid("C985EC46-7A82-11D2-A6E4-0060083A942D"), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class Custom9LookupCmdClass : Custom9LookupCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class Custom9LookupCmdClass : Custom9LookupCmd, ICommand, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Each extern member here has no managed body; the runtime forwards the call to the
@@ -43,7 +43,7 @@ namespace LanbeTor
     /// class is created.
     /// </summary>
     [ComImport, ClassInterface(ClassInterfaceType.None), Guid("6131106F-B9EE-11D6-ABF9-00C04F6803D1"), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class DefaultEmailProfileCmdClass : DefaultEmailProfileCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class DefaultEmailProfileCmdClass : DefaultEmailProfileCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -64,7 +64,7 @@ namespace LanbeTor
     /// behavior.
     /// </summary>
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ClassInterface(ClassInterfaceType.None), Guid("7DBAB453-F905-11D2-A6F6-0060083A942D")]
-    public class DefaultProfileCmdClass : DefaultProfileCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class DefaultProfileCmdClass : DefaultProfileCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -93,10 +93,14 @@ namespace LanbeTor
         public virtual extern void Execute();
         [DispId(0x10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Update();
+        public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("A55B3FE3-11E9-11D6-BBA5-00C04F610D7A"), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
-    public class DocListCmdClass : DocListCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class DocListCmdClass : DocListCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -113,7 +117,7 @@ namespace LanbeTor
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("1E6A8840-54C8-11D2-A6E2-0060083A942D"), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
-    public class EditProfileCmdClass : EditProfileCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class EditProfileCmdClass : EditProfileCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -161,10 +165,14 @@ namespace LanbeTor
         /// </summary>
         [DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void SetAttributeValueByID([In] IManage.AttributeID field, [In, MarshalAs(UnmanagedType.Struct)] object newVal, [In] bool flag);
+        public virtual extern event _IEditProfileDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IEditProfileDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IEditProfileDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IEditProfileDlgEvents_OnChangeEventHandler OnChange;
     }
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), Guid("0AC2DF63-23F8-11D3-AD2F-00C04F6803D0")]
-    public class EditSearchParamCmdClass : EditSearchParamCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class EditSearchParamCmdClass : EditSearchParamCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -181,7 +189,7 @@ namespace LanbeTor
     }
 
     [ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ClassInterface(ClassInterfaceType.None), Guid("FAB05276-EC51-11D2-AD20-00C04F6803D0")]
-    public class ExportCmdClass : ExportCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class ExportCmdClass : ExportCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -209,10 +217,14 @@ namespace LanbeTor
         /// </summary>
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Show([In] int ParentWindow);
+        public virtual extern event _IDialogEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IDialogEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IDialogEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IDialogEvents_OnChangeEventHandler OnChange;
     }
 
     [ComImport, ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ClassInterface(ClassInterfaceType.None), Guid("F11825AE-CAA5-11D3-80E5-00C04F610E2C"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class ExternalGroupLookupCmdClass : ExternalGroupLookupCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class ExternalGroupLookupCmdClass : ExternalGroupLookupCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -229,7 +241,7 @@ namespace LanbeTor
     }
 
     [ComImport, ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), Guid("65EC5E4C-870F-11D3-80D3-00C04F610E2C"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
-    public class ExternalUserLookupCmdClass : ExternalUserLookupCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class ExternalUserLookupCmdClass : ExternalUserLookupCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -277,7 +289,7 @@ namespace LanbeTor
     }
 
     [ComImport, ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None), Guid("1CB4BA3C-53EE-11D2-A6E2-0060083A942D")]
-    public class FindListCmdClass : FindListCmd, ICommand, ICommand2, ICommandCPSink, _ICommandEvents_Event
+    public class FindListCmdClass : FindListCmd, ICommand, ICommand2, ICommandCPSink
     {
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
@@ -315,5 +327,8 @@ namespace LanbeTor
         public virtual extern void FindNext(int hWnd);
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Show([In] int ParentWindow);
+        public virtual extern event _IFindListDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IFindListDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IFindListDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

@@ -670,7 +670,7 @@ namespace LanbeTor
     [System.Runtime.InteropServices.GuidAttribute("AEF5633C-77ED-11D2-A6E4-0060083A942D")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(2)))]
     [System.Runtime.InteropServices.ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
-    public class ImportCmdClass : ICommand, ImportCmd, _ICommandEvents_Event, ICommand2, INewProfileDlgCPSink, _IImportCmdExtraEvents
+    public class ImportCmdClass : ICommand, ImportCmd, ICommand2, INewProfileDlgCPSink, _IImportCmdExtraEvents
     {
         /// <summary>
         /// Takes the command context before Update or Execute act on it.

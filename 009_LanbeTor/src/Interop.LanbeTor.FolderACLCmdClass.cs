@@ -15,7 +15,7 @@ namespace LanbeTor {
     [TypeLibTypeAttribute(((short)(2)))]
     [GuidAttribute("A91E7B60-A4C1-11D2-A6E8-0060083A942D")]
     [ComImport()]
-    public class FolderACLCmdClass : ICommand, FolderACLCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class FolderACLCmdClass : ICommand, FolderACLCmd, ICommand2, ICommandCPSink {
         /// <summary>
         /// Initialize
         /// </summary>

@@ -20,5 +20,8 @@ namespace LanbeTor {
         [DispId(1)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Show([In()] int ParentWindow);
+        public virtual extern event _IFolderACLDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IFolderACLDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IFolderACLDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

@@ -15,7 +15,7 @@ namespace LanbeTor {
     [TypeLibTypeAttribute(((short)(2)))]
     [GuidAttribute("5BBA3693-44FE-11D7-BBE1-00C04F610D7A")]
     [ComImport()]
-    public class GenerateEmailCmdClass : ICommand, GenerateEmailCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class GenerateEmailCmdClass : ICommand, GenerateEmailCmd, ICommand2, ICommandCPSink {
         /// <summary>
         /// Initialize
         /// </summary>

@@ -15,7 +15,7 @@ namespace LanbeTor {
     [TypeLibTypeAttribute(((short)(2)))]
     [GuidAttribute("72BE67DF-7124-11D3-AA29-00C04F6803D1")]
     [ComImport()]
-    public class GroupLookupCmdClass : ICommand, GroupLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class GroupLookupCmdClass : ICommand, GroupLookupCmd, ICommand2, ICommandCPSink {
         /// <summary>
         /// Initialize
         /// </summary>

@@ -15,7 +15,7 @@ namespace LanbeTor {
     [TypeLibTypeAttribute(((short)(2)))]
     [GuidAttribute("8B1D59EA-4F14-11D2-A6E1-0060083A942D")]
     [ComImport()]
-    public class HistoryCmdClass : ICommand, HistoryCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class HistoryCmdClass : ICommand, HistoryCmd, ICommand2, ICommandCPSink {
         /// <summary>
         /// Initialize
         /// </summary>

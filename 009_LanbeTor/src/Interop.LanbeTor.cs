@@ -79,7 +79,7 @@ namespace LanbeTor
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		} 
 
-		public void add_OnOK(_ICheckinDlgEvents_OnOKEventHandler handler) 
+		public event _ICheckinDlgEvents_OnOKEventHandler OnOK { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -102,7 +102,7 @@ namespace LanbeTor
 				// advised sinks.
 				m_ConnectionPoint.Advise(_ICheckinDlgEvents_SinkHelper, out cookie); 
 				_ICheckinDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate = handler; 
+				_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate = value; 
 				m_aEventSinkHelpers.Add(_ICheckinDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -111,7 +111,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnOK(_ICheckinDlgEvents_OnOKEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -130,7 +130,7 @@ namespace LanbeTor
 					// Delegate.Equals compares target and method, so a new delegate for the same
 					// method on the same object still matches. Only the first match is removed: a
 					// handler added twice must be removed twice.
-					if ((_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate.Equals(handler)) == true)) 
+					if ((_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnOKDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						// The cookie Advise returned for this sink is the only way to end its
@@ -154,8 +154,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnCancel(_ICheckinDlgEvents_OnCancelEventHandler handler) 
+		}  }
+		public event _ICheckinDlgEvents_OnCancelEventHandler OnCancel { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -169,7 +169,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_ICheckinDlgEvents_SinkHelper, out cookie); 
 				_ICheckinDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate = handler; 
+				_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate = value; 
 				m_aEventSinkHelpers.Add(_ICheckinDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -178,7 +178,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnCancel(_ICheckinDlgEvents_OnCancelEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -192,7 +192,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_ICheckinDlgEvents_SinkHelper _ICheckinDlgEvents_SinkHelper = (_ICheckinDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(handler)) == true)) 
+					if ((_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_ICheckinDlgEvents_SinkHelper.m_dwCookie); 
@@ -211,8 +211,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnInitDialog(_ICheckinDlgEvents_OnInitDialogEventHandler handler) 
+		}  }
+		public event _ICheckinDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -226,7 +226,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_ICheckinDlgEvents_SinkHelper, out cookie); 
 				_ICheckinDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate = handler; 
+				_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate = value; 
 				m_aEventSinkHelpers.Add(_ICheckinDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -235,7 +235,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnInitDialog(_ICheckinDlgEvents_OnInitDialogEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -249,7 +249,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_ICheckinDlgEvents_SinkHelper _ICheckinDlgEvents_SinkHelper = (_ICheckinDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(handler)) == true)) 
+					if ((_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_ICheckinDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_ICheckinDlgEvents_SinkHelper.m_dwCookie); 
@@ -268,7 +268,7 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
+		}  }
 		/// <summary>
 		/// The cast throws InvalidCastException if the source object is not a connection-point
 		/// container. No connection is made until the first handler is added.
@@ -338,7 +338,7 @@ namespace LanbeTor
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		} 
 
-		public void add_OnOK(_IPasswordChangeDlgEvents_OnOKEventHandler handler) 
+		public event _IPasswordChangeDlgEvents_OnOKEventHandler OnOK { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -354,7 +354,7 @@ namespace LanbeTor
 				// the sink's null checks cover calls that arrive in between.
 				m_ConnectionPoint.Advise(_IPasswordChangeDlgEvents_SinkHelper, out cookie); 
 				_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate = handler; 
+				_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate = value; 
 				m_aEventSinkHelpers.Add(_IPasswordChangeDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -363,7 +363,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnOK(_IPasswordChangeDlgEvents_OnOKEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -377,7 +377,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_IPasswordChangeDlgEvents_SinkHelper _IPasswordChangeDlgEvents_SinkHelper = (_IPasswordChangeDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate.Equals(handler)) == true)) 
+					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnOKDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie); 
@@ -398,8 +398,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnCancel(_IPasswordChangeDlgEvents_OnCancelEventHandler handler) 
+		}  }
+		public event _IPasswordChangeDlgEvents_OnCancelEventHandler OnCancel { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -413,7 +413,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_IPasswordChangeDlgEvents_SinkHelper, out cookie); 
 				_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate = handler; 
+				_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate = value; 
 				m_aEventSinkHelpers.Add(_IPasswordChangeDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -422,7 +422,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnCancel(_IPasswordChangeDlgEvents_OnCancelEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -436,7 +436,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_IPasswordChangeDlgEvents_SinkHelper _IPasswordChangeDlgEvents_SinkHelper = (_IPasswordChangeDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(handler)) == true)) 
+					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie); 
@@ -455,8 +455,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnInitDialog(_IPasswordChangeDlgEvents_OnInitDialogEventHandler handler) 
+		}  }
+		public event _IPasswordChangeDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -470,7 +470,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_IPasswordChangeDlgEvents_SinkHelper, out cookie); 
 				_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate = handler; 
+				_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate = value; 
 				m_aEventSinkHelpers.Add(_IPasswordChangeDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -479,7 +479,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnInitDialog(_IPasswordChangeDlgEvents_OnInitDialogEventHandler handler) 
+		remove
 		{  
 			bool lockTaken = false; 
 			try 
@@ -493,7 +493,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_IPasswordChangeDlgEvents_SinkHelper _IPasswordChangeDlgEvents_SinkHelper = (_IPasswordChangeDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(handler)) == true)) 
+					if ((_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_IPasswordChangeDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie); 
@@ -512,7 +512,7 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
+		}  }
 		public _IPasswordChangeDlgEvents_EventProvider(object container) 
 		{ 
 			m_ConnectionPointContainer = (IConnectionPointContainer)container; 
@@ -577,7 +577,7 @@ namespace LanbeTor
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		} 
 
-		public void add_OnOK(_ILocalAppDlgEvents_OnOKEventHandler handler) 
+		public event _ILocalAppDlgEvents_OnOKEventHandler OnOK { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -591,7 +591,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_ILocalAppDlgEvents_SinkHelper, out cookie); 
 				_ILocalAppDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate = handler; 
+				_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate = value; 
 				m_aEventSinkHelpers.Add(_ILocalAppDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -600,7 +600,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnOK(_ILocalAppDlgEvents_OnOKEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -614,7 +614,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_ILocalAppDlgEvents_SinkHelper _ILocalAppDlgEvents_SinkHelper = (_ILocalAppDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate.Equals(handler)) == true)) 
+					if ((_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnOKDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_ILocalAppDlgEvents_SinkHelper.m_dwCookie); 
@@ -635,8 +635,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnCancel(_ILocalAppDlgEvents_OnCancelEventHandler handler) 
+		}  }
+		public event _ILocalAppDlgEvents_OnCancelEventHandler OnCancel { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -650,7 +650,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_ILocalAppDlgEvents_SinkHelper, out cookie); 
 				_ILocalAppDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate = handler; 
+				_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate = value; 
 				m_aEventSinkHelpers.Add(_ILocalAppDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -659,7 +659,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnCancel(_ILocalAppDlgEvents_OnCancelEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -673,7 +673,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_ILocalAppDlgEvents_SinkHelper _ILocalAppDlgEvents_SinkHelper = (_ILocalAppDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(handler)) == true)) 
+					if ((_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnCancelDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_ILocalAppDlgEvents_SinkHelper.m_dwCookie); 
@@ -692,8 +692,8 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
-		public void add_OnInitDialog(_ILocalAppDlgEvents_OnInitDialogEventHandler handler) 
+		}  }
+		public event _ILocalAppDlgEvents_OnInitDialogEventHandler OnInitDialog { add
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -707,7 +707,7 @@ namespace LanbeTor
 				int cookie = 0; 
 				m_ConnectionPoint.Advise(_ILocalAppDlgEvents_SinkHelper, out cookie); 
 				_ILocalAppDlgEvents_SinkHelper.m_dwCookie = cookie; 
-				_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate = handler; 
+				_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate = value; 
 				m_aEventSinkHelpers.Add(_ILocalAppDlgEvents_SinkHelper); 
 			} 
 			finally 
@@ -716,7 +716,7 @@ namespace LanbeTor
 					System.Threading.Monitor.Exit(this); 
 			} 
 		} 
-		public void remove_OnInitDialog(_ILocalAppDlgEvents_OnInitDialogEventHandler handler) 
+		remove
 		{ 
 			bool lockTaken = false; 
 			try 
@@ -730,7 +730,7 @@ namespace LanbeTor
 				for (int index = 0; index < cnt; index++) 
 				{ 
 					_ILocalAppDlgEvents_SinkHelper _ILocalAppDlgEvents_SinkHelper = (_ILocalAppDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
-					if ((_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(handler)) == true)) 
+					if ((_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate != null) && ((_ILocalAppDlgEvents_SinkHelper.m_OnInitDialogDelegate.Equals(value)) == true)) 
 					{ 
 						m_aEventSinkHelpers.RemoveAt(index); 
 						m_ConnectionPoint.Unadvise(_ILocalAppDlgEvents_SinkHelper.m_dwCookie); 
@@ -749,7 +749,7 @@ namespace LanbeTor
 				if (lockTaken) 
 					System.Threading.Monitor.Exit(this); 
 			} 
-		} 
+		}  }
 		public _ILocalAppDlgEvents_EventProvider(object container) 
 		{ 
 			m_ConnectionPointContainer = (IConnectionPointContainer)container; 

@@ -69,6 +69,10 @@ namespace LanbeTor {
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern string GetAttributeTextByID(
                         [In] IManage.AttributeID field);
+        public virtual extern event _INewVersionDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _INewVersionDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _INewVersionDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _INewVersionDlgEvents_OnChangeEventHandler OnChange;
     }
     
     /// <summary>
@@ -269,6 +273,10 @@ namespace LanbeTor {
         [DispId(17)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Execute();
+        public virtual extern event _IOpenCommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _IOpenCommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _IOpenCommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IOpenCommandEvents_DocumentBeforeOpenEventHandler DocumentBeforeOpen;
     }
     
     /// <summary>
@@ -309,6 +317,10 @@ namespace LanbeTor {
         [DispId(17)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Execute();
+        public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -323,7 +335,7 @@ namespace LanbeTor {
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("7DBAB451-F905-11D2-A6F6-0060083A942D")]
     [ComImport()]
-    public class OpenROCmdClass : ICommand, OpenROCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class OpenROCmdClass : ICommand, OpenROCmd, ICommand2, ICommandCPSink {
         /// <param name="Context">
         /// [in] ContextItems*
         /// </param>
@@ -393,7 +405,7 @@ namespace LanbeTor {
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("C985EC2C-7A82-11D2-A6E4-0060083A942D")]
     [ComImport()]
-    public class OperatorLookupCmdClass : ICommand, OperatorLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class OperatorLookupCmdClass : ICommand, OperatorLookupCmd, ICommand2, ICommandCPSink {
         /// <param name="Context">
         /// [in] ContextItems*
         /// </param>
@@ -463,7 +475,7 @@ namespace LanbeTor {
     [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [Guid("1F20A1C7-E6C5-11D2-A6EF-0060083A942D")]
     [ComImport()]
-    public class PasswordChangeCmdClass : ICommand, PasswordChangeCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class PasswordChangeCmdClass : ICommand, PasswordChangeCmd, ICommand2, ICommandCPSink {
         /// <param name="Context">
         /// [in] ContextItems*
         /// </param>
@@ -544,6 +556,9 @@ namespace LanbeTor {
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Show(
                         [In] int ParentWindow);
+        public virtual extern event _IPasswordChangeDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IPasswordChangeDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IPasswordChangeDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
     
     /// <summary>
@@ -613,6 +628,10 @@ namespace LanbeTor {
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern string GetAttributeTextByID(
                         [In] IManage.AttributeID field);
+        public virtual extern event _IEditProfileDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IEditProfileDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IEditProfileDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IEditProfileDlgEvents_OnChangeEventHandler OnChange;
     }
     
     /// <summary>
@@ -682,6 +701,11 @@ namespace LanbeTor {
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern string GetAttributeTextByID(
                         [In] IManage.AttributeID field);
+        public virtual extern event _INewProfileDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _INewProfileDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _INewProfileDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _INewProfileDlgEvents_OnChangeEventHandler OnChange;
+        public virtual extern event _INewProfileDlgEvents_PostOnInitDialogEventHandler PostOnInitDialog;
     }
     
     /// <summary>
@@ -751,6 +775,10 @@ namespace LanbeTor {
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern string GetAttributeTextByID(
                         [In] IManage.AttributeID field);
+        public virtual extern event _IEditProfileDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IEditProfileDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IEditProfileDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _IEditProfileDlgEvents_OnChangeEventHandler OnChange;
     }
     
     /// <summary>
@@ -919,5 +947,9 @@ namespace LanbeTor {
         [DispId(17)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void Execute();
+        public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

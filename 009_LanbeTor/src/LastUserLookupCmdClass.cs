@@ -9,7 +9,7 @@ namespace LanbeTor
     /// listed interfaces, since no class interface exists.
     /// </summary>
     [Guid("C985EC2E-7A82-11D2-A6E4-0060083A942D"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents))]
-    public class LastUserLookupCmdClass : ICommand, LastUserLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class LastUserLookupCmdClass : ICommand, LastUserLookupCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// DispIds 17, 15 and 16 on Execute, Initialize and Update must match the type library for

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// through _ICommandEvents_Event.
     /// </summary>
     [Guid("BC0F70C8-03E0-11D3-AD29-00C04F6803D0"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents))]
-    public class LocalAppCmdClass : ICommand, LocalAppCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class LocalAppCmdClass : ICommand, LocalAppCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// The body comes from the runtime, which forwards the call to the COM object. DispId 0x11

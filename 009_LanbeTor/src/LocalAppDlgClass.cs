@@ -13,5 +13,8 @@ namespace LanbeTor
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
         public virtual extern void Show([In] int ParentWindow);
+        public virtual extern event _ILocalAppDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ILocalAppDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ILocalAppDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

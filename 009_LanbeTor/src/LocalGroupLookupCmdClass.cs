@@ -9,7 +9,7 @@ namespace LanbeTor
     /// command only through ICommand, ICommand2 or ICommandCPSink.
     /// </summary>
     [Guid("F11825B1-CAA5-11D3-80E5-00C04F610E2C"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents))]
-    public class LocalGroupLookupCmdClass : ICommand, LocalGroupLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class LocalGroupLookupCmdClass : ICommand, LocalGroupLookupCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Late-bound callers find these three methods by DispIds 17, 15 and 16.

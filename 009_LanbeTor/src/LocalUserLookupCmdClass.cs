@@ -9,7 +9,7 @@ namespace LanbeTor
     /// reach .NET through _ICommandEvents_Event.
     /// </summary>
     [ClassInterface(ClassInterfaceType.None), TypeLibType((short) 2), Guid("65EC5E4F-870F-11D3-80D3-00C04F610E2C"), ComSourceInterfaces(typeof(_ICommandEvents)), ComImport]
-    public class LocalUserLookupCmdClass : ICommand, LocalUserLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class LocalUserLookupCmdClass : ICommand, LocalUserLookupCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// The runtime provides this body and forwards to COM. DispId 0x11 must agree with the type

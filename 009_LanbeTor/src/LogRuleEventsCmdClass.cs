@@ -20,5 +20,9 @@ namespace LanbeTor
         public virtual extern void Initialize([In, MarshalAs(UnmanagedType.Interface)] ContextItems Context);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x10)]
         public virtual extern void Update();
+        public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// ClassInterface None, callers only get the listed interfaces.
     /// </summary>
     [Guid("15F34276-3CEE-11D2-A6D8-0060083A942D"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), ComImport]
-    public class LoginCmdClass : ICommand, LoginCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class LoginCmdClass : ICommand, LoginCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Execute, Initialize and Update carry DispIds 17, 15 and 16, which late-bound callers

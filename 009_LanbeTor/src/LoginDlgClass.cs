@@ -12,5 +12,8 @@ namespace LanbeTor
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(1)]
         public virtual extern void Show([In] int ParentWnd);
+        public virtual extern event _ILoginDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _ILoginDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ILoginDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 }

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// _ICommandEvents_Event.
     /// </summary>
     [Guid("7D585357-3973-4533-9764-9E0286D0ABE9"), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((short) 2), ComImport]
-    public class NewMessageCmdClass : ICommand, NewMessageCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class NewMessageCmdClass : ICommand, NewMessageCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// The runtime supplies the body and forwards the call to the COM object. DispId 0x11 must

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// callers work through ICommand, ICommand2 or ICommandCPSink.
     /// </summary>
     [Guid("1E6A8844-54C8-11D2-A6E2-0060083A942D"), TypeLibType((short) 2), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents))]
-    public class NewProfileCmdClass : ICommand, NewProfileCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class NewProfileCmdClass : ICommand, NewProfileCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Late-bound calls locate Execute by DispId 0x11, so that number must not change.

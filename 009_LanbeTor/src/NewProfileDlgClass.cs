@@ -26,5 +26,10 @@ namespace LanbeTor
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(6)]
         public virtual extern void SetAttributeValueByID([In] IManage.AttributeID field, [In, MarshalAs(UnmanagedType.Struct)] object newVal, [In] bool flag);
+        public virtual extern event _INewProfileDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _INewProfileDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _INewProfileDlgEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event _INewProfileDlgEvents_OnChangeEventHandler OnChange;
+        public virtual extern event _INewProfileDlgEvents_PostOnInitDialogEventHandler PostOnInitDialog;
     }
 }

@@ -9,7 +9,7 @@ namespace LanbeTor
     /// events surface through _ICommandEvents_Event.
     /// </summary>
     [Guid("1E6A8848-54C8-11D2-A6E2-0060083A942D"), ClassInterface(ClassInterfaceType.None), ComImport, ComSourceInterfaces(typeof(_ICommandEvents)), TypeLibType((short) 2)]
-    public class NewVersionCmdClass : ICommand, NewVersionCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class NewVersionCmdClass : ICommand, NewVersionCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// The runtime provides this body and dispatches to COM. DispId 0x11 must match the type

@@ -19,5 +19,8 @@ namespace LanbeTor {
     /// </summary>
     [DispId(1)]
     public virtual extern void Show([In] System.Int32 ParentWindow);
+      public virtual extern event _ISecTemplateDlgEvents_OnOKEventHandler OnOK;
+      public virtual extern event _ISecTemplateDlgEvents_OnCancelEventHandler OnCancel;
+      public virtual extern event _ISecTemplateDlgEvents_OnInitDialogEventHandler OnInitDialog;
   }
 }

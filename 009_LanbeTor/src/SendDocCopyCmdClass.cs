@@ -12,7 +12,7 @@ namespace LanbeTor {
   [Guid("9C8B85CA-E85E-11D2-A6F0-0060083A942D")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SendDocCopyCmdClass : ICommand, SendDocCopyCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SendDocCopyCmdClass : ICommand, SendDocCopyCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// The dispatch ids 15, 16 and 17 must match the type library, since late-bound callers find
     /// the members by these numbers.

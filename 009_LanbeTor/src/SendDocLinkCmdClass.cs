@@ -12,7 +12,7 @@ namespace LanbeTor {
   [Guid("9C8B85CC-E85E-11D2-A6F0-0060083A942D")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SendDocLinkCmdClass : ICommand, SendDocLinkCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SendDocLinkCmdClass : ICommand, SendDocLinkCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library so that late-bound calls still reach
     /// Initialize, Update and Execute.

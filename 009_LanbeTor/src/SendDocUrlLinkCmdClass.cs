@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("978EAAD2-92E2-11D3-80D7-00C04F610E2C")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SendDocUrlLinkCmdClass : ICommand, SendDocUrlLinkCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SendDocUrlLinkCmdClass : ICommand, SendDocUrlLinkCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("978EAAE4-92E2-11D3-80D7-00C04F610E2C")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SendFolderURLLinkCmdClass : ICommand, SendFolderURLLinkCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SendFolderURLLinkCmdClass : ICommand, SendFolderURLLinkCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("F2833673-2410-41FC-A76C-EBFFA874F9D2")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SendLinkCmdClass : ICommand, SendLinkCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SendLinkCmdClass : ICommand, SendLinkCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

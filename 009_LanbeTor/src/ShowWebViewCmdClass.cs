@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("50A7AD70-1C74-41AD-815F-18064773FC56")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class ShowWebViewCmdClass : ICommand, ShowWebViewCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class ShowWebViewCmdClass : ICommand, ShowWebViewCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

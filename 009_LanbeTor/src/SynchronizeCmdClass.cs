@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("C86A9758-0499-11D3-AD2A-00C04F6803D0")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class SynchronizeCmdClass : ICommand, SynchronizeCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class SynchronizeCmdClass : ICommand, SynchronizeCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

@@ -18,5 +18,8 @@ namespace LanbeTor {
     /// </summary>
     [DispId(1)]
     public virtual extern void Show([In] System.Int32 ParentWindow);
+      public virtual extern event _ISynchronizeDlgEvents_OnOKEventHandler OnOK;
+      public virtual extern event _ISynchronizeDlgEvents_OnCancelEventHandler OnCancel;
+      public virtual extern event _ISynchronizeDlgEvents_OnInitDialogEventHandler OnInitDialog;
   }
 }

@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("C985EC34-7A82-11D2-A6E4-0060083A942D")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class TypeLookupCmdClass : ICommand, TypeLookupCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class TypeLookupCmdClass : ICommand, TypeLookupCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

@@ -22,5 +22,9 @@ namespace LanbeTor {
     public virtual extern void Update();
     [DispId(17)]
     public virtual extern void Execute();
+      public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+      public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+      public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+      public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
   }
 }

@@ -11,7 +11,7 @@ namespace LanbeTor {
   [Guid("1CB4BA40-53EE-11D2-A6E2-0060083A942D")]
   [TypeLibType(TypeLibTypeFlags.FCanCreate)]
   [ComImport()]
-  public class UserSelectionCmdClass : ICommand, UserSelectionCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+  public class UserSelectionCmdClass : ICommand, UserSelectionCmd, ICommand2, ICommandCPSink {
     /// <summary>
     /// Dispatch ids 15 to 17 must match the type library; changing them breaks late-bound calls.
     /// </summary>

@@ -4,67 +4,6 @@ namespace LanbeTor
     using System.Runtime.InteropServices;
     using System.Collections;
 
-    /// <summary>
-    /// Receives every callback of _IOpenCommandEvents from the dialog. Each instance is advised on
-    /// its own and carries one handler, so only one of the delegate fields below is ever set.
-    /// ClassInterfaceType.None exposes only the implemented event interface to COM.
-    /// </summary>
-    [ClassInterface(ClassInterfaceType.None)]
-    [TypeLibType(TypeLibTypeFlags.FHidden)]
-    public class _IOpenCommandEvents_SinkHelper : _IOpenCommandEvents
-    {
-        public _IOpenCommandEvents_PreOnOKEventHandler m_PreOnOKDelegate;
-
-        public _IOpenCommandEvents_PostOnOKEventHandler m_PostOnOKDelegate;
-
-        public _IOpenCommandEvents_OnCancelEventHandler m_OnCancelDelegate;
-
-        public _IOpenCommandEvents_DocumentBeforeOpenEventHandler m_DocumentBeforeOpenDelegate;
-
-        /// <summary>
-        /// Cookie returned by Advise for this helper. Unadvise needs it to disconnect exactly this
-        /// helper and no other.
-        /// </summary>
-        public int m_dwCookie;
-
-        public void PreOnOK(System.Object source)
-        {
-            // The dialog calls every event method on every advised helper. Helpers created for
-            // other events have null here, so they do nothing.
-            if (null != m_PreOnOKDelegate)
-            {
-                m_PreOnOKDelegate(source);
-            }
-        }
-
-        public void PostOnOK(System.Object source)
-        {
-            if (null != m_PostOnOKDelegate)
-            {
-                m_PostOnOKDelegate(source);
-            }
-        }
-
-        public void OnCancel(System.Object source)
-        {
-            if (null != m_OnCancelDelegate)
-            {
-                m_OnCancelDelegate(source);
-            }
-        }
-
-        public void DocumentBeforeOpen(System.Object source, string value, out short result)
-        {
-            // An out parameter must be assigned before returning, so with no handler the dialog
-            // receives 0. A handler may overwrite it.
-            result = default(short);
-            if (null != m_DocumentBeforeOpenDelegate)
-            {
-                m_DocumentBeforeOpenDelegate(source, value, out result);
-            }
-        }
-    }
-
     internal sealed partial class _IOpenCommandEvents_EventProvider : _IOpenCommandEvents_Event, IDisposable
     {
         /// <summary>
@@ -97,7 +36,7 @@ namespace LanbeTor
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
-        public void add_PreOnOK(_IOpenCommandEvents_PreOnOKEventHandler _Delegate)
+        public event _IOpenCommandEvents_PreOnOKEventHandler PreOnOK { add
         {
             // The helper is built outside the lock. Every add gets its own helper and cookie, so
             // adding the same delegate twice makes it run twice per event.
@@ -117,12 +56,12 @@ namespace LanbeTor
                 _SinkHelper.m_dwCookie = cookie;
                 // Only this field is set, so this helper forwards PreOnOK and ignores the other
                 // three events.
-                _SinkHelper.m_PreOnOKDelegate = _Delegate;
+                _SinkHelper.m_PreOnOKDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
 
-        public void remove_PreOnOK(_IOpenCommandEvents_PreOnOKEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -137,7 +76,7 @@ namespace LanbeTor
 
                         // Only the first helper holding an equal delegate is removed. A handler
                         // that was never added leaves everything unchanged.
-                        if (null != _SinkHelper.m_PreOnOKDelegate && _SinkHelper.m_PreOnOKDelegate.Equals(_Delegate))
+                        if (null != _SinkHelper.m_PreOnOKDelegate && _SinkHelper.m_PreOnOKDelegate.Equals(value))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -160,12 +99,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_PreOnOK, but only m_PostOnOKDelegate is filled.
         /// </summary>
-        public void add_PostOnOK(_IOpenCommandEvents_PostOnOKEventHandler _Delegate)
+        public event _IOpenCommandEvents_PostOnOKEventHandler PostOnOK { add
         {
             _IOpenCommandEvents_SinkHelper _SinkHelper = new _IOpenCommandEvents_SinkHelper();
             lock (this)
@@ -177,7 +116,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_PostOnOKDelegate = _Delegate;
+                _SinkHelper.m_PostOnOKDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -185,7 +124,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_PreOnOK. Here Equals is called on the argument itself.
         /// </summary>
-        public void remove_PostOnOK(_IOpenCommandEvents_PostOnOKEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -196,7 +135,7 @@ namespace LanbeTor
                     {
                         _IOpenCommandEvents_SinkHelper _SinkHelper = (_IOpenCommandEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_PostOnOKDelegate && _Delegate.Equals(_SinkHelper.m_PostOnOKDelegate))
+                        if (null != _SinkHelper.m_PostOnOKDelegate && value.Equals(_SinkHelper.m_PostOnOKDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -212,12 +151,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_PreOnOK, but only m_OnCancelDelegate is filled.
         /// </summary>
-        public void add_OnCancel(_IOpenCommandEvents_OnCancelEventHandler _Delegate)
+        public event _IOpenCommandEvents_OnCancelEventHandler OnCancel { add
         {
             _IOpenCommandEvents_SinkHelper _SinkHelper = new _IOpenCommandEvents_SinkHelper();
             lock (this)
@@ -229,7 +168,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnCancelDelegate = _Delegate;
+                _SinkHelper.m_OnCancelDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -237,7 +176,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_PostOnOK, matched against m_OnCancelDelegate.
         /// </summary>
-        public void remove_OnCancel(_IOpenCommandEvents_OnCancelEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -248,7 +187,7 @@ namespace LanbeTor
                     {
                         _IOpenCommandEvents_SinkHelper _SinkHelper = (_IOpenCommandEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnCancelDelegate && _Delegate.Equals(_SinkHelper.m_OnCancelDelegate))
+                        if (null != _SinkHelper.m_OnCancelDelegate && value.Equals(_SinkHelper.m_OnCancelDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -264,13 +203,13 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_PreOnOK. The stored handler also supplies the result value the dialog
         /// reads back.
         /// </summary>
-        public void add_DocumentBeforeOpen(_IOpenCommandEvents_DocumentBeforeOpenEventHandler _Delegate)
+        public event _IOpenCommandEvents_DocumentBeforeOpenEventHandler DocumentBeforeOpen { add
         {
             _IOpenCommandEvents_SinkHelper _SinkHelper = new _IOpenCommandEvents_SinkHelper();
             lock (this)
@@ -282,7 +221,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_DocumentBeforeOpenDelegate = _Delegate;
+                _SinkHelper.m_DocumentBeforeOpenDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -290,7 +229,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_PostOnOK, matched against m_DocumentBeforeOpenDelegate.
         /// </summary>
-        public void remove_DocumentBeforeOpen(_IOpenCommandEvents_DocumentBeforeOpenEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -301,7 +240,7 @@ namespace LanbeTor
                     {
                         _IOpenCommandEvents_SinkHelper _SinkHelper = (_IOpenCommandEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_DocumentBeforeOpenDelegate && _Delegate.Equals(_SinkHelper.m_DocumentBeforeOpenDelegate))
+                        if (null != _SinkHelper.m_DocumentBeforeOpenDelegate && value.Equals(_SinkHelper.m_DocumentBeforeOpenDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -317,7 +256,7 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Runs the cleanup in Finalize now, then tells the GC not to run the finalizer again for
@@ -325,7 +264,7 @@ namespace LanbeTor
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

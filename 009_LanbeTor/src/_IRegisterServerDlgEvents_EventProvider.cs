@@ -155,7 +155,7 @@ namespace LanbeTor
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
-        public void add_OnOK(_IRegisterServerDlgEvents_OnOKEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnOKEventHandler OnOK { add
         {
             // A new helper per handler, created before taking the lock. Adding one delegate twice
             // gives two cookies and two calls per event.
@@ -173,7 +173,7 @@ namespace LanbeTor
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
                 // Only this delegate field is set, so this helper forwards OnOK and nothing else.
-                _SinkHelper.m_OnOKDelegate = _Delegate;
+                _SinkHelper.m_OnOKDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -182,7 +182,7 @@ namespace LanbeTor
         /// Removes the first helper whose OnOK delegate equals the argument. An unknown or already
         /// removed handler is ignored.
         /// </summary>
-        public void remove_OnOK(_IRegisterServerDlgEvents_OnOKEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -195,7 +195,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnOKDelegate && _Delegate.Equals(_SinkHelper.m_OnOKDelegate))
+                        if (null != _SinkHelper.m_OnOKDelegate && value.Equals(_SinkHelper.m_OnOKDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -216,12 +216,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnCancelDelegate is filled.
         /// </summary>
-        public void add_OnCancel(_IRegisterServerDlgEvents_OnCancelEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnCancelEventHandler OnCancel { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -233,7 +233,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnCancelDelegate = _Delegate;
+                _SinkHelper.m_OnCancelDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -242,7 +242,7 @@ namespace LanbeTor
         /// Same steps as remove_OnOK, matched against m_OnCancelDelegate. Disconnecting happens
         /// only when this was the last helper overall.
         /// </summary>
-        public void remove_OnCancel(_IRegisterServerDlgEvents_OnCancelEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -253,7 +253,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnCancelDelegate && _Delegate.Equals(_SinkHelper.m_OnCancelDelegate))
+                        if (null != _SinkHelper.m_OnCancelDelegate && value.Equals(_SinkHelper.m_OnCancelDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -269,12 +269,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnInitDialogDelegate is filled.
         /// </summary>
-        public void add_OnInitDialog(_IRegisterServerDlgEvents_OnInitDialogEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnInitDialogEventHandler OnInitDialog { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -286,7 +286,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnInitDialogDelegate = _Delegate;
+                _SinkHelper.m_OnInitDialogDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -294,7 +294,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnInitDialogDelegate.
         /// </summary>
-        public void remove_OnInitDialog(_IRegisterServerDlgEvents_OnInitDialogEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -305,7 +305,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnInitDialogDelegate && _Delegate.Equals(_SinkHelper.m_OnInitDialogDelegate))
+                        if (null != _SinkHelper.m_OnInitDialogDelegate && value.Equals(_SinkHelper.m_OnInitDialogDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -321,12 +321,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK. The handler receives the string argument of OnAdd.
         /// </summary>
-        public void add_OnAdd(_IRegisterServerDlgEvents_OnAddEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnAddEventHandler OnAdd { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -338,7 +338,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnAddDelegate = _Delegate;
+                _SinkHelper.m_OnAddDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -346,7 +346,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnAddDelegate.
         /// </summary>
-        public void remove_OnAdd(_IRegisterServerDlgEvents_OnAddEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -357,7 +357,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnAddDelegate && _Delegate.Equals(_SinkHelper.m_OnAddDelegate))
+                        if (null != _SinkHelper.m_OnAddDelegate && value.Equals(_SinkHelper.m_OnAddDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -373,12 +373,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnDeleteDelegate is filled.
         /// </summary>
-        public void add_OnDelete(_IRegisterServerDlgEvents_OnDeleteEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnDeleteEventHandler OnDelete { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -390,7 +390,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnDeleteDelegate = _Delegate;
+                _SinkHelper.m_OnDeleteDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -398,7 +398,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnDeleteDelegate.
         /// </summary>
-        public void remove_OnDelete(_IRegisterServerDlgEvents_OnDeleteEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -409,7 +409,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnDeleteDelegate && _Delegate.Equals(_SinkHelper.m_OnDeleteDelegate))
+                        if (null != _SinkHelper.m_OnDeleteDelegate && value.Equals(_SinkHelper.m_OnDeleteDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -425,12 +425,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnLogonDelegate is filled.
         /// </summary>
-        public void add_OnLogon(_IRegisterServerDlgEvents_OnLogonEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnLogonEventHandler OnLogon { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -442,7 +442,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnLogonDelegate = _Delegate;
+                _SinkHelper.m_OnLogonDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -450,7 +450,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnLogonDelegate.
         /// </summary>
-        public void remove_OnLogon(_IRegisterServerDlgEvents_OnLogonEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -461,7 +461,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnLogonDelegate && _Delegate.Equals(_SinkHelper.m_OnLogonDelegate))
+                        if (null != _SinkHelper.m_OnLogonDelegate && value.Equals(_SinkHelper.m_OnLogonDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -477,12 +477,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnLogoffDelegate is filled.
         /// </summary>
-        public void add_OnLogoff(_IRegisterServerDlgEvents_OnLogoffEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnLogoffEventHandler OnLogoff { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -494,7 +494,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnLogoffDelegate = _Delegate;
+                _SinkHelper.m_OnLogoffDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -502,7 +502,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnLogoffDelegate.
         /// </summary>
-        public void remove_OnLogoff(_IRegisterServerDlgEvents_OnLogoffEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -513,7 +513,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnLogoffDelegate && _Delegate.Equals(_SinkHelper.m_OnLogoffDelegate))
+                        if (null != _SinkHelper.m_OnLogoffDelegate && value.Equals(_SinkHelper.m_OnLogoffDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -529,12 +529,12 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Same steps as add_OnOK, but only m_OnPropertiesDelegate is filled.
         /// </summary>
-        public void add_OnProperties(_IRegisterServerDlgEvents_OnPropertiesEventHandler _Delegate)
+        public event _IRegisterServerDlgEvents_OnPropertiesEventHandler OnProperties { add
         {
             _IRegisterServerDlgEvents_SinkHelper _SinkHelper = new _IRegisterServerDlgEvents_SinkHelper();
             lock (this)
@@ -546,7 +546,7 @@ namespace LanbeTor
                 int cookie = 0;
                 m_ConnectionPoint.Advise(_SinkHelper, out cookie);
                 _SinkHelper.m_dwCookie = cookie;
-                _SinkHelper.m_OnPropertiesDelegate = _Delegate;
+                _SinkHelper.m_OnPropertiesDelegate = value;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
         }
@@ -554,7 +554,7 @@ namespace LanbeTor
         /// <summary>
         /// Same steps as remove_OnOK, matched against m_OnPropertiesDelegate.
         /// </summary>
-        public void remove_OnProperties(_IRegisterServerDlgEvents_OnPropertiesEventHandler _Delegate)
+        remove
         {
             lock (this)
             {
@@ -565,7 +565,7 @@ namespace LanbeTor
                     {
                         _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
 
-                        if (null != _SinkHelper.m_OnPropertiesDelegate && _Delegate.Equals(_SinkHelper.m_OnPropertiesDelegate))
+                        if (null != _SinkHelper.m_OnPropertiesDelegate && value.Equals(_SinkHelper.m_OnPropertiesDelegate))
                         {
                             m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
@@ -581,7 +581,7 @@ namespace LanbeTor
                     }
                 }
             }
-        }
+        } }
 
         /// <summary>
         /// Runs the Finalize cleanup immediately, then stops the GC from finalizing this object a
@@ -589,7 +589,7 @@ namespace LanbeTor
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

@@ -12,7 +12,7 @@ namespace LanbeTor
     /// list.
     /// </summary>
     [ClassInterface((short) 0), Guid("5AECD6FC-7FE5-11D2-A6E4-0060083A942D"), TypeLibType((short) 2), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), ComImport]
-    public class UsrGrpSecurityCmdClass : ICommand, UsrGrpSecurityCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class UsrGrpSecurityCmdClass : ICommand, UsrGrpSecurityCmd, ICommand2, ICommandCPSink
     {
         /// <summary>
         /// Execute, Initialize and Update must keep DispIds 17, 15 and 16 (0x11, 15, 0x10) because
@@ -58,6 +58,9 @@ namespace LanbeTor
         /// </summary>
         [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Show([In] int ParentWindow);
+        public virtual extern event _IUsrGrpSecurityDlgEvents_OnOKEventHandler OnOK;
+        public virtual extern event _IUsrGrpSecurityDlgEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _IUsrGrpSecurityDlgEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     /// <summary>
@@ -65,7 +68,7 @@ namespace LanbeTor
     /// object gets created.
     /// </summary>
     [ComSourceInterfaces("LanbeTor._ICommandEvents\0\0"), Guid("5AECD700-7FE5-11D2-A6E4-0060083A942D"), TypeLibType((short) 2), ClassInterface((short) 0), ComImport]
-    public class VersionsCmdClass : ICommand, VersionsCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink
+    public class VersionsCmdClass : ICommand, VersionsCmd, ICommand2, ICommandCPSink
     {
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime), DispId(0x11)]
         public virtual extern void Execute();
@@ -95,6 +98,10 @@ namespace LanbeTor
         public virtual extern void Initialize([MarshalAs(UnmanagedType.Interface), In] ContextItems Context);
         [DispId(0x10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void Update();
+        public virtual extern event _ICommandEvents_PreOnOKEventHandler PreOnOK;
+        public virtual extern event _ICommandEvents_PostOnOKEventHandler PostOnOK;
+        public virtual extern event _ICommandEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event _ICommandEvents_OnInitDialogEventHandler OnInitDialog;
     }
 
     /// <summary>

@@ -66,7 +66,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnOK(_IEditProfileDlgEvents_OnOKEventHandler handler) {
+        public event _IEditProfileDlgEvents_OnOKEventHandler OnOK { add {
             // Subscribes one handler by advising a new sink of its own. Adding the same handler
             // twice gives two sinks, two cookies, and two calls per event.
             try {
@@ -83,7 +83,7 @@ namespace LanbeTor {
                 // the sink for remove.
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnOKDelegate = handler;
+                tmpSinkHelper.m_OnOKDelegate = value;
                 // The sink is listed only after Advise succeeds, so a failed Advise leaves no
                 // entry behind to remove.
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
@@ -99,7 +99,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnOK(_IEditProfileDlgEvents_OnOKEventHandler handler) {
+        remove {
             // Unsubscribes the first sink whose OnOK delegate equals handler. Delegates are equal
             // when they have the same target and method. A handler that was never added, or a call
             // made before any add, changes nothing.
@@ -118,7 +118,7 @@ namespace LanbeTor {
                         // Sinks made for other events hold a null OnOK delegate and are skipped. A
                         // null handler never matches, because Equals(null) is false.
                         if (((tmpSinkHelper.m_OnOKDelegate != null) 
-                                    && tmpSinkHelper.m_OnOKDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnOKDelegate.Equals(value))) {
                             // Removing by index inside the loop works only because the loop breaks
                             // right after.
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
@@ -146,7 +146,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnCancel
@@ -154,7 +154,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnCancel(_IEditProfileDlgEvents_OnCancelEventHandler handler) {
+        public event _IEditProfileDlgEvents_OnCancelEventHandler OnCancel { add {
             // Works like add_OnOK but sets the OnCancel delegate. Each event type still gets its
             // own sink and its own cookie.
             try {
@@ -166,7 +166,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnCancelDelegate = handler;
+                tmpSinkHelper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -180,7 +180,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnCancel(_IEditProfileDlgEvents_OnCancelEventHandler handler) {
+        remove {
             // The same search as remove_OnOK, keyed on the OnCancel delegate. Only the first match
             // is removed.
             try {
@@ -193,7 +193,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IEditProfileDlgEvents_SinkHelper tmpSinkHelper = ((_IEditProfileDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnCancelDelegate != null) 
-                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             // The count covers sinks of every event type, so the connection is
@@ -211,7 +211,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnInitDialog
@@ -219,7 +219,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnInitDialog(_IEditProfileDlgEvents_OnInitDialogEventHandler handler) {
+        public event _IEditProfileDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Works like add_OnOK but sets the OnInitDialog delegate on a new sink.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -230,7 +230,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnInitDialogDelegate = handler;
+                tmpSinkHelper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -244,7 +244,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnInitDialog(_IEditProfileDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Removes the first sink whose OnInitDialog delegate equals handler. If there is no
             // match, nothing changes.
             try {
@@ -257,7 +257,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IEditProfileDlgEvents_SinkHelper tmpSinkHelper = ((_IEditProfileDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnInitDialogDelegate != null) 
-                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             // Releases only when this was the last sink in the list, whatever
@@ -275,7 +275,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnChange
@@ -283,7 +283,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnChange(_IEditProfileDlgEvents_OnChangeEventHandler handler) {
+        public event _IEditProfileDlgEvents_OnChangeEventHandler OnChange { add {
             // Works like add_OnOK but sets the OnChange delegate on a new sink.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -294,7 +294,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnChangeDelegate = handler;
+                tmpSinkHelper.m_OnChangeDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -308,7 +308,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnChange(_IEditProfileDlgEvents_OnChangeEventHandler handler) {
+        remove {
             // Removes the first sink whose OnChange delegate equals handler. If there is no match,
             // nothing changes.
             try {
@@ -321,7 +321,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IEditProfileDlgEvents_SinkHelper tmpSinkHelper = ((_IEditProfileDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnChangeDelegate != null) 
-                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             // Releases only when this was the last sink in the list, whatever
@@ -339,7 +339,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO INITIALIZE THE OBJECT
@@ -359,7 +359,7 @@ namespace LanbeTor {
         public void Dispose() {
             // Runs this object's finalization logic now, then tells the GC not to run the
             // finalizer for it again.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
@@ -515,7 +515,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnOK(_IDialogEvents_OnOKEventHandler handler) {
+        public event _IDialogEvents_OnOKEventHandler OnOK { add {
             // Subscribes one handler through a new sink of its own. A handler added twice is
             // called twice per event.
             try {
@@ -529,7 +529,7 @@ namespace LanbeTor {
                 // between finds a null delegate and calls nothing.
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnOKDelegate = handler;
+                tmpSinkHelper.m_OnOKDelegate = value;
                 // The sink is listed only after Advise succeeds, so a failed Advise leaves no
                 // entry.
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
@@ -545,7 +545,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnOK(_IDialogEvents_OnOKEventHandler handler) {
+        remove {
             // Unsubscribes the first sink whose OnOK delegate equals handler, meaning the same
             // target and method. Unknown handlers and calls made before any add change nothing.
             try {
@@ -561,7 +561,7 @@ namespace LanbeTor {
                         // Sinks for other events hold a null OnOK delegate and are skipped. A null
                         // handler never matches.
                         if (((tmpSinkHelper.m_OnOKDelegate != null) 
-                                    && tmpSinkHelper.m_OnOKDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnOKDelegate.Equals(value))) {
                             // Removing inside the loop is fine only because the loop breaks right
                             // after.
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
@@ -582,7 +582,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnCancel
@@ -590,7 +590,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnCancel(_IDialogEvents_OnCancelEventHandler handler) {
+        public event _IDialogEvents_OnCancelEventHandler OnCancel { add {
             // Works like add_OnOK but sets the OnCancel delegate. Each subscription still uses its
             // own sink and cookie.
             try {
@@ -602,7 +602,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnCancelDelegate = handler;
+                tmpSinkHelper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -616,7 +616,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnCancel(_IDialogEvents_OnCancelEventHandler handler) {
+        remove {
             // Removes the first sink whose OnCancel delegate equals handler. If there is no match,
             // nothing changes.
             try {
@@ -629,7 +629,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IDialogEvents_SinkHelper tmpSinkHelper = ((_IDialogEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnCancelDelegate != null) 
-                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -645,7 +645,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnInitDialog
@@ -653,7 +653,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnInitDialog(_IDialogEvents_OnInitDialogEventHandler handler) {
+        public event _IDialogEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Works like add_OnOK but sets the OnInitDialog delegate on a new sink.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -664,7 +664,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnInitDialogDelegate = handler;
+                tmpSinkHelper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -678,7 +678,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnInitDialog(_IDialogEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Removes the first sink whose OnInitDialog delegate equals handler. If there is no
             // match, nothing changes.
             try {
@@ -691,7 +691,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IDialogEvents_SinkHelper tmpSinkHelper = ((_IDialogEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnInitDialogDelegate != null) 
-                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -707,7 +707,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnChange
@@ -715,7 +715,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnChange(_IDialogEvents_OnChangeEventHandler handler) {
+        public event _IDialogEvents_OnChangeEventHandler OnChange { add {
             // Works like add_OnOK but sets the OnChange delegate on a new sink.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -726,7 +726,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnChangeDelegate = handler;
+                tmpSinkHelper.m_OnChangeDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -740,7 +740,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnChange(_IDialogEvents_OnChangeEventHandler handler) {
+        remove {
             // Removes the first sink whose OnChange delegate equals handler. If there is no match,
             // nothing changes.
             try {
@@ -753,7 +753,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _IDialogEvents_SinkHelper tmpSinkHelper = ((_IDialogEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnChangeDelegate != null) 
-                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -769,7 +769,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO INITIALIZE THE OBJECT
@@ -789,7 +789,7 @@ namespace LanbeTor {
         public void Dispose() {
             // Runs the finalization logic now, then keeps the GC from running the finalizer a
             // second time.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
@@ -941,7 +941,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnOK(_ISearchDlgEvents_OnOKEventHandler handler) {
+        public event _ISearchDlgEvents_OnOKEventHandler OnOK { add {
             // Subscribes one handler through its own newly advised sink. Duplicate adds produce
             // duplicate calls.
             try {
@@ -955,7 +955,7 @@ namespace LanbeTor {
                 // calls nothing.
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnOKDelegate = handler;
+                tmpSinkHelper.m_OnOKDelegate = value;
                 // The sink is listed only once Advise has returned a cookie.
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
@@ -970,7 +970,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnOK(_ISearchDlgEvents_OnOKEventHandler handler) {
+        remove {
             // Unsubscribes the first sink whose OnOK delegate equals handler. If nothing matches,
             // nothing changes.
             try {
@@ -986,7 +986,7 @@ namespace LanbeTor {
                         // Sinks made for other events are skipped because their OnOK delegate is
                         // null.
                         if (((tmpSinkHelper.m_OnOKDelegate != null) 
-                                    && tmpSinkHelper.m_OnOKDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnOKDelegate.Equals(value))) {
                             // Removing inside the loop is fine only because the loop breaks right
                             // after.
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
@@ -1006,7 +1006,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnCancel
@@ -1014,7 +1014,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnCancel(_ISearchDlgEvents_OnCancelEventHandler handler) {
+        public event _ISearchDlgEvents_OnCancelEventHandler OnCancel { add {
             // Works like add_OnOK but sets the OnCancel delegate.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -1025,7 +1025,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnCancelDelegate = handler;
+                tmpSinkHelper.m_OnCancelDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -1039,7 +1039,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnCancel(_ISearchDlgEvents_OnCancelEventHandler handler) {
+        remove {
             // Removes the first sink whose OnCancel delegate equals handler. If nothing matches,
             // nothing changes.
             try {
@@ -1052,7 +1052,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _ISearchDlgEvents_SinkHelper tmpSinkHelper = ((_ISearchDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnCancelDelegate != null) 
-                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnCancelDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -1068,7 +1068,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnInitDialog
@@ -1076,7 +1076,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnInitDialog(_ISearchDlgEvents_OnInitDialogEventHandler handler) {
+        public event _ISearchDlgEvents_OnInitDialogEventHandler OnInitDialog { add {
             // Works like add_OnOK but sets the OnInitDialog delegate.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -1087,7 +1087,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnInitDialogDelegate = handler;
+                tmpSinkHelper.m_OnInitDialogDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -1101,7 +1101,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnInitDialog(_ISearchDlgEvents_OnInitDialogEventHandler handler) {
+        remove {
             // Removes the first sink whose OnInitDialog delegate equals handler. If nothing
             // matches, nothing changes.
             try {
@@ -1114,7 +1114,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _ISearchDlgEvents_SinkHelper tmpSinkHelper = ((_ISearchDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnInitDialogDelegate != null) 
-                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnInitDialogDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -1130,7 +1130,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO ADD EVENT HANDLER FOR OnChange
@@ -1138,7 +1138,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void add_OnChange(_ISearchDlgEvents_OnChangeEventHandler handler) {
+        public event _ISearchDlgEvents_OnChangeEventHandler OnChange { add {
             // Works like add_OnOK but sets the OnChange delegate.
             try {
                 System.Threading.Monitor.Enter(this);
@@ -1149,7 +1149,7 @@ namespace LanbeTor {
                 int tmpCookie;
                 this.m_ConnectionPoint.Advise(tmpSinkHelper, out tmpCookie);
                 tmpSinkHelper.m_dwCookie = tmpCookie;
-                tmpSinkHelper.m_OnChangeDelegate = handler;
+                tmpSinkHelper.m_OnChangeDelegate = value;
                 this.m_aEventSinkHelpers.Add(tmpSinkHelper);
             }
             finally {
@@ -1163,7 +1163,7 @@ namespace LanbeTor {
         /// <returns>
         /// RETURNS VOID
         /// </returns>
-        public void remove_OnChange(_ISearchDlgEvents_OnChangeEventHandler handler) {
+        remove {
             // Removes the first sink whose OnChange delegate equals handler. If nothing matches,
             // nothing changes.
             try {
@@ -1176,7 +1176,7 @@ namespace LanbeTor {
                     tmpIndex = (tmpIndex + 1)) {
                         _ISearchDlgEvents_SinkHelper tmpSinkHelper = ((_ISearchDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
                         if (((tmpSinkHelper.m_OnChangeDelegate != null) 
-                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(handler))) {
+                                    && tmpSinkHelper.m_OnChangeDelegate.Equals(value))) {
                             this.m_aEventSinkHelpers.RemoveAt(tmpIndex);
                             this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
                             if ((tmpAdviseCount == 1)) {
@@ -1192,7 +1192,7 @@ namespace LanbeTor {
             finally {
                 System.Threading.Monitor.Exit(this);
             }
-        }
+        } }
         
         /// <summary>
         /// FUNCTION TO INITIALIZE THE OBJECT
@@ -1211,7 +1211,7 @@ namespace LanbeTor {
         /// </returns>
         public void Dispose() {
             // Runs the finalization logic now, then stops the GC from running the finalizer again.
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }
