@@ -9,6 +9,6 @@ namespace MiviTor {
     [GuidAttribute("DDCC8755-7301-42E1-8501-743C104CDF34")]
     [TypeLibTypeAttribute((short)0x4100)]
     [CoClassAttribute(typeof(FreezeDocumentCmdClass))]
-    public interface FreezeDocumentCmd : LanbeTor.ICommand, _ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink {
+    public interface FreezeDocumentCmd : LanbeTor.ICommand, LanbeTor.ICommand2, LanbeTor.ICommandCPSink {
     }
 }

@@ -12,11 +12,11 @@ namespace MiviTor {
     /// breaks event hookup.
     /// </summary>
     [ComImportAttribute()]
-    [ComSourceInterfacesAttribute("MiviTor._ICommandEvents\0\0")]
+    [ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [TypeLibTypeAttribute(TypeLibTypeFlags.FCanCreate)]
     [GuidAttribute("7E2AE126-3926-42E4-B5E6-978DD54F3DD8")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
-    public class FreezeDocumentCmdClass : ICommand, FreezeDocumentCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class FreezeDocumentCmdClass : ICommand, FreezeDocumentCmd, ICommand2, ICommandCPSink {
         
         /// <summary>
         /// The DISPIDs must match the type library. Late-bound callers find each member by number,

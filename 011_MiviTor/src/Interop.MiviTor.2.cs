@@ -11,8 +11,8 @@ namespace MiviTor
 	[System.Runtime.InteropServices.Guid("1D32E47F-1EDA-48A7-80F4-170F7A69353D")]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-	[System.Runtime.InteropServices.ComSourceInterfaces("MiviTor._ICommandEvents\0\0")]
-	public class SendLatestVerCmdClass : LanbeTor.ICommand, SendLatestVerCmd, _ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
+	[System.Runtime.InteropServices.ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
+	public class SendLatestVerCmdClass : LanbeTor.ICommand, SendLatestVerCmd, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
 	{
 		
 		/// <summary>
@@ -251,8 +251,8 @@ namespace MiviTor
 	[System.Runtime.InteropServices.Guid("B3E193CC-4F2C-4F50-8FF9-078D025B1B84")]
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
 	[System.Runtime.InteropServices.TypeLibType(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
-	[System.Runtime.InteropServices.ComSourceInterfaces("MiviTor._ICommandEvents\0\0")]
-	public class SendRecipientVerCmdClass : LanbeTor.ICommand, SendRecipientVerCmd, _ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
+	[System.Runtime.InteropServices.ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
+	public class SendRecipientVerCmdClass : LanbeTor.ICommand, SendRecipientVerCmd, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
 	{
 		
 		/// <summary>

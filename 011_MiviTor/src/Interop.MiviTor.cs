@@ -209,9 +209,9 @@ namespace MiviTor
     [System.Runtime.InteropServices.GuidAttribute("EBF70984-09D8-47B4-9D35-8D2F5D73B6B9")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FCanCreate)]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    [System.Runtime.InteropServices.ComSourceInterfaces("MiviTor._ICommandEvents\0\0")]
+    [System.Runtime.InteropServices.ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    public class AppExitSyncCmdClass : LanbeTor.ICommand, MiviTor.AppExitSyncCmd, MiviTor._ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
+    public class AppExitSyncCmdClass : LanbeTor.ICommand, MiviTor.AppExitSyncCmd, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
     {
         /// <summary>
         /// Members repeat ConnectServersCmdClass with the same DispIds, because both implement

@@ -12,11 +12,11 @@ namespace MiviTor {
     /// breaks event hookup.
     /// </summary>
     [ComImportAttribute()]
-    [ComSourceInterfacesAttribute("MiviTor._ICommandEvents\0\0")]
+    [ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [TypeLibTypeAttribute(TypeLibTypeFlags.FCanCreate)]
     [GuidAttribute("CBB1E569-E1B2-46EE-BC0F-415138FDB40E")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
-    public class OffSiteExportCmdClass : ICommand, OffSiteExportCmd, _ICommandEvents_Event, ICommand2, ICommandCPSink {
+    public class OffSiteExportCmdClass : ICommand, OffSiteExportCmd, ICommand2, ICommandCPSink {
         
         /// <summary>
         /// The DISPIDs must match the type library. Late-bound callers find each member by number,

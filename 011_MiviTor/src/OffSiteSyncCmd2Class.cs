@@ -12,9 +12,9 @@ namespace MiviTor {
     [ComImportAttribute()]
     [GuidAttribute("EDFB4B06-CF24-4D72-9309-FA022F0F2D68")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
-    [ComSourceInterfacesAttribute("MiviTor._ICommandEvents\0\0")]
+    [ComSourceInterfacesAttribute("LanbeTor._ICommandEvents\0\0")]
     [TypeLibTypeAttribute(((short)(2)))]
-    public class OffSiteSyncCmd2Class : LanbeTor.ICommand, OffSiteSyncCmd2, _ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink {
+    public class OffSiteSyncCmd2Class : LanbeTor.ICommand, OffSiteSyncCmd2, LanbeTor.ICommand2, LanbeTor.ICommandCPSink {
         
         /// <summary>
         /// Dispatch IDs 2 to 17 must match the type library. A late-bound caller that resolves

@@ -10,9 +10,9 @@ namespace MiviTor {
     [ComImportAttribute()]
     [GuidAttribute("E79BEE10-5FFF-47EC-9B73-FE269C822735")]
     [ClassInterfaceAttribute(ClassInterfaceType.None)]
-    [ComSourceInterfacesAttribute("MiviTor._IDialogEvents\0\0")]
+    [ComSourceInterfacesAttribute("LanbeTor._IDialogEvents\0\0")]
     [TypeLibTypeAttribute(((short)(2)))]
-    public class OffSiteSynchDlgClass : IOffSiteSynchDlg, OffSiteSynchDlg, _IDialogEvents_Event {
+    public class OffSiteSynchDlgClass : IOffSiteSynchDlg, OffSiteSynchDlg, LanbeTor._IDialogEvents_Event {
         
         /// <summary>
         /// hwndParent is a 32-bit window handle. On a 64-bit process, an int truncates handles that
@@ -21,5 +21,9 @@ namespace MiviTor {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         public virtual extern void Show(int hwndParent);
+        public virtual extern event LanbeTor._IDialogEvents_OnOKEventHandler OnOK;
+        public virtual extern event LanbeTor._IDialogEvents_OnCancelEventHandler OnCancel;
+        public virtual extern event LanbeTor._IDialogEvents_OnInitDialogEventHandler OnInitDialog;
+        public virtual extern event LanbeTor._IDialogEvents_OnChangeEventHandler OnChange;
     }
 }

@@ -11,8 +11,8 @@ namespace MiviTor
     /// to that dispinterface on the COM object. ClassInterfaceType.None means no class interface is
     /// generated, so callers reach the members only through the interfaces listed.
     /// </summary>
-    [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("E38E757F-4C22-445B-B965-EDF76A212DAF"), ComSourceInterfaces("MiviTor._ICommandEvents\0\0")]
-    public class SendThisVerCmdClass : LanbeTor.ICommand, SendThisVerCmd, _ICommandEvents_Event, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
+    [ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("E38E757F-4C22-445B-B965-EDF76A212DAF"), ComSourceInterfaces("LanbeTor._ICommandEvents\0\0")]
+    public class SendThisVerCmdClass : LanbeTor.ICommand, SendThisVerCmd, LanbeTor.ICommand2, LanbeTor.ICommandCPSink
     {
         /// <summary>
         /// Every extern member here has no managed body. The runtime sends each call to the wrapped
@@ -99,75 +99,4 @@ namespace MiviTor
         [DispId(14), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         public virtual extern void set_SubCommands([In, MarshalAs(UnmanagedType.Interface)] LanbeTor.Commands pVal);
     }
-
-    /// <summary>
-    /// The COM source matches incoming event calls by DispId, not by method name or order. Changing
-    /// a DispId would send the wrong event to the wrong method. PreOnOK (1) is raised before the OK
-    /// action and PostOnOK (2) after it.
-    /// </summary>
-    [ComImport, InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable), Guid("31679F04-3EBD-11D2-A6DD-0060083A942D")]
-    public interface _ICommandEvents
-    {
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
-        void PreOnOK([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(3)]
-        void OnCancel([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
-        void PostOnOK([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(4)]
-        void OnInitDialog([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-    }
-
-    /// <summary>
-    /// These delegates are managed-only handler types for the event wrapper, so they are hidden
-    /// from COM. Each parameter list must match the sink method of the same name.
-    /// </summary>
-    [ComVisible(false)]
-    public delegate void _ICommandEvents_OnCancelEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    [ComVisible(false)]
-    public delegate void _ICommandEvents_OnInitDialogEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    [ComVisible(false)]
-    public delegate void _ICommandEvents_PostOnOKEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    [ComVisible(false)]
-    public delegate void _ICommandEvents_PreOnOKEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    /// <summary>
-    /// The dialog events number their methods differently from _ICommandEvents. Here OnOK is 1,
-    /// OnCancel 2 and OnInitDialog 3, so DispIds cannot be copied from one interface to the other.
-    /// </summary>
-    [ComImport, Guid("FAB05274-EC51-11D2-AD20-00C04F6803D0"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
-    public interface _IDialogEvents
-    {
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(3)]
-        void OnInitDialog([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(1)]
-        void OnOK([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(2)]
-        void OnCancel([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-        /// <summary>
-        /// field has no MarshalAs, so the enum's default marshalling applies. It names which dialog
-        /// attribute changed.
-        /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(4)]
-        void OnChange([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface, IManage.AttributeID field);
-    }
-
-    [ComVisible(false)]
-    public delegate void _IDialogEvents_OnCancelEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    /// <summary>
-    /// The handler takes the same two parameters as _IDialogEvents.OnChange. That includes the
-    /// changed field, which the other dialog handlers do not receive.
-    /// </summary>
-    [ComVisible(false)]
-    public delegate void _IDialogEvents_OnChangeEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface, IManage.AttributeID field);
-
-    [ComVisible(false)]
-    public delegate void _IDialogEvents_OnInitDialogEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
-
-    [ComVisible(false)]
-    public delegate void _IDialogEvents_OnOKEventHandler([MarshalAs(UnmanagedType.IDispatch)] object pMyInterface);
 }
