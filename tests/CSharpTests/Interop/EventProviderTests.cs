@@ -57,6 +57,8 @@ namespace CSharpTests.Interop
         [InlineData(typeof(CalneMex.IiManMailScriptObjEvents_Event), "OnSend")]
         [InlineData(typeof(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_Event), "OnOK")]
         [InlineData(typeof(IIntegrationDlg._IDocListDlgEvents_Event), "OnCancel")]
+        [InlineData(typeof(LanbeTor._IDialogEvents_Event), "OnChange")]
+        [InlineData(typeof(LanbeTor._IOpenCommandEvents_Event), "DocumentBeforeOpen")]
         public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveUnadvises(Type events, string name) => AdviseForwardUnadvise(events, name);
     }
 }
