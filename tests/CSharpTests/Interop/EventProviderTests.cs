@@ -27,7 +27,13 @@ namespace CSharpTests.Interop
     public class EventProviderTests
     {
         // The runtime finds a provider through ComEventInterface on the _Event interface and hands it the COM object.
-        static void AdviseForwardUnadvise(Type events, string name)
+        [Theory]
+        [InlineData(typeof(CalneMex.IiManMailScriptObjEvents_Event), "OnSend")]
+        [InlineData(typeof(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_Event), "OnOK")]
+        [InlineData(typeof(IIntegrationDlg._IDocListDlgEvents_Event), "OnCancel")]
+        [InlineData(typeof(LanbeTor._IDialogEvents_Event), "OnChange")]
+        [InlineData(typeof(LanbeTor._IOpenCommandEvents_Event), "DocumentBeforeOpen")]
+        public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveUnadvises(Type events, string name)
         {
             var attr = events.GetCustomAttribute<ComEventInterfaceAttribute>();
             var src = new EventSource();
@@ -52,13 +58,5 @@ namespace CSharpTests.Interop
             Assert.Empty(src.Sinks);
             Assert.IsType<ArgumentException>((e as TargetInvocationException)?.InnerException ?? e);
         }
-
-        [Theory]
-        [InlineData(typeof(CalneMex.IiManMailScriptObjEvents_Event), "OnSend")]
-        [InlineData(typeof(IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_Event), "OnOK")]
-        [InlineData(typeof(IIntegrationDlg._IDocListDlgEvents_Event), "OnCancel")]
-        [InlineData(typeof(LanbeTor._IDialogEvents_Event), "OnChange")]
-        [InlineData(typeof(LanbeTor._IOpenCommandEvents_Event), "DocumentBeforeOpen")]
-        public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveUnadvises(Type events, string name) => AdviseForwardUnadvise(events, name);
     }
 }
