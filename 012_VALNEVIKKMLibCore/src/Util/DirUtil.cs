@@ -328,9 +328,8 @@ namespace VALNEVIK.KM.Lib.Core.Util
 				}
 				else
 				{
-					// This is an exact comparison, so a read-only folder that has other attributes
-					// set still gets Full.
-					if (File.GetAttributes(folderPath) == FileAttributes.ReadOnly)
+					// A read-only folder gets Read whatever other attributes it has.
+					if ((File.GetAttributes(folderPath) & FileAttributes.ReadOnly) == FileAttributes.ReadOnly)
 					{
 						folder._access = FolderDetails.Access.Read;
 					}

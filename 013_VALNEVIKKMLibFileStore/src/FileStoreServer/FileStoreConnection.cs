@@ -144,9 +144,11 @@ namespace VALNEVIK.KM.Lib.FileStore.FileStoreServer
                             // Each Receive is handled as one whole command, at most
                             // CMD_REC_BUFFER_SIZE bytes.
                             int rcount = _clientSocket.Receive(receivedBuffer, receivedBuffer.Length, SocketFlags.None);
+                            // A count of 0 means the peer has closed: stop waiting.
+                            if (rcount == 0)
+                                break;
                             string sRec = System.Text.Encoding.ASCII.GetString(receivedBuffer);
-                            // rcount trims the zero padding of the buffer. If the peer closes,
-                            // rcount is 0, so s[0] is empty and falls to the last branch.
+                            // rcount trims the zero padding of the buffer.
                             sRec = sRec.Substring(0, rcount);
                             s = null;
                             // Fields are found by position. A file name or reason containing '|'
@@ -323,6 +325,9 @@ namespace VALNEVIK.KM.Lib.FileStore.FileStoreServer
                             sBuffer = string.Empty;
                             Byte[] receivedBuffer = new byte[FileStoreCommand.CMD_REC_BUFFER_SIZE];  
                             int rcount = _clientSocket.Receive(receivedBuffer, receivedBuffer.Length, SocketFlags.None);
+                            // A count of 0 means the peer has closed: stop waiting.
+                            if (rcount == 0)
+                                break;
                             string sRec = System.Text.Encoding.ASCII.GetString(receivedBuffer);
                             sRec = sRec.Substring(0, rcount);
                             s = null;
