@@ -1,0 +1,18 @@
+// Stand-in for Microsoft SQL Server: starts the TDS endpoint over a SQLite file.
+// Usage: mono SqlServerStandIn.exe [port] [database file]   (Enter stops it)
+using System;
+
+namespace SqlServerStandIn
+{
+    static class Program
+    {
+        static void Main(string[] args)
+        {
+            var server = new TdsServer(args.Length > 1 ? args[1] : "standin.db", args.Length > 0 ? int.Parse(args[0]) : 1433);
+            server.Start();
+            Console.WriteLine("SQL Server stand-in on 127.0.0.1:" + server.Port + ", database " + server.DatabasePath);
+            Console.ReadLine();
+            server.Stop();
+        }
+    }
+}
