@@ -198,6 +198,7 @@ namespace SqlServerStandIn
             Rule(@"\bGETDATE\s*\(\s*\)", "datetime('now','localtime')");
             Rule(@"(@@IDENTITY|\bSCOPE_IDENTITY\s*\(\s*\))", "last_insert_rowid()");
             Rule(@"\b(BEGIN|COMMIT|ROLLBACK)\s+TRAN\b", "$1 TRANSACTION");
+            Rule(@"\bINT\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?\s+PRIMARY\s+KEY\b", "INTEGER PRIMARY KEY AUTOINCREMENT");
         }
 
         /// <summary>Replaces each string literal by \u0001n\u0001 (N'..' loses its N) and lists them.</summary>
