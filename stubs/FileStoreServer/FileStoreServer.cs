@@ -3,7 +3,7 @@
 //   GET_FILE|path -> GET_FILE_OK|path|size (or GET_FILE_FAIL|path|reason); BEGIN_SEND_FILE|path|size
 //     -> raw bytes; FILE_DOWNLOAD_OK -> COMMAND_DONE.
 //   SAVE_FILE|path|size -> BEGIN_SEND_FILE|path|size; raw bytes -> FILE_DOWNLOAD_OK (or SAVE_FILE_FAIL).
-// Usage: mono FileStoreServerStandIn.exe ROOT [port]   (Enter stops it)
+// Usage: mono FileStoreServerStandIn.exe ROOT [port]   (Enter stops it; without a console it runs until killed)
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -134,7 +134,7 @@ namespace FileStoreServerStandIn
             var server = new FileStoreServer(args.Length > 0 ? args[0] : ".", args.Length > 1 ? int.Parse(args[1]) : 5001);
             server.Start();
             Console.WriteLine("File-store server stand-in on 127.0.0.1:" + server.Port + ", root " + server.Root);
-            Console.ReadLine();
+            if (Console.ReadLine() == null) System.Threading.Thread.Sleep(System.Threading.Timeout.Infinite);   // no console: run until killed
             server.Stop();
         }
     }

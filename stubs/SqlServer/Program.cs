@@ -1,5 +1,5 @@
 // Stand-in for Microsoft SQL Server: starts the TDS endpoint over a SQLite file.
-// Usage: mono SqlServerStandIn.exe [port] [database file]   (Enter stops it)
+// Usage: mono SqlServerStandIn.exe [port] [database file]   (Enter stops it; without a console it runs until killed)
 using System;
 
 namespace SqlServerStandIn
@@ -11,7 +11,7 @@ namespace SqlServerStandIn
             var server = new TdsServer(args.Length > 1 ? args[1] : "standin.db", args.Length > 0 ? int.Parse(args[0]) : 1433);
             server.Start();
             Console.WriteLine("SQL Server stand-in on 127.0.0.1:" + server.Port + ", database " + server.DatabasePath);
-            Console.ReadLine();
+            if (Console.ReadLine() == null) System.Threading.Thread.Sleep(System.Threading.Timeout.Infinite);   // no console: run until killed
             server.Stop();
         }
     }
