@@ -5,7 +5,7 @@ Module IniFileModule
     ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, _
     ByVal lpFileName As String) As Integer
 
-    Function GetIniString( _
+    Function ReadString( _
           ByVal iniFileName As String, _
           ByVal sectionName As String, _
           ByVal keyName As String, _
@@ -19,13 +19,13 @@ Module IniFileModule
         L = GetPrivateProfileString(sectionName, keyName, defaultValue, buffer, buffer.Length, iniFileName)
         ' Zero means an empty value, or a missing key with an empty default.
         If L > 0 Then
-            GetIniString = buffer.Substring(0, L)
+            ReadString = buffer.Substring(0, L)
         Else
-            GetIniString = ""
+            ReadString = ""
         End If
     End Function
 
-    Sub WriteIniString( _
+    Sub WriteString( _
            ByVal iniFileName As String, _
            ByVal sectionName As String, _
            ByVal keyName As String, _
@@ -40,7 +40,7 @@ Module IniFileModule
 
     End Sub
 
-    Sub DeleteIniKey( _
+    Sub ClearString( _
            ByVal iniFileName As String, _
            ByVal sectionName As String, _
            ByVal keyName As String, _

@@ -223,6 +223,15 @@ Public Class PrivateClass
         End Try
     End Function
 
+    ''' <summary>
+    ''' Replaces the stored registration with the licence object's (ValidateReadFile clears the old
+    ''' entries first) and answers "validated" when that is done.
+    ''' </summary>
+    Friend Function RemoveRegistration() As String
+        ValidateReadFile()
+        Return "validated"
+    End Function
+
 
 
 End Class

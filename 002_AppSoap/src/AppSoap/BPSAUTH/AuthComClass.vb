@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.net
 Imports System.Text
 Imports System.Web.Services.Protocols
-Imports AppSoap.BPSService
+Imports AppSoap.ELLERAService
 Imports System.reflection
 Imports System.Runtime.InteropServices
 

@@ -512,4 +512,133 @@ Namespace AppSoap.ELLERAService
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.34209")>  _
     Public Delegate Sub CheckVersionCompletedEventHandler(ByVal sender As Object, ByVal e As CheckVersionCompletedEventArgs)
     
+    ''' <summary>
+    ''' The licence web service's proxy. Its address is the application setting
+    ''' AppSoap_ELLERAService_bpssupport (My.Settings, app.config), read when the proxy is made.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.0.30319.34209"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Web.Services.WebServiceBindingAttribute(Name:="bpssupportSoap", [Namespace]:="urn:bpssupport")>  _
+    Partial Public Class bpssupport
+        Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
+        
+        '''<remarks/>
+        Public Sub New()
+            MyBase.New
+            Me.Url = Global.My.MySettings.Default.AppSoap_ELLERAService_bpssupport
+        End Sub
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/FindExtra", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function FindExtra(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String) As String
+            Dim results() As Object = Me.Invoke("FindExtra", New Object() {inAppName, inRegName, inRegEmail})
+            Return CType(results(0),String)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/FillExtra", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Sub FillExtra(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicNumber As String)
+            Me.Invoke("FillExtra", New Object() {inAppName, inRegName, inRegEmail, inLicNumber})
+        End Sub
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ExportStats", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ExportStats(ByVal inMachine As String, ByVal inUser As String, ByVal inDocType As String, ByVal inFiled As Integer, ByVal inUnfiled As Integer, ByVal inDays As Integer, ByVal inLastUpdated As String, ByVal inTotalContact As Integer, ByVal inTodayFiled As Integer, ByVal inTodayUnfiled As Integer, ByVal inCompany As String, ByVal inProduct As String, ByVal inVersion As String, ByVal inInstallDate As String, ByVal inSpeedPerDoc As String) As Boolean
+            Dim results() As Object = Me.Invoke("ExportStats", New Object() {inMachine, inUser, inDocType, inFiled, inUnfiled, inDays, inLastUpdated, inTotalContact, inTodayFiled, inTodayUnfiled, inCompany, inProduct, inVersion, inInstallDate, inSpeedPerDoc})
+            Return CType(results(0),Boolean)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/SuspendRec", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SuspendRec(ByVal uname As String, ByVal upw As String, ByVal uniqueid As String) As Object
+            Dim results() As Object = Me.Invoke("SuspendRec", New Object() {uname, upw, uniqueid})
+            Return CType(results(0),Object)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/PubRec", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function PubRec(ByVal inUname As String, ByVal inUpwd As String, ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicNumber As String, ByVal inNOL As String, ByVal inNumOfDocType As String, ByVal inIsTerminal As String, ByVal inType As String, ByVal inVersion As String) As String
+            Dim results() As Object = Me.Invoke("PubRec", New Object() {inUname, inUpwd, inAppName, inRegName, inRegEmail, inLicNumber, inNOL, inNumOfDocType, inIsTerminal, inType, inVersion})
+            Return CType(results(0),String)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ValidatePBSLA", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ValidatePBSLA(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicNumber As String, ByVal inLastUser As String, ByVal inUniqueId As String) As String
+            Dim results() As Object = Me.Invoke("ValidatePBSLA", New Object() {inAppName, inRegName, inRegEmail, inLicNumber, inLastUser, inUniqueId})
+            Return CType(results(0),String)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ValidateSLA", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ValidateSLA(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicNumber As String, ByVal inLastUser As String) As String
+            Dim results() As Object = Me.Invoke("ValidateSLA", New Object() {inAppName, inRegName, inRegEmail, inLicNumber, inLastUser})
+            Return CType(results(0),String)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ClientIsTerminal", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ClientIsTerminal(ByVal appName As String, ByVal regname As String, ByVal regemail As String, ByVal licnumber As String, ByVal lastuser As String) As Boolean
+            Dim results() As Object = Me.Invoke("ClientIsTerminal", New Object() {appName, regname, regemail, licnumber, lastuser})
+            Return CType(results(0),Boolean)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ClientNumberOfDocTypes", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ClientNumberOfDocTypes(ByVal appName As String, ByVal regname As String, ByVal regemail As String, ByVal licnumber As String, ByVal lastuser As String) As Integer
+            Dim results() As Object = Me.Invoke("ClientNumberOfDocTypes", New Object() {appName, regname, regemail, licnumber, lastuser})
+            Return CType(results(0),Integer)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/ClientNumberOfLicence", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ClientNumberOfLicence(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicNumber As String, ByVal inLastUser As String) As Integer
+            Dim results() As Object = Me.Invoke("ClientNumberOfLicence", New Object() {inAppName, inRegName, inRegEmail, inLicNumber, inLastUser})
+            Return CType(results(0),Integer)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/CheckConection", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function CheckConection(ByVal inToServer As String) As Boolean
+            Dim results() As Object = Me.Invoke("CheckConection", New Object() {inToServer})
+            Return CType(results(0),Boolean)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/CheckSubscription", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function CheckSubscription(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String) As Integer
+            Dim results() As Object = Me.Invoke("CheckSubscription", New Object() {inAppName, inRegName, inRegEmail})
+            Return CType(results(0),Integer)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/CheckClient", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function CheckClient(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String) As Boolean
+            Dim results() As Object = Me.Invoke("CheckClient", New Object() {inAppName, inRegName, inRegEmail})
+            Return CType(results(0),Boolean)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/PBCheckClient", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function PBCheckClient(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicenceNumber As String) As Boolean
+            Dim results() As Object = Me.Invoke("PBCheckClient", New Object() {inAppName, inRegName, inRegEmail, inLicenceNumber})
+            Return CType(results(0),Boolean)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/CheckFeature", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function CheckFeature(ByVal inAppName As String, ByVal inRegName As String, ByVal inRegEmail As String, ByVal inLicenceNumber As String) As String
+            Dim results() As Object = Me.Invoke("CheckFeature", New Object() {inAppName, inRegName, inRegEmail, inLicenceNumber})
+            Return CType(results(0),String)
+        End Function
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("urn:bpssupport/CheckVersion", RequestNamespace:="urn:bpssupport", ResponseNamespace:="urn:bpssupport", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function CheckVersion(ByVal inAppName As String) As Boolean
+            Dim results() As Object = Me.Invoke("CheckVersion", New Object() {inAppName})
+            Return CType(results(0),Boolean)
+        End Function
+    End Class
+    
 End Namespace
