@@ -48,7 +48,7 @@ Implements AuthInterface
     ''' This is the server that ConnectByProxy checks. Set it through VALIDATIONSERVER before
     ''' connecting.
     ''' </summary>
-    Private strValidationServer1 As String = "VALIDATION_SERVER_URL"
+    Private strValidationServer1 As String = My.Settings.AppSoap_ELLERAService_bpssupport
 
     Public WriteOnly Property PROXYSERVER() As String
         Set(ByVal Value As String)
