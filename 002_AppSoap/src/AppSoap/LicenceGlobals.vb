@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace AppSoap
 ''' <summary>
 ''' The licence objects the library shares. Each thing has one home here; its other names point at it.
@@ -52,7 +50,7 @@ Friend Module myFiledata
     ''' <summary>
     ''' The folder CloudFiler keeps its products' files in (its _sBPSDefaultPath).
     ''' </summary>
-    Friend ACTIVEDIRECTORY As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "MELRILIX")
+    Friend ACTIVEDIRECTORY As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "MELRILIX")
 End Module
 
 Friend Module LicenceGlobals
