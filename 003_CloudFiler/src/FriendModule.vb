@@ -716,7 +716,7 @@ Module FriendModule
 
     End Sub
 
-    Public Sub writeReport(ByVal inText As String, ByVal inReportStatus As Integer)
+    Public Sub writeReport(ByVal inText As String, Optional ByVal inReportStatus As Integer = 0)
 
         Const bLOGREADHEADER As Boolean = 0,
                 bLOGWRITEHEADER As Boolean = 1

@@ -173,18 +173,18 @@ Public NotInheritable Class IPortalSplashScreen
                                     writeStartupLog("Validating users ...", False)
 
                                     If _oLicenceBlob IsNot Nothing Then
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", _oLicenceBlob.PRODUCTNAME)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", _oLicenceBlob.REGISTRANTNAME)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", _oLicenceBlob.REGISTRANTEMAIL)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", _oLicenceBlob.LICENCEPARTONE)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", _oLicenceBlob.LICENCEPARTTWO)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", _oLicenceBlob.LICENCEPARTTHREE)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", _oLicenceBlob.NUMBEROFLICENCE)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", _oLicenceBlob.LICENCEDOCUMENTTYPE)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", _oLicenceBlob.ISTERMINALSERVER.ToString)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", _oLicenceBlob.TODAYRUNASTRIAL.ToString)
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MMM/yyyy"))
-                                        INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", _oLicenceBlob.PRODUCTNAME)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", _oLicenceBlob.REGISTRANTNAME)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", _oLicenceBlob.REGISTRANTEMAIL)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", _oLicenceBlob.LICENCEPARTONE)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", _oLicenceBlob.LICENCEPARTTWO)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", _oLicenceBlob.LICENCEPARTTHREE)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", _oLicenceBlob.NUMBEROFLICENCE)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", _oLicenceBlob.LICENCEDOCUMENTTYPE)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", _oLicenceBlob.ISTERMINALSERVER.ToString)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", _oLicenceBlob.TODAYRUNASTRIAL.ToString)
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MMM/yyyy"))
+                                        INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
                                     End If
                                     writeStartupLog("Validated, contine loading ...", False)
                                 Catch ex As Exception
@@ -269,7 +269,7 @@ Public NotInheritable Class IPortalSplashScreen
                                     End Try
                                     '***********************************************
 
-                                    INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MM/yyyy"))
+                                    INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MM/yyyy"))
 
                                     Exit Try
                                 End If
@@ -327,18 +327,18 @@ Public NotInheritable Class IPortalSplashScreen
                                             writeStartupLog("Validating users ...", False)
 
                                             If _oLicenceBlob IsNot Nothing Then
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", _oLicenceBlob.PRODUCTNAME)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", _oLicenceBlob.REGISTRANTNAME)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", _oLicenceBlob.REGISTRANTEMAIL)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", _oLicenceBlob.LICENCEPARTONE)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", _oLicenceBlob.LICENCEPARTTWO)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", _oLicenceBlob.LICENCEPARTTHREE)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", _oLicenceBlob.NUMBEROFLICENCE)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", _oLicenceBlob.LICENCEDOCUMENTTYPE)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", _oLicenceBlob.ISTERMINALSERVER.ToString)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", _oLicenceBlob.TODAYRUNASTRIAL.ToString)
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MMM/yyyy"))
-                                                INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", _oLicenceBlob.PRODUCTNAME)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", _oLicenceBlob.REGISTRANTNAME)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", _oLicenceBlob.REGISTRANTEMAIL)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", _oLicenceBlob.LICENCEPARTONE)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", _oLicenceBlob.LICENCEPARTTWO)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", _oLicenceBlob.LICENCEPARTTHREE)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", _oLicenceBlob.NUMBEROFLICENCE)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", _oLicenceBlob.LICENCEDOCUMENTTYPE)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", _oLicenceBlob.ISTERMINALSERVER.ToString)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", _oLicenceBlob.TODAYRUNASTRIAL.ToString)
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", Now.ToString("dd/MMM/yyyy"))
+                                                INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
                                             End If
                                             SetProgressText("Validated, continue loading ...")
                                             writeStartupLog("Validated, continue loading ...", False)
@@ -492,10 +492,10 @@ Public NotInheritable Class IPortalSplashScreen
             SetProgressText("getting licence details ...")
             writeStartupLog("getting licence details ...", False)
 
-            If Not (System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME}))) Then
+            If Not (System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME}))) Then
                 SetProgressText("Creating required location ...")
                 writeStartupLog("Creating required location ...", False)
-                System.IO.Directory.CreateDirectory(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME}))
+                System.IO.Directory.CreateDirectory(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME}))
             Else
                 SetProgressText("Found required location ...")
                 writeStartupLog("Found required location ...", False)
@@ -504,7 +504,7 @@ Public NotInheritable Class IPortalSplashScreen
 
             SetProgressText("Locating required information ...")
             writeStartupLog("Locating required information ...", False)
-            If Not (System.IO.File.Exists(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}))) Then
+            If Not (System.IO.File.Exists(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}))) Then
                 iWordCount = Split(_oLicenceBlob.PRODUCTNAME, " ").Count
 
                 If iWordCount > 2 Then
@@ -513,7 +513,7 @@ Public NotInheritable Class IPortalSplashScreen
                     sDetectedProductName = _oLicenceBlob.PRODUCTNAME
                 End If
 
-                For Each sFoundProductPath In System.IO.Directory.GetDirectories(_sELLERADefaultPath)
+                For Each sFoundProductPath In System.IO.Directory.GetDirectories(_sBPSDefaultPath)
                     If sFoundProductPath.Contains(sDetectedProductName) Then
                         If System.IO.File.Exists(System.IO.Path.Combine(New String() {sFoundProductPath, "machine.ini"})) Then
                             SetProgressText("Found old version location ...")
@@ -531,10 +531,10 @@ Public NotInheritable Class IPortalSplashScreen
                     writeStartupLog("Transfering required information to new location ...", False)
 
                     If System.IO.File.Exists(CheckDirectory(sLocationFolder) & "machine.ini") Then
-                        System.IO.File.Copy(CheckDirectory(sLocationFolder) & "machine.ini", CheckDirectory(CheckDirectory(_sELLERADefaultPath) & _oLicenceBlob.PRODUCTNAME) & "machine.ini", True)
+                        System.IO.File.Copy(CheckDirectory(sLocationFolder) & "machine.ini", CheckDirectory(CheckDirectory(_sBPSDefaultPath) & _oLicenceBlob.PRODUCTNAME) & "machine.ini", True)
                     End If
                     If System.IO.File.Exists(CheckDirectory(sLocationFolder) & "config.ini") Then
-                        System.IO.File.Copy(CheckDirectory(sLocationFolder) & "config.ini", CheckDirectory(CheckDirectory(_sELLERADefaultPath) & _oLicenceBlob.PRODUCTNAME) & "config.ini", True)
+                        System.IO.File.Copy(CheckDirectory(sLocationFolder) & "config.ini", CheckDirectory(CheckDirectory(_sBPSDefaultPath) & _oLicenceBlob.PRODUCTNAME) & "config.ini", True)
                     End If
 
                     Try
@@ -549,7 +549,7 @@ Public NotInheritable Class IPortalSplashScreen
                 Else
                     SetProgressText("Not found required information ...")
                     writeStartupLog("Not found required information ...", False)
-                    System.IO.File.Create(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"})).Close()
+                    System.IO.File.Create(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"})).Close()
 
                 End If
             End If
@@ -558,31 +558,31 @@ Public NotInheritable Class IPortalSplashScreen
             writeStartupLog("Locating and Transfering required information from OLD location to NEW location ...", False)
 
             'convert old db file store in document location to here
-            If System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME})) Then
+            If System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME})) Then
                 SetProgressText("OLD location FOUND processing reloaction to NEW location ...")
                 writeStartupLog("OLD location FOUND processing reloaction to NEW location ...", False)
                 'found existing db file
-                If System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME})) Then
+                If System.IO.Directory.Exists(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME})) Then
                     SetProgressText("Locating and Transfering required information from OLD location to NEW location ...")
                     writeStartupLog("Locating and Transfering required information from OLD location to NEW location ...", False)
                     Try
-                        If System.IO.File.Exists(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "CloudFiler_Startup.log"})) Then
-                            System.IO.File.Delete(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "CloudFiler_Startup.log"}))
+                        If System.IO.File.Exists(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "CloudFiler_Startup.log"})) Then
+                            System.IO.File.Delete(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "CloudFiler_Startup.log"}))
                         End If
                         'copy all file
-                        For Each sConString In System.IO.Directory.GetFiles(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME}))
+                        For Each sConString In System.IO.Directory.GetFiles(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME}))
                             Try
-                                System.IO.File.Copy(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, New System.IO.FileInfo(sConString).Name}), System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, New System.IO.FileInfo(sConString).Name}), True)
+                                System.IO.File.Copy(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, New System.IO.FileInfo(sConString).Name}), System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, New System.IO.FileInfo(sConString).Name}), True)
                             Catch ex As Exception
 
                             End Try
                         Next
 
                         'copy folder
-                        For Each sConString In System.IO.Directory.GetDirectories(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME}))
+                        For Each sConString In System.IO.Directory.GetDirectories(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME}))
                             sConDate = New System.IO.DirectoryInfo(sConString).Name
                             Try
-                                My.Computer.FileSystem.CopyDirectory(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, sConDate}), System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, sConDate}), True)
+                                My.Computer.FileSystem.CopyDirectory(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, sConDate}), System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, sConDate}), True)
                             Catch ex As Exception
 
                             End Try
@@ -594,7 +594,7 @@ Public NotInheritable Class IPortalSplashScreen
                         writeStartupLog("Cannot relocate OLD configuration folder to NEW location ...", False)
                     End Try
                     Try
-                        My.Computer.FileSystem.RenameDirectory(System.IO.Path.Combine(New String() {_sOldELLERADefaultPath, _oLicenceBlob.PRODUCTNAME}), _oLicenceBlob.PRODUCTNAME & " Backup")
+                        My.Computer.FileSystem.RenameDirectory(System.IO.Path.Combine(New String() {_sOldBPSDefaultPath, _oLicenceBlob.PRODUCTNAME}), _oLicenceBlob.PRODUCTNAME & " Backup")
                         SetProgressText("Old configuration folder renamed to ..." & _oLicenceBlob.PRODUCTNAME & " Backup")
                         writeStartupLog("Old configuration folder renamed to ..." & _oLicenceBlob.PRODUCTNAME & " Backup", False)
                     Catch ex As Exception
@@ -622,24 +622,24 @@ Public NotInheritable Class IPortalSplashScreen
 
             SetProgressText("Validating licence ...")
             writeStartupLog("Validating licence ...", False)
-            If System.IO.File.Exists(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"})) Then
-                sProductName = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", My.Application.Info.ProductName)
+            If System.IO.File.Exists(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"})) Then
+                sProductName = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegApplicationTitle", My.Application.Info.ProductName)
                 If sProductName <> _oLicenceBlob.PRODUCTNAME Then
                     sProductName = _oLicenceBlob.PRODUCTNAME
                 End If
-                sRegName = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", "")
-                sRegEmail = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", "")
-                sKey1 = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", "")
-                sKey2 = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", "")
-                sKey3 = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", "")
-                sLicenceNo = NullToZero(INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", ""))
-                sDocType = NullToZero(INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", ""))
-                sTS = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", "0")
-                sTodayRunAsTrial = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", "")
-                slastProgramUsed = INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", "")
+                sRegName = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegELLERAClientName", "")
+                sRegEmail = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "RegEmailAdd", "")
+                sKey1 = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid1", "")
+                sKey2 = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid2", "")
+                sKey3 = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Regid3", "")
+                sLicenceNo = NullToZero(INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licences", ""))
+                sDocType = NullToZero(INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Licenced Document Types", ""))
+                sTS = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "Terminal Server", "0")
+                sTodayRunAsTrial = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "TrialSub", "")
+                slastProgramUsed = INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "LastUsed", "")
 
-                If INIRead(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", "") = "" Then
-                    INIWrite(System.IO.Path.Combine(New String() {_sELLERADefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
+                If INIRead(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", "") = "" Then
+                    INIWrite(System.IO.Path.Combine(New String() {_sBPSDefaultPath, _oLicenceBlob.PRODUCTNAME, "machine.ini"}), "Product", "AppPath", System.Windows.Forms.Application.ExecutablePath)
                 End If
             End If
 

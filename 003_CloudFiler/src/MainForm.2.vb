@@ -60,13 +60,6 @@ Partial Public Class MainForm
     Private _sMobileDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sPhoneDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sClientFolderPath As String = "" 'Used by to easily access client folder
-    'Cloud switch button used to display the Cloud product panels
-    Private _bDisplayCloudView As Boolean = False
-    Private _bDisplayIpadView As Boolean = False
-    Private _bDisplayIphoneView As Boolean = False
-    Private _bDisplayPBView As Boolean = False
-    Private _bDisplaySCMView As Boolean = False
-    Private _bDisplaySPView As Boolean = False
     Public bLoadAdminProgramm As Boolean = False 'Used to load admin interface if user has changed config files and need to master user
     Private oRegEx As Regex = New Regex("'")
     Public sScmRootNode As String = "Dashboard"

@@ -391,8 +391,8 @@ Partial Public Class MainForm
                     End If
 
                     If Not sNewFolderPath Is Nothing And Not e.Node.Tag Is Nothing Then
-                        If oScmCch Is Nothing Then
-                            oScmCch = New SCMLib.SCMCCHClass(sSCMUri, sSCMUsername, sSCMPassword)
+                        If oScmMelrilix Is Nothing Then
+                            oScmMelrilix = New SCMLib.SCMCCHClass(sSCMUri, sSCMUsername, sSCMPassword)
                         End If
 
                         Console.WriteLine(FolderTreeView.TopNode.Tag)
@@ -401,12 +401,12 @@ Partial Public Class MainForm
                         ' A non-empty id for the old name under this parent means the category
                         ' already exists, so it is renamed. Otherwise a new category is created
                         ' with the new name.
-                        If Not oScmCch.GetFolderIdFromName(FolderTreeView.TopNode.Text, sOldFolderPath, sParentCatId) = "" Then 'Update
-                            iResult = oScmCch.UpdateCategory(FolderTreeView.TopNode.Tag, e.Node.Tag, sNewFolderPath, e.Node.Parent.Tag)
+                        If Not oScmMelrilix.GetFolderIdFromName(FolderTreeView.TopNode.Text, sOldFolderPath, sParentCatId) = "" Then 'Update
+                            iResult = oScmMelrilix.UpdateCategory(FolderTreeView.TopNode.Tag, e.Node.Tag, sNewFolderPath, e.Node.Parent.Tag)
                             Console.WriteLine(iResult)
                             Exit Sub
                         Else
-                            iResult = oScmCch.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewFolderPath, String.Empty, e.Node.Parent.Tag)
+                            iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewFolderPath, String.Empty, e.Node.Parent.Tag)
                             Console.WriteLine(iResult)
                             Exit Sub
                         End If
@@ -437,7 +437,7 @@ Partial Public Class MainForm
                                     sNewNameCat = sOldFolderPath & "(" & iCounter & ")"
                                 End If
                             End If
-                            If Not oScmCch.GetFolderIdFromName(FolderTreeView.TopNode.Tag, sNewNameCat, sParentCatId) = "" Then
+                            If Not oScmMelrilix.GetFolderIdFromName(FolderTreeView.TopNode.Tag, sNewNameCat, sParentCatId) = "" Then
                                 iCounter += 1
                             Else
                                 bCheckNameExists = False
@@ -445,7 +445,7 @@ Partial Public Class MainForm
                         Loop
                         ' The category is created under the parent's id using the free name found
                         ' above.
-                        iResult = oScmCch.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewNameCat, String.Empty, e.Node.Parent.Tag)
+                        iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewNameCat, String.Empty, e.Node.Parent.Tag)
                         Console.WriteLine(iResult)
                         e.Node.EndEdit(True)
                         Exit Sub

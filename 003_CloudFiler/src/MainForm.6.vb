@@ -179,7 +179,7 @@ Partial Public Class MainForm
                                 If FileProfileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                                     'Check if we are connected
-                                    If Not oScmCch Is Nothing Then
+                                    If Not oScmMelrilix Is Nothing Then
 
                                         'Test if email notification is activated
                                         If sSCMNotification = SCMNOTIFICATIONS.ALWAYS Then
@@ -210,7 +210,7 @@ Partial Public Class MainForm
                                         writeReport("Uploading file to the CCH Portal... please wait!", 0)
 
                                         'Upload the file
-                                        If oScmCch.UploadFile(oFile.FullName, _
+                                        If oScmMelrilix.UploadFile(oFile.FullName, _
                                                            oDestNode.Tag, _
                                                            oSCMNodes.Tag, _
                                                            Replace(_sSelectedFilenameToCopy, oFile.Extension, ""), _

@@ -978,6 +978,36 @@ Partial Public Class SharepointClass
 
     End Sub
 
+    ''' <summary>
+    ''' Connects with the stored site details (the SharePoint settings read at start-up).
+    ''' </summary>
+    Friend Function ConnectToSharepoint() As Boolean
+        Return ConnectToSharepoint(sSPSiteUri, sSPUsername, sSPPassword)
+    End Function
+
+    ''' <summary>
+    ''' Creates the client context for the site with the user's credentials and loads its web;
+    ''' ISCONNECTED tells whether that succeeded.
+    ''' </summary>
+    Friend Function ConnectToSharepoint(ByVal inURI As String, ByVal inUser As String, ByVal inPassword As String) As Boolean
+        _ConnectToSharePoint = False
+        Try
+            sSPSiteURI = inURI
+            sSiteUname = inUser
+            sSitePassword = inPassword
+            _oClientContext = New ClientContext(inURI)
+            _oClientContext.Credentials = New NetworkCredential(inUser, inPassword)
+            _oClientWeb = _oClientContext.Web
+            _oClientContext.Load(_oClientWeb)
+            _oClientContext.ExecuteQuery()
+            _ConnectToSharePoint = True
+        Catch ex As Exception
+            System.Console.WriteLine("Sharepoint - ConnectToSharepoint error..." & ex.Message)
+            _oClientContext = Nothing
+        End Try
+        Return _ConnectToSharePoint
+    End Function
+
 #End Region
 
 #End Region
