@@ -30,7 +30,4 @@ End Class
 
 Public Class MsOnlineClaimsHelper
 End Class
-
-Public Class FormsAuthenticationLoginInfo
-End Class
 End Namespace
