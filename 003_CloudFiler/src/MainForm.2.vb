@@ -242,11 +242,13 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' The wait spins on the UI thread with no pause, so another thread must set
-            ' bApplicationCanLoad or bApplicationError. An error ends the wait, and loading
-            ' carries on anyway.
+            ' The wait runs on the UI thread, so another thread must set bApplicationCanLoad or
+            ' bApplicationError. It keeps handling messages, since the splash screen, whose check
+            ' reports its progress through Invoke, can share this thread. An error ends the wait,
+            ' and loading carries on anyway.
             Do While bApplicationError OrElse bApplicationCanLoad = False
                 If bApplicationError = True Then Exit Do
+                Application.DoEvents()
             Loop
 
             'Ver 2.6.2 Get windows user information
