@@ -1,0 +1,106 @@
+// Stands in for the iManage WorkSite server (ManDMS and its sessions, databases, folders and documents),
+// which can't be had here: a folder store. A server is a folder under IMANAGE_ROOT (default: the local
+// application data folder's IManage); its users.txt holds "user<TAB>password" lines, its subfolders are the
+// databases, their folders the folders and their files the documents, whose profile fields a
+// "<file>.profile" beside it holds as "imProfileCustom1=value" lines.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+
+namespace IManage
+{
+    public class ManDMS
+    {
+        public IManSessions Sessions { get; } = new IManSessions();
+        public IManProfileSearchParameters CreateProfileSearchParameters() => new IManProfileSearchParameters();
+    }
+
+    public class IManSessions
+    {
+        readonly List<IManSession> sessions = new List<IManSession>();
+        public IManSession Add(string serverName) { var s = new IManSession(serverName); sessions.Add(s); return s; }
+    }
+
+    public class IManSession
+    {
+        internal readonly string Folder;
+        internal IManSession(string serverName)
+        {
+            var root = Environment.GetEnvironmentVariable("IMANAGE_ROOT");
+            if (string.IsNullOrEmpty(root)) root = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "IManage");
+            Folder = Path.Combine(root, serverName ?? "");
+        }
+        public bool Connected { get; private set; }
+        public void Login(string userID, string password)
+        {
+            var users = Path.Combine(Folder, "users.txt");
+            if (!File.Exists(users)) throw new IOException("No WorkSite server at " + Folder);
+            Connected = File.ReadLines(users).Any(l => l == userID + "\t" + password);
+        }
+        public void Logout() { Connected = false; }
+    }
+
+    public class IManProfileSearchParameters : IEnumerable<KeyValuePair<imProfileAttributeID, string>>
+    {
+        readonly Dictionary<imProfileAttributeID, string> values = new Dictionary<imProfileAttributeID, string>();
+        public void Add(imProfileAttributeID attributeID, string value) { values[attributeID] = value; }
+        public IEnumerator<KeyValuePair<imProfileAttributeID, string>> GetEnumerator() => values.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+    }
+
+    public class IManDatabase
+    {
+        readonly string folder;
+        internal IManDatabase(string folder) { this.folder = folder; }
+        // Documents anywhere in the database (or only at its top when searchSubfolders is false) whose
+        // profile holds every searched value.
+        public IManContents SearchDocuments(IManProfileSearchParameters parameters, bool searchSubfolders)
+        {
+            var files = Directory.EnumerateFiles(folder, "*", searchSubfolders ? SearchOption.AllDirectories : SearchOption.TopDirectoryOnly)
+                .Where(f => !f.EndsWith(".profile", StringComparison.OrdinalIgnoreCase) && f != Path.Combine(folder, "users.txt"));
+            return new IManContents(files.Select(f => new IManDocument(f)).Where(d => parameters.All(p => d.Profile(p.Key) == p.Value)).ToList());
+        }
+    }
+
+    public class IManDocument
+    {
+        readonly string file;
+        internal IManDocument(string file) { this.file = file; }
+        public string Name => Path.GetFileName(file);
+        internal string Profile(imProfileAttributeID id)
+        {
+            var profile = file + ".profile";
+            var line = File.Exists(profile) ? File.ReadLines(profile).FirstOrDefault(l => l.StartsWith(id + "=")) : null;
+            return line?.Substring(id.ToString().Length + 1);
+        }
+    }
+
+    public class IManContents : IEnumerable<IManDocument>
+    {
+        readonly List<IManDocument> items;
+        internal IManContents(List<IManDocument> items) { this.items = items; }
+        public int Count => items.Count;
+        public IManDocument ItemByIndex(int index) => items[index - 1];
+        public IEnumerator<IManDocument> GetEnumerator() => items.GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+    }
+
+    public class IManFolder
+    {
+        readonly string folder;
+        internal IManFolder(string folder) { this.folder = folder; }
+        public string Name => Path.GetFileName(folder);
+        public IManFolders SubFolders => new IManFolders(folder);
+    }
+
+    // Items are indexed from 1 to Count, by name.
+    public class IManFolders
+    {
+        readonly string[] folders;
+        internal IManFolders(string parent) { folders = Directory.GetDirectories(parent).OrderBy(d => d, StringComparer.OrdinalIgnoreCase).ToArray(); }
+        public int Count => folders.Length;
+        public IManFolder ItemByIndex(int index) => new IManFolder(folders[index - 1]);
+    }
+}
