@@ -333,9 +333,9 @@ Partial Public Class MainForm
             End If
 
             ' Runs on every path that reaches here, including after Close has been requested
-            ' above.
+            ' above; a form already closed is not maximised, since that would show it again.
             AddHandlerToButtonControl(Panel1)
-            WindowState = FormWindowState.Maximized
+            If Not IsDisposed Then WindowState = FormWindowState.Maximized
         Catch ex As Exception
             writeReport("MainForm_Load - Error: " & ex.Message, -1)
         End Try

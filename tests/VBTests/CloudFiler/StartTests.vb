@@ -13,9 +13,11 @@ Namespace CloudFilerApp
         ''' </summary>
         <Fact>
         Public Sub RefusedLicenceShowsTheDialogAndCancelEndsWithoutTheMainWindow()
-            Dim oServer As Net.HttpListener = LicenceServer.Program.Start(18731)
             Dim sBase As String = AppDomain.CurrentDomain.BaseDirectory
-            Dim oDomain As AppDomain = AppDomain.CreateDomain("CloudFiler", Nothing, New AppDomainSetup With {.ApplicationBase = sBase, .ConfigurationFile = Path.Combine(sBase, "CloudFiler.exe.config")})
+            Dim sConfig As String = Path.Combine(sBase, "CloudFiler.exe.config")
+            ' The stand-in listens where the program's configuration points AppSoap.
+            Dim oServer As Net.HttpListener = LicenceServer.Program.Start(New Uri(Xml.Linq.XDocument.Load(sConfig).Descendants("value").First().Value).Port)
+            Dim oDomain As AppDomain = AppDomain.CreateDomain("CloudFiler", Nothing, New AppDomainSetup With {.ApplicationBase = sBase, .ConfigurationFile = sConfig})
             Try
                 Dim oRun As StartRun = CType(oDomain.CreateInstanceAndUnwrap(GetType(StartRun).Assembly.FullName, GetType(StartRun).FullName), StartRun)
                 Assert.Equal("licence dialog, cancelled, ended, registration cancelled, main window never shown", oRun.Run())
@@ -34,10 +36,10 @@ Namespace CloudFilerApp
         Inherits MarshalByRefObject
 
         Public Function Run() As String
-            Dim sSeen As New List(Of String), bMainShown As Boolean, bDone As Boolean
+            Dim sSeen As New List(Of String), bMainShown As Boolean, bDone As Boolean, oWatched As Form = Nothing
             Dim oProgram As Assembly = GetType(Global.CloudFiler.MainForm).Assembly
             Dim oMain As New Threading.Thread(Sub()
-                                                  oProgram.EntryPoint.Invoke(Nothing, New Object() {New String() {}})
+                                                  AppDomain.CurrentDomain.ExecuteAssembly(oProgram.Location)
                                                   bDone = True
                                               End Sub)
             oMain.SetApartmentState(Threading.ApartmentState.STA)
@@ -47,11 +49,17 @@ Namespace CloudFilerApp
                 Threading.Thread.Sleep(100)
                 Try
                     For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If TypeOf oForm Is Global.CloudFiler.MainForm AndAlso oForm.Visible Then bMainShown = True
+                        If TypeOf oForm Is Global.CloudFiler.MainForm AndAlso oWatched Is Nothing Then
+                            oWatched = oForm
+                            AddHandler oForm.Shown, Sub() bMainShown = oForm.Visible AndAlso Not oForm.IsDisposed
+                        End If
                         If TypeOf oForm Is AppSoap.LicenceDialog AndAlso oForm.Visible AndAlso Not sSeen.Contains("licence dialog") Then
                             sSeen.Add("licence dialog")
                             oForm.Invoke(Sub() CType(oForm.Controls.Find("Cancel_Button", True)(0), Button).PerformClick())
                             sSeen.Add("cancelled")
+                        ElseIf oForm.Modal AndAlso Not TypeOf oForm Is AppSoap.LicenceDialog Then
+                            sSeen.Add("message: " & String.Join(" ", oForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                            oForm.Invoke(Sub() oForm.Close())
                         End If
                     Next
                 Catch ex As InvalidOperationException
