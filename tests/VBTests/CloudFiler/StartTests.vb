@@ -14,9 +14,11 @@ Namespace CloudFilerApp
         <Fact>
         Public Sub RefusedLicenceShowsTheDialogAndCancelEndsWithoutTheMainWindow()
             Dim sBase As String = AppDomain.CurrentDomain.BaseDirectory
-            Dim sConfig As String = Path.Combine(sBase, "CloudFiler.exe.config")
-            ' The stand-in listens where the program's configuration points AppSoap.
-            Dim oServer As Net.HttpListener = LicenceServer.Program.Start(New Uri(Xml.Linq.XDocument.Load(sConfig).Descendants("value").First().Value).Port)
+            ' The program's configuration, with AppSoap pointed at the stand-in on a free port.
+            Dim iPort As Integer = LicenceServer.Program.FreePort()
+            Dim sConfig As String = Path.Combine(Path.GetTempPath(), "CloudFiler.exe.config")
+            File.WriteAllText(sConfig, Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(sBase, "CloudFiler.exe.config")), "127\.0\.0\.1:\d+", "127.0.0.1:" & iPort))
+            Dim oServer As Net.HttpListener = LicenceServer.Program.Start(iPort)
             Dim oDomain As AppDomain = AppDomain.CreateDomain("CloudFiler", Nothing, New AppDomainSetup With {.ApplicationBase = sBase, .ConfigurationFile = sConfig})
             Try
                 Dim oRun As StartRun = CType(oDomain.CreateInstanceAndUnwrap(GetType(StartRun).Assembly.FullName, GetType(StartRun).FullName), StartRun)
