@@ -355,12 +355,12 @@ Partial Public Class Form1
                 If iUseSP = 1 Then
                     TextBoxSiteURI.Enabled = True
                     TextBoxSPUsername.Enabled = True
-                    TextBoxSCMPassword.Enabled = True
+                    TextBoxSPPassword.Enabled = True
                     TextBoxSPRootFolder.Enabled = True
                 Else
                     TextBoxSiteURI.Enabled = False
                     TextBoxSPUsername.Enabled = False
-                    TextBoxSCMPassword.Enabled = False
+                    TextBoxSPPassword.Enabled = False
                     TextBoxSPRootFolder.Enabled = False
                 End If
 

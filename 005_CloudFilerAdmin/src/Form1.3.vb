@@ -410,7 +410,7 @@ Partial Public Class Form1
 
                     Case "sppassword"
                         TextBoxSPPassword.Text = DecodeText(streader.Item("cfValue").ToString)
-                        sSPRootFolder = TextBoxSPPassword.Text
+                        sSPPassword = TextBoxSPPassword.Text
 
                     Case "spcustomrootfoldercheck"
 
@@ -439,7 +439,7 @@ Partial Public Class Form1
                         End If
                     Case "filesiteserver"
                         TextBoxFileSiteServer.Text = streader.Item("cfValue").ToString
-                        sFileServerName = TextBoxFileSiteServer.Text
+                        sFileSiteServer = TextBoxFileSiteServer.Text
                     Case "filesitedatabase"
                         TextBoxFileSiteDMS.Text = streader.Item("cfValue").ToString
                         sFileSiteDatabase = TextBoxFileSiteDMS.Text

@@ -163,13 +163,10 @@ Partial Public Class Form1
             reader.Close()
 
             If bExsisting = True Then
-                ' SelectedItem is Nothing when no view is chosen, and .ToString then throws. The
-                ' catch shows the message, but the settings already written stay saved and none of
-                ' the later ones are written.
-                oSystemSettingCmd.CommandText = "UPDATE [" & valueTable & "] SET [value]='" + Replace(cbCloudDefaultView.SelectedItem.ToString, "'", "''") + "'WHERE [headerId]=(SELECT [" & headerTable & "].[ID] FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultCloudView'))"
+                oSystemSettingCmd.CommandText = "UPDATE [" & valueTable & "] SET [value]='" + Replace(CStr(cbCloudDefaultView.SelectedItem), "'", "''") + "'WHERE [headerId]=(SELECT [" & headerTable & "].[ID] FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultCloudView'))"
                 oSystemSettingCmd.ExecuteNonQuery()
             Else
-                oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(cbCloudDefaultView.SelectedItem.ToString, "'", "''") + "' FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultCloudView')"
+                oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(CStr(cbCloudDefaultView.SelectedItem), "'", "''") + "' FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultCloudView')"
                 oSystemSettingCmd.ExecuteNonQuery()
             End If
 
@@ -182,10 +179,10 @@ Partial Public Class Form1
             reader.Close()
 
             If bExsisting = True Then
-                oSystemSettingCmd.CommandText = "UPDATE [" & valueTable & "] SET [value]='" + Replace(cbIntegrationDefaultView.SelectedItem.ToString, "'", "''") + "'WHERE [headerId]=(SELECT [" & headerTable & "].[ID] FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultIntegrationView'))"
+                oSystemSettingCmd.CommandText = "UPDATE [" & valueTable & "] SET [value]='" + Replace(CStr(cbIntegrationDefaultView.SelectedItem), "'", "''") + "'WHERE [headerId]=(SELECT [" & headerTable & "].[ID] FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultIntegrationView'))"
                 oSystemSettingCmd.ExecuteNonQuery()
             Else
-                oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(cbIntegrationDefaultView.SelectedItem.ToString, "'", "''") + "' FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultIntegrationView')"
+                oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(CStr(cbIntegrationDefaultView.SelectedItem), "'", "''") + "' FROM [" & headerTable & "]WHERE LCASE([" & headerTable & "].[value])=LCASE('DefaultIntegrationView')"
                 oSystemSettingCmd.ExecuteNonQuery()
             End If
 

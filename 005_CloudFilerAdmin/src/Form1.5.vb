@@ -304,21 +304,21 @@ Partial Public Class Form1
             "Please only select the top level only"
         ToolTipHelp.Show(sToolTipMessage, PictureBoxClientFolder, 5000)
     End Sub
-    Private Sub PictureBoxPortalURL_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBoxPortalURL_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxPortalURL.MouseClick
         sToolTipMessage = "Portal Practice Login, provided when you registered with portal provider"
         ToolTipHelp.Show(sToolTipMessage, PictureBoxPortalURL, 5000)
     End Sub
-    Private Sub PictureBoxTabletFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBoxTabletFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxTabletFolder.MouseClick
         sToolTipMessage = "Tablet device sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
         ToolTipHelp.Show(sToolTipMessage, PictureBoxTabletFolder, 5000)
     End Sub
-    Private Sub PictureBoxSmartPhoneFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBoxSmartPhoneFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxSmartPhoneFolder.MouseClick
         sToolTipMessage = "Smart phone sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
         ToolTipHelp.Show(sToolTipMessage, PictureBoxSmartPhoneFolder, 5000)
     End Sub
-    Private Sub PictureBoxCloudFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBoxCloudFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxCloudFolder.MouseClick
         sToolTipMessage = "Cloud sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
         ToolTipHelp.Show(sToolTipMessage, PictureBoxCloudFolder, 5000)

@@ -38,7 +38,7 @@ Partial Public Class Form1
     ''' an empty last segment. Element 0 always exists because Split returns at least one item.
     ''' </summary>
     Private sConfigPath As String = _
-                                System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\ELLERA\" & _
+                                System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\MELRILIX\" & _
                                 Microsoft.VisualBasic.Trim(Split(My.Application.Info.ProductName, "V")(0))
     ''' <summary>
     ''' Bare file names. They carry no folder of their own.
