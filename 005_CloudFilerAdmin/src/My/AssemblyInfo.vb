@@ -10,3 +10,4 @@ Imports System.Runtime.InteropServices
 <Assembly: ComVisible(False)>
 <Assembly: AssemblyVersion("4.0.0.10")>
 <Assembly: AssemblyFileVersion("4.0.0.10")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("VBTests")>

@@ -1,0 +1,265 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CloudFilerAdmin
+Imports Xunit
+
+Namespace Admin
+    ''' <summary>
+    ''' The sample client-list DSN CFClients (stubs/odbc/setup-dsn.sh: the SQL Server driver stand-in
+    ''' over a SQLite database), registered for the run and removed after it.
+    ''' </summary>
+    Public Class OdbcSample
+        Implements IDisposable
+        Public Sub New()
+            Dim sRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
+            Using p As Process = Process.Start(New ProcessStartInfo("sh", String.Format("""{0}"" CFClients ""{1}""", Path.Combine(sRoot, "stubs", "odbc", "setup-dsn.sh"), Path.Combine(Path.GetTempPath(), "cfadmin-clients.db"))) With {.UseShellExecute = False})
+                p.WaitForExit()
+                Assert.Equal(0, p.ExitCode)
+            End Using
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Process.Start(New ProcessStartInfo("odbcinst", "-u -s -l -n CFClients") With {.UseShellExecute = False}).WaitForExit()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Answers the modal dialogs a handler opens: message boxes (Yes/OK unless told otherwise) and
+    ''' folder pickers (the next queued folder), and keeps the message texts.
+    ''' </summary>
+    Friend Class Dialogs
+        Implements IDisposable
+        Public ReadOnly Seen As New List(Of String)
+        Private ReadOnly _oTimer As New Timer With {.Interval = 50}
+        Private ReadOnly _oFolders As New Queue(Of String)
+        Private ReadOnly _oAnswers As New Queue(Of DialogResult)
+
+        Sub New(Optional sFolders() As String = Nothing, Optional oAnswers() As DialogResult = Nothing)
+            If sFolders IsNot Nothing Then Array.ForEach(sFolders, AddressOf _oFolders.Enqueue)
+            If oAnswers IsNot Nothing Then Array.ForEach(oAnswers, AddressOf _oAnswers.Enqueue)
+            AddHandler _oTimer.Tick, AddressOf Answer
+            _oTimer.Start()
+        End Sub
+
+        Private Sub Answer(sender As Object, e As EventArgs)
+            For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                If Not oForm.Modal Then Continue For
+                Dim oOwner As Object = Field(oForm, "owner")
+                If TypeOf oOwner Is FolderBrowserDialog Then
+                    SetField(oOwner, "selectedPath", _oFolders.Dequeue())
+                    oForm.DialogResult = DialogResult.OK
+                Else
+                    Seen.Add(CStr(Field(oForm, "msgbox_text")))
+                    Dim bYesNo As Boolean = CInt(Field(oForm, "msgbox_buttons")) = MessageBoxButtons.YesNo
+                    oForm.DialogResult = If(Not bYesNo, DialogResult.OK, If(_oAnswers.Count > 0, _oAnswers.Dequeue(), DialogResult.Yes))
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _oTimer.Dispose()
+        End Sub
+    End Class
+
+    Friend Module Reach
+        Friend Function Field(o As Object, sName As String) As Object
+            Dim t As Type = o.GetType()
+            While t IsNot Nothing
+                Dim f As FieldInfo = t.GetField(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+                If f IsNot Nothing Then Return f.GetValue(o)
+                t = t.BaseType
+            End While
+            Return Nothing
+        End Function
+        Friend Sub SetField(o As Object, sName As String, oValue As Object)
+            o.GetType().GetField(sName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(o, oValue)
+        End Sub
+        ''' <summary>Runs one of Form1's own handlers or routines.</summary>
+        Friend Function Run(f As Form1, sName As String, ParamArray oArgs() As Object) As Object
+            Return GetType(Form1).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, oArgs)
+        End Function
+        Friend Function NewFolder() As String
+            Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Directory.CreateDirectory(s)
+            Return s
+        End Function
+    End Module
+
+    <Collection("Cloud Filer Admin")>
+    Public Class AdminTests
+        Implements IDisposable, IClassFixture(Of OdbcSample)
+        Private ReadOnly _oForm As Form1
+        Private ReadOnly _sConfig As String
+
+        Public Sub New()
+            _oForm = New Form1()
+            _sConfig = CStr(Field(_oForm, "sConfigPath"))
+            If File.Exists(Ini()) Then File.Move(Ini(), Ini() & ".testkeep")
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _oForm.Dispose()
+            File.Delete(Ini())
+            If File.Exists(Ini() & ".testkeep") Then File.Move(Ini() & ".testkeep", Ini())
+        End Sub
+
+        ''' <summary>A settings folder with a new settings database, picked through the system settings button.</summary>
+        Private Function NewSettings(f As Form1) As String
+            Dim sFolder As String = NewFolder()
+            Using oDialogs As New Dialogs({sFolder})
+                Run(f, "ButtonDatabase_Click", Nothing, EventArgs.Empty)
+                Assert.Contains(oDialogs.Seen, Function(s) s.StartsWith("Selected folder does not contain configuration file"))
+            End Using
+            Return sFolder
+        End Function
+
+        Private Function Ini(Optional sKey As String = Nothing) As String
+            If sKey Is Nothing Then Return Path.Combine(_sConfig, "config.ini")
+            Return IniModule.INIRead(Ini(), "General", sKey, "")
+        End Function
+
+        <Fact>
+        Public Sub FolderPickers_SystemSettingsCreatesTheDatabaseInANewFolder_OthersFillTheirPaths()
+            Dim sSettings As String = NewSettings(_oForm)
+            Assert.True(File.Exists(Path.Combine(sSettings, "cpconfig.mdb")))
+            Assert.Equal(sSettings, _oForm.txtSystemSettings.Text)
+            Assert.True(_oForm.SettingsGroupBox.Enabled)
+            Assert.Equal({"None", "Directory Structure", "VALNEVIK_DM", "Interwoven", "HandiSoft", "Topdocs"}, _oForm.cbxIntegrationType.Items.Cast(Of String).ToArray())
+
+            Dim sFolders() As String = {NewFolder(), NewFolder(), NewFolder(), NewFolder()}
+            Using New Dialogs(sFolders)
+                Run(_oForm, "ButtonClientFolder_Click", Nothing, EventArgs.Empty)
+                Run(_oForm, "ButtonCloudFolder_Click", Nothing, EventArgs.Empty)
+                Run(_oForm, "ButtonTabletFolder_Click", Nothing, EventArgs.Empty)
+                Run(_oForm, "btnSmartPhonePath_Click", Nothing, EventArgs.Empty)
+            End Using
+            Assert.Equal(sFolders, {_oForm.txtDirectoryStrucPath.Text, _oForm.txtPortalPath.Text, _oForm.txtMobileDevice.Text, _oForm.txtSmartPhonePath.Text})
+        End Sub
+
+        <Fact>
+        Public Sub Start_LoadsConfigIniSettingsDatabaseDsnListAndIntegrationTypes_MissingConfigIniLeavesSettingsOff()
+            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
+            Assert.Equal("No configuration database found", _oForm.lblDatabasename.Text)
+            Assert.False(_oForm.SettingsGroupBox.Enabled)
+            Assert.Contains("CFClients", _oForm.cbxDsnName.Items.Cast(Of String))
+
+            Dim sSettings As String = NewSettings(_oForm)
+            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
+            _oForm.txtPortalPath.Text = "/tmp/cloud"
+            Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+
+            Using oAgain As New Form1()
+                Run(oAgain, "Form1_Load", Nothing, EventArgs.Empty)
+                Assert.Equal(sSettings, oAgain.txtSystemSettings.Text)
+                Assert.Equal("/tmp/cloud", oAgain.txtPortalPath.Text)
+                Assert.Equal("cpconfig.mdb", oAgain.lblDatabasename.Text)
+                Assert.Equal("Topdocs", oAgain.cbxIntegrationType.SelectedItem)
+                Assert.Equal(6, oAgain.cbxIntegrationType.Items.Count)
+                Assert.Contains("CFClients", oAgain.cbxDsnName.Items.Cast(Of String))
+            End Using
+        End Sub
+
+        <Theory>
+        <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
+        <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
+        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml(sStart As String, sPrompt As String)
+            Dim sSettings As String = NewSettings(_oForm), sClients As String = NewFolder()
+            SetField(_oForm, "bLaunchFromApplication", True)
+            SetField(_oForm, "sStartupType", sStart)
+            _oForm.cbxIntegrationType.SelectedItem = "Directory Structure"
+            _oForm.txtDirectoryStrucPath.Text = sClients
+            _oForm.txtMobileDevice.Text = "/tmp/tablet"
+            _oForm.CheckBoxUseWithClientList.Checked = True
+            _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
+            _oForm.CheckBoxUseSP.Checked = True
+            _oForm.TextBoxSPPassword.Text = "sp secret"
+            _oForm.CheckBoxInterwoven.Checked = True
+            For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
+                oBox.Text = "127.0.0.1"
+            Next
+            Using oDialogs As New Dialogs()
+                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({sPrompt}, oDialogs.Seen)
+            End Using
+
+            Assert.Equal({sSettings, sClients, "/tmp/tablet", "1"}, {Ini("systemsettings"), Ini("clientfolder"), Ini("mobiledevice"), Ini("useclientlist")})
+            Dim oControl As New Xml.XmlDocument()
+            oControl.Load(Path.Combine(sSettings, "control.xml"))
+            Assert.Equal("1", oControl.SelectSingleNode("/Config/Users/@userId").Value)
+            File.Delete(Ini())
+            Using oAgain As New Form1(), oDialogs As New Dialogs(Nothing, {DialogResult.Yes})
+                ' Without config.ini the start takes the user's rows from the settings database.
+                SetField(oAgain, "_sConfigDBFullpath", Path.Combine(sSettings, "cpconfig.mdb"))
+                Run(oAgain, "Form1_Load", Nothing, EventArgs.Empty)
+                Assert.Equal({"Directory Structure", "http://127.0.0.1/portal", sClients}, {oAgain.cbxIntegrationType.SelectedItem, oAgain.txtPortalURL.Text, oAgain.txtDirectoryStrucPath.Text})
+                Assert.True(oAgain.TextBoxSPPassword.Enabled)
+                Assert.Equal("sp secret", SharedModule.sSPPassword)
+                Assert.Equal("127.0.0.1", Field(oAgain, "sFileSiteServer"))
+                Assert.Empty(oDialogs.Seen)
+
+                ' Exit after a change asks to save; Yes writes config.ini again.
+                Run(oAgain, "ExitToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({"You have made changes on some of the settings, would you like to save them?"}, oDialogs.Seen)
+            End Using
+            Assert.Equal({sSettings, sClients}, {Ini("systemsettings"), Ini("clientfolder")})
+        End Sub
+
+        <Fact>
+        Public Sub Dsn_TestListsTablesAndFields_ClientListFieldsAddAndDelete_BrokenDsnFails()
+            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
+            _oForm.cbxDsnName.SelectedItem = "CFClients"
+            _oForm.txtDsnLogin.Text = "admin"
+            Run(_oForm, "btnTestDsn_Click", Nothing, EventArgs.Empty)
+            Assert.True(_oForm.DatabaseViewGroup.Enabled)
+            Assert.Equal({"Clients", "ClientList"}, _oForm.ComboBoxTableViews.Items.Cast(Of String).ToArray())
+
+            _oForm.ComboBoxTableViews.SelectedItem = "ClientList"
+            Assert.Equal({"ClientCode", "ClientName", "CFPath"}, _oForm.ComboBoxDBFields.Items.Cast(Of String).ToArray())
+            For Each sField As String In {"ClientCode", "ClientName"}
+                _oForm.ComboBoxDBFields.SelectedItem = sField
+                Run(_oForm, "btnClientListAddField_Click", Nothing, EventArgs.Empty)
+            Next
+            _oForm.ListBoxClientList.SelectedItem = "ClientCode"
+            Run(_oForm, "btnClientListDel_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"ClientName"}, _oForm.ListBoxClientList.Items.Cast(Of String).ToArray())
+
+            ' A listed DSN that unixODBC doesn't know.
+            _oForm.cbxDsnName.Items.Add("CFBroken")
+            _oForm.cbxDsnName.SelectedItem = "CFBroken"
+            Using oDialogs As New Dialogs()
+                Run(_oForm, "btnTestDsn_Click", Nothing, EventArgs.Empty)
+                Assert.Single(oDialogs.Seen, Function(s) s.StartsWith("Test DSN Error: "))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub IntegrationType_ChosenByMouseSetsItsOptions()
+            NewSettings(_oForm)
+            Run(_oForm, "cbxIntegrationType_MouseClick", Nothing, Nothing)
+            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
+            Assert.True(_oForm.TextBoxTopdocsKey.Enabled)
+            Assert.Equal("DSN setup is MANDATORY for this module", _oForm.lblModuleSupported.Text)
+
+            SetField(_oForm, "sFileServerName", "127.0.0.1")
+            Run(_oForm, "cbxIntegrationType_MouseClick", Nothing, Nothing)
+            _oForm.cbxIntegrationType.SelectedItem = "VALNEVIK_DM"
+            Assert.False(_oForm.TextBoxTopdocsKey.Enabled)
+            Assert.True(_oForm.GroupBoxFileStore.Enabled)
+            Assert.Equal("127.0.0.1", _oForm.TextBoxFileStoreServer.Text)
+        End Sub
+
+        <Fact>
+        Public Sub HelpTooltips_ShowOnClick()
+            Using New Dialogs()
+                _oForm.Show()
+            End Using
+            For Each oHelp As PictureBox In {_oForm.PictureBoxCloudFolder, _oForm.PictureBoxHelpDatabase, _oForm.PictureBoxSmartPhoneFolder}
+                GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oHelp, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                Dim oTip As Control = CType(Field(_oForm.ToolTipHelp, "tooltip_window"), Control)
+                Assert.True(oTip.Visible)
+                Assert.Equal(CStr(Field(_oForm, "sToolTipMessage")), oTip.Text)
+            Next
+            Assert.StartsWith("Smart phone sync folder", CStr(Field(_oForm, "sToolTipMessage")))
+        End Sub
+    End Class
+End Namespace
