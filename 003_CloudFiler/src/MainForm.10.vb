@@ -148,9 +148,9 @@ Partial Public Class MainForm
                 End If
             ElseIf Not sDsn = "" And Not sDsnLogin = "" Then
                 'Get the data source and use the data view file to prepare the infomation needed
-                sParam = "DSN=" & sDsn & "; Uid=" & sDsnLogin & "; Pwd=" & sDsnPassword
-
-                Dim oSourceConnection As OdbcConnection = New OdbcConnection(sParam)
+                ' The connection string goes straight to the connection: sParam keeps the
+                ' command-line argument, which is read later as a path or client name.
+                Dim oSourceConnection As OdbcConnection = New OdbcConnection("DSN=" & sDsn & "; Uid=" & sDsnLogin & "; Pwd=" & sDsnPassword)
                 Dim oSourceCommand As OdbcCommand = New OdbcCommand()
 
                 SetStatusLabel("Optimising search using database connections ... please wait!")

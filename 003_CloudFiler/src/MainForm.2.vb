@@ -86,9 +86,10 @@ Partial Public Class MainForm
 
             'These are preview initialisation object
             Try
-                ' Attaches to a running Word instance when one exists. Any failure here leaves
-                ' oWordApp as it was, and the form still loads without Word previews.
-                oWordApp = CType(GetObject(, "Word.Application"), Microsoft.Office.Interop.Word.Application)
+                ' GetObject with an empty path starts Word by its ProgId (a bare GetObject only
+                ' attaches to a running Word and throws when none runs, before CreateObject).
+                ' Any failure here leaves oWordApp as it was, and the form still loads.
+                oWordApp = CType(GetObject("", "Word.Application"), Microsoft.Office.Interop.Word.Application)
                 If oWordApp Is Nothing Then
                     oWordApp = CType(CreateObject("Word.Application"), Microsoft.Office.Interop.Word.Application)
                     If oWordApp Is Nothing Then
@@ -103,7 +104,7 @@ Partial Public Class MainForm
 
             Try
                 ' Same pattern as Word; a failure leaves oExcelApp as it was.
-                oExcelApp = CType(GetObject(, "Excel.Application"), Microsoft.Office.Interop.Excel.Application)
+                oExcelApp = CType(GetObject("", "Excel.Application"), Microsoft.Office.Interop.Excel.Application)
                 If oExcelApp Is Nothing Then
                     oExcelApp = CType(CreateObject("Excel.Application"), Microsoft.Office.Interop.Excel.Application)
                     If oExcelApp Is Nothing Then

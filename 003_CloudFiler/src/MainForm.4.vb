@@ -346,14 +346,13 @@ Partial Public Class MainForm
         Dim lDirectoryFiles As DirectoryInfo
         Dim lFiles As System.IO.FileInfo
         lName = ""
-        ' Both sides of And are always evaluated, so CheckJalvoNix runs even when the folder
-        ' exists. This branch is taken only when the staging folder is missing and
-        ' CheckJalvoNix returns True. Otherwise the Else path disables the button, and the
-        ' global node is set to Nothing.
+        ' The tree is built whenever Paper Buster is installed (CheckJalvoNix); a missing staging
+        ' folder is created first. Otherwise the Else path disables the button, and the global
+        ' node is set to Nothing.
         Try
             '//JalvoNix files are in the staging folder, so you can read, but don't go in the
             '//create path 
-            If Not Directory.Exists(inRootPath) And CheckJalvoNix() Then
+            If CheckJalvoNix() Then
                 ' Each pass appends one segment and creates that prefix if it is missing. For
                 ' example, C:\Data\Scan gives C:\, then C:\Data\, then C:\Data\Scan, with no
                 ' trailing backslash on the last segment.

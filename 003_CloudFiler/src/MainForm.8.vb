@@ -1112,6 +1112,14 @@ Partial Public Class MainForm
 
     End Sub
 
+    ''' <summary>
+    ''' The drag starts here, from the client's document tree: the destination tree's DragDrop
+    ''' files _sSelectedFileToCopy, the document last clicked in this tree.
+    ''' </summary>
+    Private Sub DocumentDataTreeView_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles DocumentDataTreeView.ItemDrag
+        DocumentDataTreeView.DoDragDrop(e.Item, DragDropEffects.Copy)
+    End Sub
+
 #End Region
 
 End Class

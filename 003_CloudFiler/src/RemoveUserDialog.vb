@@ -27,8 +27,9 @@ Public Class RemoveUserDialog
             If MsgBox("This will remove the selected User(s) from the list permanently including any setting under it" & vbNewLine & _
                      "proceed?", MsgBoxStyle.Critical Or MsgBoxStyle.OkCancel, "Confirm deletion") = MsgBoxResult.Ok Then
                 ' An empty result from config.ini means the base path is missing, and throwing
-                ' sends the message to the catch below.
-                Dim sBasePath As String = IniModule.INIRead(FriendModule._sConfigDefaultPath & "\config.ini", "General", "nimbus", "")
+                ' sends the message to the catch below. control.xml lives in the systemsettings
+                ' folder, where the splash registers seats (the old nimbus key is the cloud folder).
+                Dim sBasePath As String = IniModule.INIRead(FriendModule._sConfigDefaultPath & "\config.ini", "General", "systemsettings", "")
                 If sBasePath = "" Then Throw New Exception("Configuration path not found, or you don't have access to the directory")
                 For Each lstItem As ListViewItem In ListViewUsers.SelectedItems
                     Dim iId As Integer = CInt(lstItem.Text)
@@ -57,7 +58,7 @@ Public Class RemoveUserDialog
             ' The list is cleared before reading, so each reload replaces the rows rather than
             ' appending to them.
             ListViewUsers.Items.Clear()
-            Dim sBasePath As String = IniModule.INIRead(FriendModule._sConfigDefaultPath & "\config.ini", "General", "nimbus", "")
+            Dim sBasePath As String = IniModule.INIRead(FriendModule._sConfigDefaultPath & "\config.ini", "General", "systemsettings", "")
             If sBasePath = "" Then Throw New Exception("Configuration path not found, or you don't have access to the directory")
             Dim iMaxNode As Integer = XmlModule.GetMaxNumberOfNode(sBasePath & "\control.xml", "Config")
             ' Rows are numbered 1 to the node count, and each number is also the userId passed to
