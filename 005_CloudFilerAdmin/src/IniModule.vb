@@ -5,6 +5,13 @@ Module IniModule
     ByVal lpKeyName As String, _
     ByVal lpString As String, _
     ByVal lpFileName As String) As Integer
+    ' The same call with a null value, which deletes the key: Mono can't hand on a String that is Nothing.
+    Private Declare Unicode Function WritePrivateProfileString _
+    Lib "kernel32" Alias "WritePrivateProfileStringW" _
+    (ByVal lpApplicationName As String, _
+    ByVal lpKeyName As String, _
+    ByVal lpString As IntPtr, _
+    ByVal lpFileName As String) As Integer
     Private Declare Unicode Function GetPrivateProfileString _
     Lib "kernel32" Alias "GetPrivateProfileStringW" _
     (ByVal lpApplicationName As String, _
@@ -37,9 +44,8 @@ Module IniModule
         End Try
     End Sub
     Public Sub INIDelete(ByVal INIPath As String, ByVal SectionName As String, ByVal KeyName As String, ByVal KeyValue As String)
-        Dim sKeyValue As String = Nothing
         ' A null value makes the API delete the key.
-        WritePrivateProfileString(SectionName, KeyName, sKeyValue, INIPath)
+        WritePrivateProfileString(SectionName, KeyName, IntPtr.Zero, INIPath)
     End Sub
 
 End Module

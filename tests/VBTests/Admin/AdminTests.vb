@@ -33,6 +33,7 @@ Namespace Admin
         Private ReadOnly _oTimer As New Timer With {.Interval = 50}
         Private ReadOnly _oFolders As New Queue(Of String)
         Private ReadOnly _oAnswers As New Queue(Of DialogResult)
+        Private ReadOnly _oShown As New HashSet(Of Form), _oAnswered As New HashSet(Of Form)
 
         Sub New(Optional sFolders() As String = Nothing, Optional oAnswers() As DialogResult = Nothing)
             If sFolders IsNot Nothing Then Array.ForEach(sFolders, AddressOf _oFolders.Enqueue)
@@ -43,7 +44,8 @@ Namespace Admin
 
         Private Sub Answer(sender As Object, e As EventArgs)
             For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If Not oForm.Modal Then Continue For
+                ' A dialog is answered on the tick after the one that first sees it shown.
+                If Not oForm.Modal OrElse Not oForm.Visible OrElse _oShown.Add(oForm) OrElse Not _oAnswered.Add(oForm) Then Continue For
                 Dim oOwner As Object = Field(oForm, "owner")
                 If TypeOf oOwner Is FolderBrowserDialog Then
                     SetField(oOwner, "selectedPath", _oFolders.Dequeue())
@@ -90,17 +92,19 @@ Namespace Admin
         Implements IDisposable, IClassFixture(Of OdbcSample)
         Private ReadOnly _oForm As Form1
         Private ReadOnly _sConfig As String
+        Private ReadOnly _bKept As Byte()
 
         Public Sub New()
             _oForm = New Form1()
             _sConfig = CStr(Field(_oForm, "sConfigPath"))
-            If File.Exists(Ini()) Then File.Move(Ini(), Ini() & ".testkeep")
+            If File.Exists(Ini()) Then _bKept = File.ReadAllBytes(Ini())
+            File.Delete(Ini())
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _oForm.Dispose()
             File.Delete(Ini())
-            If File.Exists(Ini() & ".testkeep") Then File.Move(Ini() & ".testkeep", Ini())
+            If _bKept IsNot Nothing Then File.WriteAllBytes(Ini(), _bKept)
         End Sub
 
         ''' <summary>A settings folder with a new settings database, picked through the system settings button.</summary>
@@ -207,6 +211,7 @@ Namespace Admin
         <Fact>
         Public Sub Dsn_TestListsTablesAndFields_ClientListFieldsAddAndDelete_BrokenDsnFails()
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
+            NewSettings(_oForm)
             _oForm.cbxDsnName.SelectedItem = "CFClients"
             _oForm.txtDsnLogin.Text = "admin"
             Run(_oForm, "btnTestDsn_Click", Nothing, EventArgs.Empty)
