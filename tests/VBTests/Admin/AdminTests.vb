@@ -167,6 +167,7 @@ Namespace Admin
         <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
         <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
         Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml(sStart As String, sPrompt As String)
+            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Dim sSettings As String = NewSettings(_oForm), sClients As String = NewFolder()
             SetField(_oForm, "bLaunchFromApplication", True)
             SetField(_oForm, "sStartupType", sStart)
