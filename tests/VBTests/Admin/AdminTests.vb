@@ -210,6 +210,34 @@ Namespace Admin
         End Sub
 
         <Fact>
+        Public Sub CloudFilersLoadSystemSettingReadsBackWhatTheAdminSaved()
+            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
+            Dim sSettings As String = NewSettings(_oForm)
+            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
+            _oForm.chkAlwaysShowFile.Checked = True
+            _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
+            _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
+            _oForm.TextBoxSPPassword.Text = "sp secret"
+            _oForm.CheckBoxInterwoven.Checked = True
+            For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
+                oBox.Text = "127.0.0.1"
+            Next
+            Using New Dialogs()
+                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+            End Using
+
+            Dim oFriend As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
+            Dim oField As Func(Of String, FieldInfo) = Function(s) oFriend.GetField(s, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
+            oField("_sConfigDBFullpath").SetValue(Nothing, Path.Combine(sSettings, "cpconfig.mdb"))
+            Using oDialogs As New Dialogs()
+                oFriend.GetMethod("LoadSystemSetting", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Nothing)
+                Assert.Empty(oDialogs.Seen)
+            End Using
+            Assert.Equal({"Topdocs", "True", "Tablet Device", "http://127.0.0.1/portal", "sp secret", "127.0.0.1"},
+                         {"sIntegrationType", "bAlwaysShowFiles", "sDefaultCloudView", "_sPortalURL", "sSPPassword", "sFileSiteServer"}.Select(Function(s) CStr(oField(s).GetValue(Nothing))).ToArray())
+        End Sub
+
+        <Fact>
         Public Sub Dsn_TestListsTablesAndFields_ClientListFieldsAddAndDelete_BrokenDsnFails()
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             NewSettings(_oForm)
