@@ -7,7 +7,7 @@ Namespace CloudFilerApp
     Public Class StartTests
         ''' <summary>
         ''' The start as the program runs it: My.MyApplication shows the splash, whose licence check
-        ''' (AppSoap, pointed by CloudFiler.exe.config at the licence server stand-in, which refuses)
+        ''' (AppSoap, pointed by the program's configuration at the licence server stand-in, which refuses)
         ''' opens the licence dialog; Cancel there ends the program without showing the main window.
         ''' It runs in a domain of its own so that the program's configuration file is the one read.
         ''' </summary>
