@@ -60,13 +60,6 @@ Partial Public Class MainForm
     Private _sMobileDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sPhoneDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sClientFolderPath As String = "" 'Used by to easily access client folder
-    'Cloud switch button used to display the Cloud product panels
-    Private _bDisplayCloudView As Boolean = False
-    Private _bDisplayIpadView As Boolean = False
-    Private _bDisplayIphoneView As Boolean = False
-    Private _bDisplayPBView As Boolean = False
-    Private _bDisplaySCMView As Boolean = False
-    Private _bDisplaySPView As Boolean = False
     Public bLoadAdminProgramm As Boolean = False 'Used to load admin interface if user has changed config files and need to master user
     Private oRegEx As Regex = New Regex("'")
     Public sScmRootNode As String = "Dashboard"
@@ -93,9 +86,10 @@ Partial Public Class MainForm
 
             'These are preview initialisation object
             Try
-                ' Attaches to a running Word instance when one exists. Any failure here leaves
-                ' oWordApp as it was, and the form still loads without Word previews.
-                oWordApp = CType(GetObject(, "Word.Application"), Microsoft.Office.Interop.Word.Application)
+                ' GetObject with an empty path starts Word by its ProgId (a bare GetObject only
+                ' attaches to a running Word and throws when none runs, before CreateObject).
+                ' Any failure here leaves oWordApp as it was, and the form still loads.
+                oWordApp = CType(GetObject("", "Word.Application"), Microsoft.Office.Interop.Word.Application)
                 If oWordApp Is Nothing Then
                     oWordApp = CType(CreateObject("Word.Application"), Microsoft.Office.Interop.Word.Application)
                     If oWordApp Is Nothing Then
@@ -110,7 +104,7 @@ Partial Public Class MainForm
 
             Try
                 ' Same pattern as Word; a failure leaves oExcelApp as it was.
-                oExcelApp = CType(GetObject(, "Excel.Application"), Microsoft.Office.Interop.Excel.Application)
+                oExcelApp = CType(GetObject("", "Excel.Application"), Microsoft.Office.Interop.Excel.Application)
                 If oExcelApp Is Nothing Then
                     oExcelApp = CType(CreateObject("Excel.Application"), Microsoft.Office.Interop.Excel.Application)
                     If oExcelApp Is Nothing Then
@@ -249,11 +243,13 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' The wait spins on the UI thread with no pause, so another thread must set
-            ' bApplicationCanLoad or bApplicationError. An error ends the wait, and loading
-            ' carries on anyway.
+            ' The wait runs on the UI thread, so another thread must set bApplicationCanLoad or
+            ' bApplicationError. It keeps handling messages, since the splash screen, whose check
+            ' reports its progress through Invoke, can share this thread. An error ends the wait,
+            ' and loading carries on anyway.
             Do While bApplicationError OrElse bApplicationCanLoad = False
                 If bApplicationError = True Then Exit Do
+                Application.DoEvents()
             Loop
 
             'Ver 2.6.2 Get windows user information
@@ -338,9 +334,9 @@ Partial Public Class MainForm
             End If
 
             ' Runs on every path that reaches here, including after Close has been requested
-            ' above.
+            ' above; a form already closed is not maximised, since that would show it again.
             AddHandlerToButtonControl(Panel1)
-            WindowState = FormWindowState.Maximized
+            If Not IsDisposed Then WindowState = FormWindowState.Maximized
         Catch ex As Exception
             writeReport("MainForm_Load - Error: " & ex.Message, -1)
         End Try
