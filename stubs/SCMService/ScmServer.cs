@@ -46,7 +46,7 @@ namespace SCMServiceStandIn
             string pfx = Path.Combine(dir, "scm.pfx");
             if (!File.Exists(pfx))
             {
-                string script = Path.Combine(Path.GetDirectoryName(typeof(ScmServer).Assembly.Location), "make-cert.sh");
+                string script = Path.Combine(Path.GetDirectoryName(new Uri(typeof(ScmServer).Assembly.CodeBase).LocalPath), "make-cert.sh");
                 Process p = Process.Start(new ProcessStartInfo("sh", string.Format("\"{0}\" \"{1}\"", script, dir)) { UseShellExecute = false });
                 p.WaitForExit();
                 if (p.ExitCode != 0) throw new ApplicationException("make-cert.sh failed");
