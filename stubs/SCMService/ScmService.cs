@@ -470,7 +470,7 @@ namespace SCMServiceStandIn
         DataRow AddFile(int areaId, int folderId, string title, string description, string label, byte[] data, DateTime created, DateTime from, DateTime to)
         {
             int id = NewId();
-            string path = string.Format("/securearea/{0}/{1}/{2}{3}", areaId, folderId, id, label);
+            string path = string.Format("/securearea/{0}/{1}/{2}.{3}", areaId, folderId, id, label);
             contents[path] = data;
             return T("file").Rows.Add(id, areaId, folderId, data.Length, label, title, description ?? string.Empty, created, from, to, FolderPath(folderId), path, false);
         }
@@ -608,7 +608,7 @@ namespace SCMServiceStandIn
             Check(wss);
             MemoryStream partial = uploads[fileName];
             uploads.Remove(fileName);
-            AddFile(webSpaceID, categoryID, title, description, Path.GetExtension(fileName), partial.ToArray(), dateCreated, validStartDate, validEndDate);
+            AddFile(webSpaceID, categoryID, title, description, Path.GetExtension(fileName).TrimStart('.'), partial.ToArray(), dateCreated, validStartDate, validEndDate);
         }
 
         public void NotifyUploads(WebServiceSettings wss, int webSpaceID, string[] filePaths)
@@ -648,7 +648,6 @@ namespace SCMServiceStandIn
         public void CommitDownload(WebServiceSettings wss, int fileID, int webSpaceID, string filePath)
         {
             Check(wss);
-            foreach (DataRow r in Rows("file", "ID = {0}", fileID)) r["AdminRead"] = true;
         }
 
         public void AbortDownload(WebServiceSettings wss, int fileID, int webSpaceID, string filePath, long bytes) { Check(wss); }
@@ -674,7 +673,7 @@ namespace SCMServiceStandIn
             }
             foreach (DataRow r in list)
             {
-                t.Rows.Add(columns.Select(c => c == "web_space_name" ? AreaName((int)r[r.Table.Columns.Contains("id") ? "id" : r.Table.Columns.Contains("SecureAreaID") ? "SecureAreaID" : "WebSpaceID"])
+                t.Rows.Add(columns.Select(c => c == "web_space_name" ? AreaName((int)r[r.Table.Columns.Contains("SecureAreaID") ? "SecureAreaID" : r.Table.Columns.Contains("WebSpaceID") ? "WebSpaceID" : "id"])
                     : c == "VirtualPath" ? r["location"] : c == "bkx" ? r["Filename"] : r[c]).ToArray());
             }
             return t;

@@ -134,7 +134,7 @@ namespace Obdeno.SCMClient.Data.FileTransfer
 		{
 			SyncTransferProgress syncTransferProgress = (SyncTransferProgress) e.UserState;
 			
-			if(syncTransferProgress.State == SyncTransferProgressState.Initialized) {
+			if(syncTransferProgress.State == SyncTransferProgressState.Connecting) {
 				progressWindow.Heading = "Please wait, Connecting to Server...";
 				progressWindow.FileLabel = String.Empty;
 				progressWindow.FileProgressLabel = String.Empty;

@@ -45,6 +45,14 @@ namespace CSharpTests.SCM
             Assert.Equal("", Login(Server.SiteUrl, "admin", "secret").StatusText ?? "");
         }
 
+        /// <summary>A session of its own for setting up data the way the site's pages would.</summary>
+        public WebServiceSettings Wss()
+        {
+            var wss = new WebServiceSettings { ClientVersion = 30, SiteURL = Server.SiteUrl };
+            wss.SessionID = Service.Login(wss, "admin", "secret").SelectSingleNode("Login").InnerText;
+            return wss;
+        }
+
         public static LoginView Login(string url, string user, string password)
         {
             var loader = new Loader();
