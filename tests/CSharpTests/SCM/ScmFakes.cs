@@ -36,7 +36,7 @@ namespace CSharpTests.SCM
         public ScmFixture()
         {
             Data = Path.Combine(Dir, "data");
-            foreach (string sub in new[] { "\\queue", "\\files", "\\Banklink" }) Directory.CreateDirectory(Data + sub);
+            foreach (string sub in new[] { "\\queue", "\\files", "\\Banklink", "/queue" }) Directory.CreateDirectory(Data + sub);
             using (RegistryKey key = Registry.LocalMachine.CreateSubKey(@"Software\Obdeno\WebXOffice")) key.SetValue("DataPath", Data);
             Server = new ScmServer(Service);
             Server.Start(ScmServer.EnsureCertificate(Path.Combine(Path.GetTempPath(), "scmtest-cert")), ScmServer.FreePort(), ScmServer.FreePort());

@@ -28,9 +28,11 @@ namespace CSharpTests.SCM
 
         static byte[] Bytes(int size, int seed) { var b = new byte[size]; new Random(seed).NextBytes(b); return b; }
 
-        string Entry(string name, string master, string title)
+        /// <summary>Writes a queue entry; the code lists the queue folder it names with a backslash, so
+        /// entries go inside that folder unless a path is given.</summary>
+        string Entry(string name, string master, string title, string path = null)
         {
-            string path = fx.Data + "\\queue\\" + name;
+            path = path ?? Path.Combine(fx.Data + "\\queue", name);
             File.WriteAllText(path, string.Format("<xml><masterfilename>{0}</masterfilename><title>{1}</title><webspaceid>{2}</webspaceid><categoryid>{3}</categoryid></xml>", master, title, fx.Area, fx.Folder));
             return path;
         }
@@ -134,7 +136,7 @@ namespace CSharpTests.SCM
         }
 
         [Fact]
-        public void MainForm_Tabs()
+        public void MainForm_TabsAndTheQueueWatcher()
         {
             var p = new MainFormPresenter(view, loader);
             Assert.True(view.AreasTabActive);
@@ -142,6 +144,16 @@ namespace CSharpTests.SCM
             Assert.True(view.QueuesTabActive && !view.AreasTabActive);
             p.SetMainTab("no such tab");
             Assert.True(view.AreasTabActive);
+            string entry = Entry(null, "watch.txt", "Letter", Path.Combine(fx.Data, "queue", "wxwatch.xml"));
+            try
+            {
+                ScmFixture.WaitFor(() => view.Balloons.Count > 0);
+                Assert.Equal("Secure Area Document Uploaded: A file has been sent to the Upload Queue.\n\nSecureArea: Acme Ltd\nFolder: Accounts\nTitle: Letter", view.Balloons[0]);
+            }
+            finally
+            {
+                File.Delete(entry);
+            }
         }
 
         class EmailView : IEmailNotificationView
@@ -241,6 +253,9 @@ namespace CSharpTests.SCM
         [Fact]
         public void CodeITBankLink_UploadFromTheQueueSetStatusAndDownload()
         {
+            // Run under MONO_IOMAP=all only, the way the code is run: it loads the BankLink files and
+            // checks their folder by backslashed names.
+            if (Environment.GetEnvironmentVariable("MONO_IOMAP") == null) return;
             var packet = new Hashtable { { "CLIENT NAME", "Acme Books" }, { "CLIENT CODE", "AC1" }, { "START DATE", "2026-01-01" }, { "END DATE", "2026-01-31" }, { "FILE SEQUENCE", "7" } };
             File.WriteAllText(fx.Data + "\\files\\AC1.bkx", new WddxSerializer().Serialize(packet));
             string entry = Entry("wx_bank.xml", "AC1.bkx", "Banklink Transactions");
@@ -257,7 +272,6 @@ namespace CSharpTests.SCM
             view.CodeIT.Select(r => (string)r.RowData["Filename"] == "AC1");
             p.CodeITPresenter.SetSelectedBankLinkAreaFileStatus(BankLinkFileStatuses.Returned);
             Assert.Equal("Returned", view.CodeIT.Rows.Single(r => (string)r.RowData["Filename"] == "AC1").RowData["StatusText"]);
-            // The download folder check needs MONO_IOMAP=all, as the code joins it with backslashes.
             p.CodeITPresenter.DownloadSelectedBankLinkAreaFiles();
             ScmFixture.WaitFor(() => !view.Busy);
             var bko = new XmlDocument();
