@@ -661,22 +661,32 @@ namespace SCMServiceStandIn
             foreach (DataRow a in Rows("webspace", "id = {0}", areaId)) a["logins"] = (int)a["logins"] + 1;
         }
 
+        /// <summary>The newest rows first, with the columns the dashboards read: web_space_name is the
+        /// row's area, VirtualPath the file's folder path, bkx the BankLink file name.</summary>
         DataTable Recent(string name, IEnumerable<DataRow> rows, string dateColumn, int rowCount, params string[] columns)
         {
             DataTable t = new DataTable(name);
-            DataTable source = null;
-            List<DataRow> list = rows.OrderByDescending(r => (DateTime)r[dateColumn]).Take(rowCount).ToList();
-            foreach (DataRow r in list) { source = r.Table; break; }
             foreach (string c in columns)
             {
-                t.Columns.Add(c, c == "web_space_name" ? typeof(string) : c == "VirtualPath" ? typeof(string) : source != null && source.Columns.Contains(c) ? source.Columns[c].DataType : typeof(string));
+                t.Columns.Add(c, c == "id" ? typeof(int) : c == dateColumn ? typeof(DateTime) : typeof(string));
             }
-            foreach (DataRow r in list)
+            foreach (DataRow r in rows.OrderByDescending(r => (DateTime)r[dateColumn]).Take(rowCount))
             {
-                t.Rows.Add(columns.Select(c => c == "web_space_name" ? AreaName((int)r[r.Table.Columns.Contains("SecureAreaID") ? "SecureAreaID" : r.Table.Columns.Contains("WebSpaceID") ? "WebSpaceID" : "id"])
-                    : c == "VirtualPath" ? r["location"] : c == "bkx" ? r["Filename"] : r[c]).ToArray());
+                t.Rows.Add(columns.Select(c => Column(r, c)).ToArray());
             }
             return t;
+        }
+
+        object Column(DataRow r, string column)
+        {
+            switch (column)
+            {
+                case "web_space_name":
+                    return AreaName((int)r[r.Table.Columns.Contains("SecureAreaID") ? "SecureAreaID" : r.Table.Columns.Contains("WebSpaceID") ? "WebSpaceID" : "id"]);
+                case "VirtualPath": return r["location"];
+                case "bkx": return r["Filename"];
+                default: return r[column];
+            }
         }
 
         public DataSet GetRecentLogins(WebServiceSettings wss, int rowCount)

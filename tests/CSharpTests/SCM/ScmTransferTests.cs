@@ -237,10 +237,10 @@ namespace CSharpTests.SCM
             Assert.True(loader.TransferClosed.WaitOne(30000));
             Assert.Equal(Bytes(3000, 5), File.ReadAllBytes(view.Destination));
 
+            var chosen = view.QueueFiles.Selection;
             view.QueueFiles.Reload(() => p.MarkFilesAsRead());
             Assert.DoesNotContain(view.QueueFiles.Rows, r => ((WebSpaceFile)r.RowObject).ID == (int)file["ID"]);
-            view.QueueFiles.SelectAll();
-            view.QueueFiles.Selection.SelectedItems.Add(new Obdeno.SCMClient.Data.entities.GridRowData(null, new WebSpaceFile { ID = (int)file["ID"], SecureAreaId = fx.Area }));
+            view.QueueFiles.Selection = chosen;
             p.MarkFilesAsUnread();
             view.QueueFiles.Reload(() => p.Refresh());
             view.QueueFiles.Select(r => ((WebSpaceFile)r.RowObject).ID == (int)file["ID"]);
