@@ -46,10 +46,15 @@ namespace SCMServiceStandIn
             string pfx = Path.Combine(dir, "scm.pfx");
             if (!File.Exists(pfx))
             {
+                // Made aside and moved in, so that starts running side by side keep one certificate.
                 string script = Path.Combine(Path.GetDirectoryName(new Uri(typeof(ScmServer).Assembly.CodeBase).LocalPath), "make-cert.sh");
-                Process p = Process.Start(new ProcessStartInfo("sh", string.Format("\"{0}\" \"{1}\"", script, dir)) { UseShellExecute = false });
+                string aside = dir + "." + Guid.NewGuid().ToString("N");
+                Process p = Process.Start(new ProcessStartInfo("sh", string.Format("\"{0}\" \"{1}\"", script, aside)) { UseShellExecute = false });
                 p.WaitForExit();
                 if (p.ExitCode != 0) throw new ApplicationException("make-cert.sh failed");
+                Directory.CreateDirectory(dir);
+                try { File.Move(Path.Combine(aside, "scm.pfx"), pfx); } catch (IOException) { }
+                Directory.Delete(aside, true);
             }
             X509Certificate2 cert = new X509Certificate2(pfx, "scm", X509KeyStorageFlags.Exportable);
             X509Store store = new X509Store(StoreName.TrustedPeople, StoreLocation.LocalMachine);

@@ -29,6 +29,7 @@ namespace SCMServiceStandIn
         /// <summary>Lowest ClientVersion let in; older clients are told "Update Required".</summary>
         public int MinClientVersion { get; set; }
         public int DiskSpaceMB { get; set; }
+        public int SecureAreaVersion { get; set; }
         /// <summary>Bytes taken in by AppendChunk since start.</summary>
         public long AppendedBytes { get; private set; }
         public List<string> Notifications { get; } = new List<string>();
@@ -38,6 +39,7 @@ namespace SCMServiceStandIn
             this.adminUser = adminUser;
             this.adminPassword = adminPassword;
             DiskSpaceMB = 500;
+            SecureAreaVersion = 5;
             Table("webspace", "id:int", "web_space_name", "logins:int");
             Table("category", "id:int", "catname", "description", "SecureAreaID:int", "ParentCategoryID:int");
             Table("file", "ID:int", "SecureAreaID:int", "CategoryID:int", "FileSize:int", "FileLabel", "obName", "FileDescription",
@@ -145,12 +147,12 @@ namespace SCMServiceStandIn
             }
             string session = Guid.NewGuid().ToString("N");
             sessions.Add(session);
-            return Result("Login", session, "Version", "5", "BankLinkEnabled", "True", "ReceiveITEnabled", "True");
+            return Result("Login", session, "Version", SecureAreaVersion.ToString(), "BankLinkEnabled", "True", "ReceiveITEnabled", "True");
         }
 
         public void Logout(WebServiceSettings wss) { if (wss != null && wss.SessionID != null) sessions.Remove(wss.SessionID); }
 
-        public int GetSecureAreaVersion(WebServiceSettings wss) { Check(wss); return 5; }
+        public int GetSecureAreaVersion(WebServiceSettings wss) { Check(wss); return SecureAreaVersion; }
 
         public string GetHelpUrl(WebServiceSettings wss) { Check(wss); return wss.SiteURL + "/admin/help/"; }
 
