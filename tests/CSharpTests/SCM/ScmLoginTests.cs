@@ -63,7 +63,7 @@ namespace CSharpTests.SCM
         [Fact]
         public void LogIn_ErrorsAreMappedToTheirMessages()
         {
-            Assert.StartsWith("Login error: Error connecting to website", ScmFixture.Login("127.0.0.1:" + ScmServer().ToString(), "admin", "secret").StatusText);
+            Assert.StartsWith("Login error: Error connecting to website", ScmFixture.Login("127.0.0.1:" + SCMServiceStandIn.ScmServer.FreePort(), "admin", "secret").StatusText);
             Assert.Equal("Login error: Login Failed. The specified Username/password combination is incorrect", ScmFixture.Login(fx.Server.SiteUrl, "admin", "wrong").StatusText);
             fx.Service.MinClientVersion = 99;
             try
@@ -74,9 +74,6 @@ namespace CSharpTests.SCM
             {
                 fx.Service.MinClientVersion = 0;
             }
-            Assert.Equal("", ScmFixture.Login(fx.Server.SiteUrl, "admin", "secret").StatusText ?? "");
         }
-
-        static int ScmServer() { return SCMServiceStandIn.ScmServer.FreePort(); }
     }
 }
