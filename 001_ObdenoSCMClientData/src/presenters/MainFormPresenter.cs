@@ -112,8 +112,8 @@ namespace Obdeno.SCMClient.Data.presenters
         {
             SetMainTab(MainPageTabs.Areas);
             // The watcher covers the "queue" subfolder of the configured queue location and raises
-            // only Created events. The folder is joined with the platform's separator: Mono hands a
-            // backslashed name to the watcher unmapped, so it never saw the folder.
+            // only Created events. The folder is joined with the platform's separator: under
+            // MONO_IOMAP, Mono maps a backslashed name for file access but not for its watcher.
             uploadQueueWatcher = new FileSystemWatcher(Path.Combine(Globals.RegistrySettings.QueueLocation, "queue"));
             uploadQueueWatcher.EnableRaisingEvents = true;
             // Marshals watcher events onto the form's UI thread, which the balloon tip needs; this
