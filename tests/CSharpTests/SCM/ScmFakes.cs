@@ -261,7 +261,6 @@ namespace CSharpTests.SCM
         public List<string> Messages = new List<string>(), Balloons = new List<string>();
         public bool Confirm = true;
         public string Destination;
-        public volatile bool Busy;
 
         public MainView()
         {
@@ -354,9 +353,9 @@ namespace CSharpTests.SCM
         public bool ConfirmAction(string caption, string message) { return Confirm; }
         public string GetDestinationFolder(string fileName, string filter) { return Destination; }
         public IList<string> SelectFiles() { return new string[0]; }
-        public void ShowBusy(string message) { Busy = true; }
-        public void ShowBusy(string message, int current, int total) { Busy = true; }
-        public void HideBusy() { Busy = false; }
+        public void ShowBusy(string message) { }
+        public void ShowBusy(string message, int current, int total) { }
+        public void HideBusy() { }
         public void ShowUserMessage(TraceLevel severity, string message) { lock (Messages) Messages.Add(message); }
         public void ShowUserMessageAsync(TraceLevel severity, string message) { ShowUserMessage(severity, message); }
         public void ShowBalloonTip(string caption, string message) { lock (Balloons) Balloons.Add(caption + ": " + message); }

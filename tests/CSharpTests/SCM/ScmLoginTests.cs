@@ -22,6 +22,9 @@ namespace CSharpTests.SCM
             Assert.Equal("admin", Settings.Default.ScmUser);
             Assert.Equal("secret", SCMClientUtilities.DecryptPassword(Settings.Default.ScmPassword));
             Assert.Equal(view.Url, Settings.Default.LoginUrl);
+            var again = new LoginView();
+            new LoginPresenter(again, new Loader()).InitialiseLogin();
+            Assert.Equal(new object[] { view.Url, "admin", "secret", true }, new object[] { again.Url, again.Username, again.Password, again.SavePassword });
         }
 
         class OptionsView : Dialog, ILoginOptionsView

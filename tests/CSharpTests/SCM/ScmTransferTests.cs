@@ -273,12 +273,11 @@ namespace CSharpTests.SCM
             p.CodeITPresenter.SetSelectedBankLinkAreaFileStatus(BankLinkFileStatuses.Returned);
             Assert.Equal("Returned", view.CodeIT.Rows.Single(r => (string)r.RowData["Filename"] == "AC1").RowData["StatusText"]);
             p.CodeITPresenter.DownloadSelectedBankLinkAreaFiles();
-            ScmFixture.WaitFor(() => !view.Busy);
+            // The status is set once the file is written.
+            ScmFixture.WaitFor(() => (string)fx.Service.GetWebSpaceBanklinkFiles(fx.Wss(), fx.Area).Tables[0].Select("Filename = 'AC1'")[0]["StatusText"] == "Downloaded");
             var bko = new XmlDocument();
             bko.Load(fx.Data + "\\Banklink\\AC1.bko");
             Assert.Equal("Acme Books", SCMClientUtilities.GetWddxString(bko, "CLIENT NAME"));
-            view.CodeIT.Reload(() => p.CodeITPresenter.RefreshCodeITGrid());
-            Assert.Equal("Downloaded", view.CodeIT.Rows.Single(r => (string)r.RowData["Filename"] == "AC1").RowData["StatusText"]);
         }
 
         [Fact]
