@@ -401,7 +401,7 @@ Partial Public Class MainForm
                         ' A non-empty id for the old name under this parent means the category
                         ' already exists, so it is renamed. Otherwise a new category is created
                         ' with the new name.
-                        If Not oScmMelrilix.GetFolderIdFromName(FolderTreeView.TopNode.Text, sOldFolderPath, sParentCatId) = "" Then 'Update
+                        If Not oScmMelrilix.GetFolderIdFromName(FolderTreeView.TopNode.Tag, sOldFolderPath, sParentCatId) = "" Then 'Update
                             iResult = oScmMelrilix.UpdateCategory(FolderTreeView.TopNode.Tag, e.Node.Tag, sNewFolderPath, e.Node.Parent.Tag)
                             Console.WriteLine(iResult)
                             Exit Sub

@@ -107,11 +107,10 @@ Public Class COMClass
 
             Dim downForm As New DownloadForm
 
-            ' ShowDialog blocks until the form closes, so SetDisplayForm receives the form only
-            ' after the user has dismissed it.
-            downForm.ShowDialog()
-
+            ' The form gets the client before ShowDialog blocks, as SCMCCHClass.InitDownload does.
             oSCMCCH.SetDisplayForm(downForm)
+            downForm.SetSCMObject(oSCMCCH)
+            downForm.ShowDialog()
 
 
         Catch ex As Exception
@@ -126,6 +125,7 @@ Public Class COMClass
                 oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
             End If
 
+            If inDestinationRootPath <> "" Then _sDestinationPath = inDestinationRootPath
             Return oSCMCCH.CommencingDownload()
 
 
@@ -236,11 +236,14 @@ Public Class COMClass
         bReturn = False
 
         Try
-
+            If oSCMCCH Is Nothing Then
+                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+            End If
+            bReturn = oSCMCCH.AssignPermission(inUserEmail, inWebSpaceId, inUserFirstname, inUserLastName, inUserUsername, inUserPassword, inCategoryId)
         Catch ex As Exception
 
         End Try
-
+        Return bReturn
     End Function
 
 

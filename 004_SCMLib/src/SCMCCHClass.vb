@@ -316,11 +316,11 @@ Public Class SCMCCHClass
                 Return UploadFile(oSyncUploadObject, inNotifyiUpload, inSCMDocumentUploadPath)
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
-                Return ex.Message
+                Return False
             End Try
         Catch ex As Exception
             Console.WriteLine(ex.Message)
-            Return ex.Message
+            Return False
         End Try
 
     End Function
@@ -497,11 +497,16 @@ Public Class SCMCCHClass
         Try
 
 
-            If _localFileHash = "" Then
-                _localFileHash = syncObject.GetHashCode().ToString()
-            End If
+            ' The server-supplied folder path and file name go through GetPathInsideFolder. A
+            ' name that climbs out of the destination folder throws and lands in the catch
+            ' below. A local copy of at least three chunks is offered for resume by its size and
+            ' hash; the server answers resume when they match the start of its file.
+            targetFilePath = GetPathInsideFolder(_sDestinationPath, syncObject.FilePath, syncObject.MasterFileName)
+            Dim localBytes As Long = If(File.Exists(targetFilePath), New FileInfo(targetFilePath).Length, 0)
+            If localBytes < (3 * Me._chunkSize) Then localBytes = 0
+            _localFileHash = If(localBytes > 0, SCMClientUtilities.GetFileHash(targetFilePath, localBytes), "")
 
-            Dim result As New InitDownloadResult(WebService.InitDownload(oWebServiceSettings, syncObject.FileID, syncObject.WebSpaceID, syncObject.Bytes, syncObject.GetHashCode().ToString(), oLoginProperties.AdminUsername))
+            Dim result As New InitDownloadResult(WebService.InitDownload(oWebServiceSettings, syncObject.FileID, syncObject.WebSpaceID, localBytes, _localFileHash, oLoginProperties.AdminUsername))
 
 
             ' When the server reports that the file has changed, nothing is written and the
@@ -512,16 +517,13 @@ Public Class SCMCCHClass
 
                 Console.WriteLine("Commencing download file with file size: {0}", _downloadBytes.ToString())
 
-                ' The server-supplied folder path and file name go through GetPathInsideFolder. A
-                ' name that climbs out of the destination folder throws and lands in the catch
-                ' below.
-                targetFilePath = GetPathInsideFolder(_sDestinationPath, syncObject.FilePath, syncObject.MasterFileName)
-
-                ' FileMode.Create truncates any existing file at this path.
-                Using downloadFilestream As FileStream = New FileStream(targetFilePath, System.IO.FileMode.Create, FileAccess.ReadWrite)
-                    If filestreamResult >= (3 * Me._chunkSize) Then
-                        downloadFilestream.Position = filestreamResult
+                ' A resumed copy is continued after its own bytes; any other is truncated.
+                Using downloadFilestream As FileStream = New FileStream(targetFilePath, System.IO.FileMode.OpenOrCreate, FileAccess.ReadWrite)
+                    If result.Status = InitDownloadStatus.resumeDownload Then
+                        downloadFilestream.Position = localBytes
+                        currentDownloadChunkPosition = localBytes
                     Else
+                        downloadFilestream.SetLength(0)
                         _downloadBytes = filestreamResult
                         currentDownloadChunkPosition = 0
                         filestreamResult = 0
@@ -557,11 +559,11 @@ Public Class SCMCCHClass
                             retryCount += 1
                             If (retryCount >= Me._maxRetries) Then
                                 downloadFilestream.Close()
-                                WebService.AbortDownload(oWebServiceSettings, oSyncUploadObject.FileID, syncObject.WebSpaceID, result.FilePath, (filestreamResult - currentDownloadChunkPosition))
+                                WebService.AbortDownload(oWebServiceSettings, syncObject.FileID, syncObject.WebSpaceID, result.FilePath, (filestreamResult - currentDownloadChunkPosition))
                                 Throw New ApplicationException(String.Format("Error occurred during download, too many retries." & vbLf & "{0}", ex.Message))
                             End If
 
-                            downloadFilestream.Position = (downloadFilestream.Position - currentDownloadChunkPosition)
+                            downloadFilestream.Position = currentDownloadChunkPosition
                         End Try
 
                         ' The next request starts where the stream now stands. The loop ends once
@@ -619,9 +621,9 @@ Public Class SCMCCHClass
                 Return "False"
             Else
                 'Retrieve the folder structure under all webspaces
-                If Me.awebSpaces.Count > 0 Then
-                    ' Repeats the refresh until it succeeds, with no limit or pause. It runs only
-                    ' when a listing is already loaded.
+                If Me.awebSpaces Is Nothing OrElse Me.awebSpaces.Count > 0 Then
+                    ' Repeats the refresh until it succeeds, with no limit or pause. It runs when
+                    ' no listing is loaded yet, or to refresh a loaded one.
                     While bHasNewWebsapce
                         If RetrieveWebSpaces() Then
                             bHasNewWebsapce = False
@@ -688,7 +690,9 @@ Public Class SCMCCHClass
                                         oSyncDownloadObject.Title = oWebspaceFilesClass.FILETITLE
                                         oSyncDownloadObject.Description = oWebspaceFilesClass.FILEDESCRIPTIONS
                                         oSyncDownloadObject.CategoryID = oWebspaceFilesClass.FOLDERID
-                                        oSyncDownloadObject.FilePath = oWebspaceFilesClass.FOLDERPATH
+                                        ' The listing's location is the folder's path on the site ("/A/B"),
+                                        ' which is rooted; the copy goes where the check above looks.
+                                        oSyncDownloadObject.FilePath = strWebspaceName & strFolderPath
                                         oSyncDownloadObject.MasterFileName = oWebspaceFilesClass.FILETITLE & "." & oWebspaceFilesClass.FILELABEL
                                         oSyncDownloadObject.WebSpaceID = oWebspaceFilesClass.SECUREAREAID
 
@@ -791,7 +795,7 @@ Public Class SCMCCHClass
     End Function
 
     Private Sub CheckLocalFileHash()
-        Me._localFileHash = SCMClientUtilities.GetFileHash(Me.oSyncUploadObject.FilePath, Me._sentBytes)
+        Me._localFileHash = SCMClientUtilities.GetFileHash(Path.Combine(Me.oSyncUploadObject.FilePath, Me.oSyncUploadObject.MasterFileName), Me._sentBytes)
     End Sub
 
     Private Sub CheckChunkSize()
@@ -959,6 +963,7 @@ Public Class SCMCCHClass
                     End Try
                 End While
             End SyncLock
+            Return True
 
         Catch ex As Exception
             Console.WriteLine("Error serialising to folderinfo.xml, error: {0}", ex.Message)
@@ -1057,8 +1062,8 @@ Public Class SCMCCHClass
     ''' <returns>return folderid as string. empty string if not found</returns>
     ''' <remarks></remarks>
     Public Function GetFolderIdFromName(ByVal inWebspaceId As String, ByVal inFolderName As String, Optional ByVal inParentCategoryId As String = "0") As String
-        ' Returns the folder id, an empty string when nothing matches, or the exception message on
-        ' failure. Names compare case-sensitively, and the first match in folder order wins.
+        ' Returns the folder id, or an empty string when nothing matches or on failure. Names
+        ' compare case-sensitively, and the first match in folder order wins.
         Try
             If Me.awebSpaces.Count <= 0 Then
                 RetrieveWebSpaces()
@@ -1106,7 +1111,7 @@ Public Class SCMCCHClass
                 End If
             Next
         Catch ex As Exception
-            Return ex.Message
+            Console.WriteLine("GetFolderIdFromName: " & ex.Message)
         End Try
         Return String.Empty
     End Function
