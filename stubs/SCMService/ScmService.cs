@@ -22,7 +22,6 @@ namespace SCMServiceStandIn
         readonly Dictionary<string, byte[]> contents = new Dictionary<string, byte[]>();
         readonly Dictionary<string, MemoryStream> uploads = new Dictionary<string, MemoryStream>();
         readonly Dictionary<string, DataSet> bankLinkData = new Dictionary<string, DataSet>();
-        readonly Dictionary<string, string> pages = new Dictionary<string, string>();
         DefaultFolderSummary[] defaultFolders = new DefaultFolderSummary[0];
         int nextId = 1;
 
@@ -133,7 +132,7 @@ namespace SCMServiceStandIn
         #region Session
         public void Ping() { }
 
-        public DateTime GetDateTimeUTC() { return DateTime.UtcNow; }
+        public DateTime GetDateTimeUTC() { throw new NotSupportedException(); }
 
         public XmlNode Login(WebServiceSettings wss, string userName, string password)
         {
@@ -152,13 +151,13 @@ namespace SCMServiceStandIn
 
         public void Logout(WebServiceSettings wss) { if (wss != null && wss.SessionID != null) sessions.Remove(wss.SessionID); }
 
-        public int GetSecureAreaVersion(WebServiceSettings wss) { Check(wss); return SecureAreaVersion; }
+        public int GetSecureAreaVersion(WebServiceSettings wss) { throw new NotSupportedException(); }
 
         public string GetHelpUrl(WebServiceSettings wss) { Check(wss); return wss.SiteURL + "/admin/help/"; }
 
-        public bool IsBankLinkEnabled(WebServiceSettings wss) { Check(wss); return true; }
+        public bool IsBankLinkEnabled(WebServiceSettings wss) { throw new NotSupportedException(); }
 
-        public bool IsReceiveITEnabled(WebServiceSettings wss) { Check(wss); return true; }
+        public bool IsReceiveITEnabled(WebServiceSettings wss) { throw new NotSupportedException(); }
         #endregion
 
         #region Areas and folders
@@ -223,12 +222,7 @@ namespace SCMServiceStandIn
             db.AcceptChanges();
         }
 
-        public DataSet GetWebSpaceCategories(WebServiceSettings wss, int webSpaceID)
-        {
-            Check(wss);
-            DataView v = new DataView(T("category"), "SecureAreaID = " + webSpaceID, "catname", DataViewRowState.CurrentRows);
-            return Wrap(v.ToTable("category"));
-        }
+        public DataSet GetWebSpaceCategories(WebServiceSettings wss, int webSpaceID) { throw new NotSupportedException(); }
 
         int CreateFolder(int webSpaceID, string catName, string description, int parentId)
         {
@@ -495,11 +489,7 @@ namespace SCMServiceStandIn
             return Wrap(FileTable(T("file").AsEnumerable().Where(r => (DateTime)r["EnableTo"] < DateTime.Now)));
         }
 
-        public void ExtendFileExpiry(WebServiceSettings wss, int fileID, int days)
-        {
-            Check(wss);
-            foreach (DataRow r in Rows("file", "ID = {0}", fileID)) r["EnableTo"] = DateTime.Now.Date.AddDays(days);
-        }
+        public void ExtendFileExpiry(WebServiceSettings wss, int fileID, int days) { throw new NotSupportedException(); }
 
         public WebSpaceFile[] GetWebSpaceNewFiles(WebServiceSettings wss, int webSpaceID)
         {
@@ -538,15 +528,7 @@ namespace SCMServiceStandIn
             foreach (DataRow r in Rows("file", "ID = {0} and SecureAreaID = {1}", fileID, webSpaceID)) r["AdminRead"] = fileRead;
         }
 
-        public void MoveWebSpaceFile(WebServiceSettings wss, int fileID, int categoryID)
-        {
-            Check(wss);
-            foreach (DataRow r in Rows("file", "ID = {0}", fileID))
-            {
-                r["CategoryID"] = categoryID;
-                r["location"] = FolderPath(categoryID);
-            }
-        }
+        public void MoveWebSpaceFile(WebServiceSettings wss, int fileID, int categoryID) { throw new NotSupportedException(); }
 
         public void CopyFile(WebServiceSettings wss, WebSpaceFile[] filesToCopy, int destinationWebspaceId, int destinationFolderId)
         {
@@ -569,10 +551,11 @@ namespace SCMServiceStandIn
             return id;
         }
 
-        /// <summary>Puts a file into a folder as a secure area user's upload would.</summary>
-        public int AddUserFile(int areaId, int folderId, string title, string label, byte[] data)
+        /// <summary>Puts a file into a folder as a secure area user's upload would; it is shown until
+        /// the date given, a year by default.</summary>
+        public int AddUserFile(int areaId, int folderId, string title, string label, byte[] data, DateTime? enableTo = null)
         {
-            return (int)AddFile(areaId, folderId, title, string.Empty, label, data, DateTime.Now, DateTime.Now.Date, DateTime.Now.Date.AddYears(1))["ID"];
+            return (int)AddFile(areaId, folderId, title, string.Empty, label, data, DateTime.Now, DateTime.Now.Date.AddDays(-7), enableTo ?? DateTime.Now.Date.AddYears(1))["ID"];
         }
 
         public XmlNode InitUpload(WebServiceSettings wss, string fileName, int webSpaceID, int categoryID, string userID)
@@ -801,7 +784,7 @@ namespace SCMServiceStandIn
         }
         #endregion
 
-        #region E-mail templates and content
+        #region E-mail templates
         public DataSet GetSecureAreaEmailSettings(WebServiceSettings wss)
         {
             Check(wss);
@@ -820,14 +803,8 @@ namespace SCMServiceStandIn
             return true;
         }
 
-        public void SetContent(WebServiceSettings wss, string path, string content) { Check(wss); pages[path] = content; }
-
-        public string GetContent(WebServiceSettings wss, string path)
-        {
-            Check(wss);
-            string content;
-            return pages.TryGetValue(path, out content) ? content : string.Empty;
-        }
+        public void SetContent(WebServiceSettings wss, string path, string content) { throw new NotSupportedException(); }
+        public string GetContent(WebServiceSettings wss, string path) { throw new NotSupportedException(); }
         #endregion
     }
 }

@@ -173,8 +173,7 @@ namespace CSharpTests.SCM
         {
             WebServiceSettings wss = fx.Wss();
             int folder = fx.Service.CreateCategory(wss, fx.Area, "Lists", "", 0);
-            int old = fx.Service.AddUserFile(fx.Area, folder, "Old", "txt", new byte[10]);
-            fx.Service.ExtendFileExpiry(wss, old, -1);
+            fx.Service.AddUserFile(fx.Area, folder, "Old", "txt", new byte[10], DateTime.Today.AddDays(-1));
             int read = fx.Service.AddUserFile(fx.Area, folder, "Read", "txt", new byte[10]);
             fx.Service.SetFileReadAdmin(wss, fx.Area, read, true);
             SecureAreasPresenter p = Open();

@@ -208,7 +208,7 @@ namespace CSharpTests.SCM
             Assert.NotNull(v.Tree["Root:Letters"]);
             Assert.Equal("A new document for you", v.FileMail.EmailSubject);
             int area = fx.Service.CreateWebSpace(fx.Wss(), "Gamma");
-            Assert.Contains("Letters", fx.Service.GetWebSpaceCategories(fx.Wss(), area).Tables[0].Select().Select(r => (string)r["catname"]));
+            Assert.Contains("Letters", fx.Service.GetWebSpaces(fx.Wss()).Tables["category"].Select("SecureAreaID = " + area).Select(r => (string)r["catname"]));
             v.Tree.SelectNode("Root:Letters");
             p.DeleteFolder();
             v.Save();
