@@ -1072,6 +1072,9 @@ Module FriendModule
                         sValue = oOLEDBReader("cfValue").ToString()
                         _sPortalURL = sValue
 
+                    Case "topdocsurl"
+                        sTopdocsURL = oOLEDBReader("cfValue").ToString()
+
                     Case "dsn"
                         sDsn = oOLEDBReader("cfValue").ToString()
                     Case "dsnlogin"

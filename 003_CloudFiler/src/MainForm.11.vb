@@ -271,10 +271,12 @@ Partial Public Class MainForm
                 If MsgBox("Click OK button to order your Company Registration document" & vbCrLf & _
                       "Continue?", MsgBoxStyle.OkCancel, "Order Topdoc Document") = MsgBoxResult.Ok Then
 
-                    ' If the job file is absent, ReadXMLDocumentResult returns Nothing. Reading
-                    ' InnerXml then throws inside PostTopdocsOrderDocument, which logs it, so the
-                    ' browser prompt is not shown.
-                    Call PostTopdocsOrderDocument(sTopDocLoginURL, ReadXMLDocumentResult)
+                    ' PrepareTopdocsOrderDocumentURL writes the job file first; the order goes with
+                    ' the same x and z, the job file as its body, and the portal's answer is shown.
+                    ' The browser prompt follows only when the answer is no error.
+                    sTopDocOrderUrl = PrepareTopdocsOrderDocumentURL() & "&x=" & sTopDocHTTPClientEncoded & "&z=" & sTopDocPasswordEncoded
+                    MsgBox(ProcessResponse(New Text.StringBuilder(New Net.WebClient().UploadString(sTopDocOrderUrl, ReadXMLResult.ToString))).ToString, MsgBoxStyle.OkOnly, "Order Topdoc Document")
+                    If bTopdocsDocOrderError = False Then Call PostTopdocsOrderDocument(sTopDocLoginURL, ReadXMLDocumentResult)
                 End If
 
             Else
