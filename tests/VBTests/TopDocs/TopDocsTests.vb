@@ -75,6 +75,7 @@ Namespace TopDocs
                 Next
                 Using oMain As New Global.CloudFiler.MainForm() With {.sConfigPath = sDir}
                     oMain.Show()
+                    oSeen.Clear() ' what start-up itself shows is the start's tests' business
                     Dim oButton As Button = GetType(Global.CloudFiler.MainForm).GetProperty("ButtonTopDocs", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oMain)
                     GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oButton, {EventArgs.Empty})
                 End Using
