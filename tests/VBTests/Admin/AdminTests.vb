@@ -20,12 +20,14 @@ Namespace Admin
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             Process.Start(New ProcessStartInfo("odbcinst", "-u -s -l -n CFClients") With {.UseShellExecute = False}).WaitForExit()
+            File.Delete(Path.Combine(Path.GetTempPath(), "cfadmin-clients.db"))
         End Sub
     End Class
 
     ''' <summary>
     ''' Answers the modal dialogs a handler opens: message boxes (Yes/OK unless told otherwise) and
-    ''' folder pickers (the next queued folder), and keeps the message texts.
+    ''' folder pickers (the next queued folder, else Cancel), and keeps the message texts. The one
+    ''' made last answers, until it is disposed.
     ''' </summary>
     Friend Class Dialogs
         Implements IDisposable
@@ -34,22 +36,30 @@ Namespace Admin
         Private ReadOnly _oFolders As New Queue(Of String)
         Private ReadOnly _oAnswers As New Queue(Of DialogResult)
         Private ReadOnly _oShown As New HashSet(Of Form), _oAnswered As New HashSet(Of Form)
+        Private Shared _oCurrent As Dialogs
+        Private ReadOnly _oPrevious As Dialogs = _oCurrent
 
         Sub New(Optional sFolders() As String = Nothing, Optional oAnswers() As DialogResult = Nothing)
             If sFolders IsNot Nothing Then Array.ForEach(sFolders, AddressOf _oFolders.Enqueue)
             If oAnswers IsNot Nothing Then Array.ForEach(oAnswers, AddressOf _oAnswers.Enqueue)
+            _oCurrent = Me
             AddHandler _oTimer.Tick, AddressOf Answer
             _oTimer.Start()
         End Sub
 
         Private Sub Answer(sender As Object, e As EventArgs)
+            If _oCurrent IsNot Me Then Exit Sub
             For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
                 ' A dialog is answered on the tick after the one that first sees it shown.
                 If Not oForm.Modal OrElse Not oForm.Visible OrElse _oShown.Add(oForm) OrElse Not _oAnswered.Add(oForm) Then Continue For
                 Dim oOwner As Object = Field(oForm, "owner")
                 If TypeOf oOwner Is FolderBrowserDialog Then
-                    SetField(oOwner, "selectedPath", _oFolders.Dequeue())
-                    oForm.DialogResult = DialogResult.OK
+                    If _oFolders.Count = 0 Then
+                        oForm.DialogResult = DialogResult.Cancel
+                    Else
+                        SetField(oOwner, "selectedPath", _oFolders.Dequeue())
+                        oForm.DialogResult = DialogResult.OK
+                    End If
                 Else
                     Seen.Add(CStr(Field(oForm, "msgbox_text")))
                     Dim bYesNo As Boolean = CInt(Field(oForm, "msgbox_buttons")) = MessageBoxButtons.YesNo
@@ -60,6 +70,7 @@ Namespace Admin
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _oTimer.Dispose()
+            _oCurrent = _oPrevious
         End Sub
     End Class
 
@@ -81,7 +92,7 @@ Namespace Admin
             Return GetType(Form1).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, oArgs)
         End Function
         Friend Function NewFolder() As String
-            Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-tests", Guid.NewGuid().ToString("N").Substring(0, 8))
             Directory.CreateDirectory(s)
             Return s
         End Function
@@ -93,6 +104,7 @@ Namespace Admin
         Private ReadOnly _oForm As Form1
         Private ReadOnly _sConfig As String
         Private ReadOnly _bKept As Byte()
+        Private ReadOnly _oStray As New Dialogs()
 
         Public Sub New()
             _oForm = New Form1()
@@ -102,9 +114,12 @@ Namespace Admin
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            _oStray.Dispose()
             _oForm.Dispose()
             File.Delete(Ini())
             If _bKept IsNot Nothing Then File.WriteAllBytes(Ini(), _bKept)
+            If Directory.Exists(Path.Combine(Path.GetTempPath(), "cfadmin-tests")) Then Directory.Delete(Path.Combine(Path.GetTempPath(), "cfadmin-tests"), True)
+            Assert.Empty(_oStray.Seen)
         End Sub
 
         ''' <summary>A settings folder with a new settings database, picked through the system settings button.</summary>
