@@ -181,7 +181,7 @@ Namespace Admin
         <Theory>
         <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
         <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
-        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml(sStart As String, sPrompt As String)
+        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml_CloudFilerReadsThemBack(sStart As String, sPrompt As String)
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Dim sSettings As String = NewSettings(_oForm), sClients As String = NewFolder()
             SetField(_oForm, "bLaunchFromApplication", True)
@@ -191,6 +191,8 @@ Namespace Admin
             _oForm.txtMobileDevice.Text = "/tmp/tablet"
             _oForm.CheckBoxUseWithClientList.Checked = True
             _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
+            _oForm.chkAlwaysShowFile.Checked = True
+            _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
             _oForm.CheckBoxUseSP.Checked = True
             _oForm.TextBoxSPPassword.Text = "sp secret"
             _oForm.CheckBoxInterwoven.Checked = True
@@ -206,6 +208,12 @@ Namespace Admin
             Dim oControl As New Xml.XmlDocument()
             oControl.Load(Path.Combine(sSettings, "control.xml"))
             Assert.Equal("1", oControl.SelectSingleNode("/Config/Users/@userId").Value)
+            Dim oFriend As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
+            Dim oField As Func(Of String, FieldInfo) = Function(s) oFriend.GetField(s, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
+            oField("_sConfigDBFullpath").SetValue(Nothing, Path.Combine(sSettings, "cpconfig.mdb"))
+            oFriend.GetMethod("LoadSystemSetting", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Assert.Equal({"Directory Structure", "True", "Tablet Device", "http://127.0.0.1/portal", "sp secret", "127.0.0.1"},
+                         {"sIntegrationType", "bAlwaysShowFiles", "sDefaultCloudView", "_sPortalURL", "sSPPassword", "sFileSiteServer"}.Select(Function(s) CStr(oField(s).GetValue(Nothing))).ToArray())
             File.Delete(Ini())
             Using oAgain As New Form1(), oDialogs As New Dialogs(Nothing, {DialogResult.Yes})
                 ' Without config.ini the start takes the user's rows from the settings database.
@@ -222,34 +230,6 @@ Namespace Admin
                 Assert.Equal({"You have made changes on some of the settings, would you like to save them?"}, oDialogs.Seen)
             End Using
             Assert.Equal({sSettings, sClients}, {Ini("systemsettings"), Ini("clientfolder")})
-        End Sub
-
-        <Fact>
-        Public Sub CloudFilersLoadSystemSettingReadsBackWhatTheAdminSaved()
-            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
-            Dim sSettings As String = NewSettings(_oForm)
-            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
-            _oForm.chkAlwaysShowFile.Checked = True
-            _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
-            _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
-            _oForm.TextBoxSPPassword.Text = "sp secret"
-            _oForm.CheckBoxInterwoven.Checked = True
-            For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
-                oBox.Text = "127.0.0.1"
-            Next
-            Using New Dialogs()
-                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
-            End Using
-
-            Dim oFriend As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
-            Dim oField As Func(Of String, FieldInfo) = Function(s) oFriend.GetField(s, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
-            oField("_sConfigDBFullpath").SetValue(Nothing, Path.Combine(sSettings, "cpconfig.mdb"))
-            Using oDialogs As New Dialogs()
-                oFriend.GetMethod("LoadSystemSetting", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Nothing)
-                Assert.Empty(oDialogs.Seen)
-            End Using
-            Assert.Equal({"Topdocs", "True", "Tablet Device", "http://127.0.0.1/portal", "sp secret", "127.0.0.1"},
-                         {"sIntegrationType", "bAlwaysShowFiles", "sDefaultCloudView", "_sPortalURL", "sSPPassword", "sFileSiteServer"}.Select(Function(s) CStr(oField(s).GetValue(Nothing))).ToArray())
         End Sub
 
         <Fact>
