@@ -155,37 +155,46 @@ Namespace Admin
             Assert.Equal(sFolders, {_oForm.txtDirectoryStrucPath.Text, _oForm.txtPortalPath.Text, _oForm.txtMobileDevice.Text, _oForm.txtSmartPhonePath.Text})
         End Sub
 
-        <Fact>
-        Public Sub Start_LoadsConfigIniSettingsDatabaseDsnListAndIntegrationTypes_MissingConfigIniLeavesSettingsOff()
+        <Theory>
+        <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
+        <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
+        Public Sub Start_AsCloudFilerStartsIt_LoadsConfigIniSettingsDatabaseDsnListAndIntegrationTypes_MissingConfigIniLeavesSettingsOff(sStart As String, sPrompt As String)
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Assert.Equal("No configuration database found", _oForm.lblDatabasename.Text)
             Assert.False(_oForm.SettingsGroupBox.Enabled)
-            Assert.Contains("CFClients", _oForm.cbxDsnName.Items.Cast(Of String))
-
             Dim sSettings As String = NewSettings(_oForm)
             _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
             _oForm.txtPortalPath.Text = "/tmp/cloud"
             Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
 
-            Using oAgain As New Form1()
-                Run(oAgain, "Form1_Load", Nothing, EventArgs.Empty)
-                Assert.Equal(sSettings, oAgain.txtSystemSettings.Text)
-                Assert.Equal("/tmp/cloud", oAgain.txtPortalPath.Text)
-                Assert.Equal("cpconfig.mdb", oAgain.lblDatabasename.Text)
-                Assert.Equal("Topdocs", oAgain.cbxIntegrationType.SelectedItem)
-                Assert.Equal(6, oAgain.cbxIntegrationType.Items.Count)
-                Assert.Contains("CFClients", oAgain.cbxDsnName.Items.Cast(Of String))
-            End Using
+            ' The program itself, started with CloudFiler's argument; File > Save prompts and closes it.
+            Dim oProgram As New Threading.Thread(Sub() GetType(Form1).Assembly.EntryPoint.Invoke(Nothing, {New String() {sStart}}))
+            oProgram.SetApartmentState(Threading.ApartmentState.STA)
+            oProgram.Start()
+            Dim oShown As Form1 = Nothing
+            Do Until oShown IsNot Nothing OrElse Not oProgram.IsAlive
+                Threading.Thread.Sleep(100)
+                Try
+                    oShown = Application.OpenForms.OfType(Of Form1).FirstOrDefault(Function(f) f.Visible)
+                Catch ex As InvalidOperationException
+                End Try
+            Loop
+            Dim oDialogs As Dialogs = CType(oShown.Invoke(Function() New Dialogs()), Dialogs)
+            oShown.Invoke(Sub()
+                              Assert.Equal({sSettings, "/tmp/cloud", "cpconfig.mdb", "Topdocs"}, {oShown.txtSystemSettings.Text, oShown.txtPortalPath.Text, oShown.lblDatabasename.Text, oShown.cbxIntegrationType.SelectedItem})
+                              Assert.Equal(6, oShown.cbxIntegrationType.Items.Count)
+                              Assert.Contains("CFClients", oShown.cbxDsnName.Items.Cast(Of String))
+                          End Sub)
+            oShown.BeginInvoke(Sub() oShown.SaveToolStripMenuItem1.PerformClick())
+            Assert.True(oProgram.Join(TimeSpan.FromSeconds(30)))
+            oDialogs.Dispose()
+            Assert.Equal({sPrompt}, oDialogs.Seen)
         End Sub
 
-        <Theory>
-        <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
-        <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
-        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml_CloudFilerReadsThemBack(sStart As String, sPrompt As String)
+        <Fact>
+        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml_CloudFilerReadsThemBack()
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Dim sSettings As String = NewSettings(_oForm), sClients As String = NewFolder()
-            SetField(_oForm, "bLaunchFromApplication", True)
-            SetField(_oForm, "sStartupType", sStart)
             _oForm.cbxIntegrationType.SelectedItem = "Directory Structure"
             _oForm.txtDirectoryStrucPath.Text = sClients
             _oForm.txtMobileDevice.Text = "/tmp/tablet"
@@ -199,10 +208,7 @@ Namespace Admin
             For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
                 oBox.Text = "127.0.0.1"
             Next
-            Using oDialogs As New Dialogs()
-                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
-                Assert.Equal({sPrompt}, oDialogs.Seen)
-            End Using
+            Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
 
             Assert.Equal({sSettings, sClients, "/tmp/tablet", "1"}, {Ini("systemsettings"), Ini("clientfolder"), Ini("mobiledevice"), Ini("useclientlist")})
             Dim oControl As New Xml.XmlDocument()
