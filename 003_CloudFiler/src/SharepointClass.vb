@@ -243,6 +243,7 @@ Partial Public Class SharepointClass
                                                                                   oTargetDocuments.RootFolder.ServerRelativeUrl + _
                                                                                   "/" + Replace(inDestinationPath, "\", "/", 1, -1, CompareMethod.Binary) + _
                                                                                   "/" + sFilename + " ... done", ReportType._info)
+                                                                UploadDocument = True
 
 
                                                             Catch exSharePoint As Exception
@@ -290,6 +291,7 @@ Partial Public Class SharepointClass
 
                                             If UploadedDoc.Exists = True Then
                                                 bRepeatIteration = False
+                                                UploadDocument = True
                                                 sSPClientParameters = "SP200"
                                                 writeReport("Upload file error .... file exists - " & sSPClientParameters, ReportType._error)
                                             End If
@@ -332,6 +334,7 @@ Partial Public Class SharepointClass
 
                                                     If UploadedDoc.Exists = True Then
                                                         bRepeatIteration = False
+                                                        UploadDocument = True
                                                         sSPClientParameters = "SP200"
                                                         writeReport("Upload file level 2 error .... file exists - " & sSPClientParameters, ReportType._error)
                                                     End If
@@ -492,10 +495,10 @@ Partial Public Class SharepointClass
                             oReGetFolder = _oClientWeb.Lists.GetByTitle(sTargetLibrary)
                             _oClientContext.Load(oReGetFolder.RootFolder)
                             _oClientContext.ExecuteQuery()
-                            ' The folder is addressed by the library root URL plus this single
-                            ' segment, not by the path walked so far.
+                            ' The folder is addressed by the path walked so far (the library root
+                            ' URL for the first segment) plus this segment.
                             oCheckRootFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + _
-                                                                                               oReGetFolder.RootFolder.ServerRelativeUrl + _
+                                                                                               If(oCheckRootFolder Is Nothing, oReGetFolder.RootFolder.ServerRelativeUrl, oCheckRootFolder.ServerRelativeUrl) + _
                                                                                                "/" + sTranslatedFolder)
                             Console.WriteLine(sSPSiteURI + oReGetFolder.RootFolder.ServerRelativeUrl + _
                                                                                                "/" + sTranslatedFolder)
@@ -543,7 +546,8 @@ Partial Public Class SharepointClass
 
     ''' <summary>
     ''' Walks inOrgiginalFolderFullpath the same way CheckAndCreateFolder does, creating segments
-    ''' that CheckFolderExist does not find. The walk follows the original path only.
+    ''' that CheckFolderExist does not find, then gives the last folder the last name of
+    ''' inRenamedFolderFullpath.
     ''' </summary>
     Friend Function RenameFolder(ByVal inOrgiginalFolderFullpath As String, _
                                  ByVal inRenamedFolderFullpath As String) As Boolean
@@ -598,7 +602,7 @@ Partial Public Class SharepointClass
                             _oClientContext.Load(oReGetFolder.RootFolder)
                             _oClientContext.ExecuteQuery()
                             oCheckRootFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + _
-                                                                                               oReGetFolder.RootFolder.ServerRelativeUrl + _
+                                                                                               If(oCheckRootFolder Is Nothing, oReGetFolder.RootFolder.ServerRelativeUrl, oCheckRootFolder.ServerRelativeUrl) + _
                                                                                                "/" + sTranslatedFolder)
 
                             Try
@@ -627,6 +631,11 @@ Partial Public Class SharepointClass
 
                 Next
 
+                ' The last folder walked takes the last name of the renamed path.
+                If Not oCheckRootFolder.Name.Equals(aSharepointTargetSplitChar(aSharepointTargetSplitChar.Length - 1)) Then
+                    oCheckRootFolder.MoveTo(Left(oCheckRootFolder.ServerRelativeUrl, InStrRev(oCheckRootFolder.ServerRelativeUrl, "/")) & aSharepointTargetSplitChar(aSharepointTargetSplitChar.Length - 1))
+                    _oClientContext.ExecuteQuery()
+                End If
                 oCheckRootFolder = Nothing
 
                 Return True
@@ -992,10 +1001,10 @@ Partial Public Class SharepointClass
     Friend Function ConnectToSharepoint(ByVal inURI As String, ByVal inUser As String, ByVal inPassword As String) As Boolean
         _ConnectToSharePoint = False
         Try
-            sSPSiteURI = inURI
+            sSPSiteURI = CheckURI(inURI)
             sSiteUname = inUser
             sSitePassword = inPassword
-            _oClientContext = New ClientContext(inURI)
+            _oClientContext = New ClientContext(sSPSiteURI)
             _oClientContext.Credentials = New NetworkCredential(inUser, inPassword)
             _oClientWeb = _oClientContext.Web
             _oClientContext.Load(_oClientWeb)

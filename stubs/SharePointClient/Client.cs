@@ -175,6 +175,12 @@ namespace Microsoft.SharePoint.Client
         public int ItemCount { get { Check(); return Directory.EnumerateFileSystemEntries(Dir).Count(p => !Fields.IsSidecar(p)); } }
         public FolderCollection Folders => new FolderCollection(Ctx, this);
         public FileCollection Files => new FileCollection(Ctx, this);
+
+        public void MoveTo(string newUrl)
+        {
+            var target = new Folder(Ctx, Ctx.ServerRelative(newUrl));
+            Ctx.Queue(() => { Check(); Directory.Move(Dir, target.Dir); });
+        }
     }
 
     public class FolderCollection : ClientObject, IEnumerable<Folder>
