@@ -72,6 +72,7 @@ Namespace CloudFilerApp
                 Ini(sIni, "useclientlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxUseWithClientList").CheckState)))
                 Ini(sIni, "alwaysUseFolderlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxAlwaysUseFolderList").CheckState)))
                 Reach.Run(f, "SaveSystemSetting")
+                Reach.Run(f, "FinaliseConfig", Path.Combine(Settings, "control.xml"))
             End Using
         End Sub
 
@@ -125,8 +126,9 @@ Namespace CloudFilerApp
         Implements IDisposable
         Public ReadOnly Seen As New List(Of String)
         Public Answers As New Queue(Of DialogResult)
-        ''' <summary>For a modal form that is not a message box: what to do with it (then it is closed with OK).</summary>
+        ''' <summary>For a modal form that is not a message box: what to do with it, closing it included (without it the form is closed with OK).</summary>
         Public OnForm As Action(Of Form)
+        Private ReadOnly _oHandled As New HashSet(Of Form)
         Private ReadOnly _oTimer As New Timer With {.Interval = 50}
 
         Sub New()
@@ -139,9 +141,12 @@ Namespace CloudFilerApp
                 If Not oForm.Modal OrElse Not oForm.Visible Then Continue For
                 Dim sText As Object = Reach.Field(oForm, "msgbox_text")
                 If sText Is Nothing Then
+                    If _oHandled.Contains(oForm) Then Continue For
+                    _oHandled.Add(oForm)
                     Seen.Add(oForm.Name)
-                    If OnForm IsNot Nothing Then OnForm(oForm)
-                    If oForm.Visible Then oForm.DialogResult = DialogResult.OK
+                    ' Run after this tick, so the dialogs the form opens in turn are answered too.
+                    Dim f As Form = oForm
+                    If OnForm IsNot Nothing Then oForm.BeginInvoke(Sub() OnForm(f)) Else oForm.DialogResult = DialogResult.OK
                 Else
                     Seen.Add(CStr(sText))
                     Dim bYesNo As Boolean = CInt(Reach.Field(oForm, "msgbox_buttons")) = MessageBoxButtons.YesNo
@@ -189,6 +194,11 @@ Namespace CloudFilerApp
 
         Friend Function Run(o As Object, sName As String, ParamArray oArgs() As Object) As Object
             Return o.GetType().GetMethod(sName, Flags).Invoke(o, oArgs)
+        End Function
+
+        ''' <summary>Runs a routine of one of CloudFiler's modules.</summary>
+        Friend Function RunIn(sModule As String, sName As String, ParamArray oArgs() As Object) As Object
+            Return GetType(MainForm).Assembly.GetType("CloudFiler." & sModule).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, oArgs)
         End Function
 
         Friend Function Ctl(Of T As Control)(f As Control, sName As String) As T

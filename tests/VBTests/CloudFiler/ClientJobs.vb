@@ -1,17 +1,82 @@
 Imports System.IO
 Imports System.Windows.Forms
 Imports Xunit
+Imports CloudFiler
 
 Namespace CloudFilerApp
+    ''' <summary>Seats, the main window's set-up, the client list and the client's documents.</summary>
     <Collection("CloudFiler jobs")>
     Public Class ClientJobs
+        ''' <summary>A client folder A001 (Tax, a letter) and B002.</summary>
+        Friend Shared Sub Clients(s As Seat)
+            s.Dir("clients", "A001", "Tax")
+            File.WriteAllText(Path.Combine(s.Clients, "A001", "letter.txt"), "Dear client")
+            s.Dir("clients", "B002")
+        End Sub
+
         <Fact>
-        Public Sub MainWindow_SetUpFromTheAdminsConfigIniAndSettingsDatabase()
-            Using s As New Seat()
-                s.Dir("clients", "A001", "Tax")
+        Public Sub MainWindow_SetUpFromTheAdminsConfigIniAndSettingsDatabase_ClientListFromFolderNames()
+            Using s As New Seat(bShow:=False)
+                Clients(s)
+                s.Show()
                 Assert.True(s.Form.Visible)
-                Assert.Equal(s.Cloud, Globals("sCloudPortalPath"))
-                Assert.Equal("Directory Structure", Globals("sIntegrationType"))
+                Assert.Equal({s.Cloud, "Directory Structure", "http://127.0.0.1:18790/portal"}, {Globals("sCloudPortalPath"), Globals("sIntegrationType"), Globals("_sPortalURL")})
+                Assert.Equal({"A001", "B002"}, Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").Items.Cast(Of String).OrderBy(Function(x) x))
+                Assert.True(Ctl(Of Button)(s.Form, "btnDisplayIpadView").Enabled And Ctl(Of Button)(s.Form, "btnIphone").Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ClientList_FromTheDsn_GoShowsTheClientsDocuments_AndTheirDetails()
+            Using oDsn = SampleDsn("CFJobs", Path.Combine(Path.GetTempPath(), "cfjobs-clients.db")), s As New Seat("CFJobs", bShow:=False)
+                Clients(s)
+                s.Show()
+                Dim oList As ComboBox = Ctl(Of ComboBox)(s.Form, "ComboBoxClientList")
+                Assert.Equal({"A001; Alder and Sons", "B002; Birch Holdings", "C003; Cedar Partners"}, oList.Items.Cast(Of String))
+                oList.SelectedIndex = 0
+                s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+                Dim oRoot As TreeNode = s.Tree("DocumentDataTreeView").Nodes(0)
+                Assert.Equal(Path.Combine(s.Clients, "A001"), oRoot.Text)
+                Assert.Equal({"Tax", "letter.txt"}, oRoot.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                Assert.Contains("Alder and Sons", CStr(Globals("sTooltipText")))
+                Assert.Equal("", s.Form.sParam)
+
+                ' A client with no folder: nothing to show, the trees stay off.
+                oList.SelectedIndex = 2
+                s.Run("ComboBoxClientList_KeyDown", oList, New KeyEventArgs(Keys.Enter))
+                Assert.Equal(0, s.Tree("DocumentDataTreeView").Nodes.Count)
+                Assert.False(s.Tree("FolderTreeView").Enabled)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub ClientList_FromFolderNames_EnterShowsTheClientsDocuments()
+            Using s As New Seat(bShow:=False)
+                Clients(s)
+                s.Show()
+                Dim oList As ComboBox = Ctl(Of ComboBox)(s.Form, "ComboBoxClientList")
+                oList.SelectedItem = "A001"
+                s.Run("ComboBoxClientList_KeyDown", oList, New KeyEventArgs(Keys.Enter))
+                Assert.Equal({"Tax", "letter.txt"}, s.Tree("DocumentDataTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SeatsExceeded_RemoveUserListsTheSeatsInControlXml_AndRemovesOne()
+            Using s As New Seat(bShow:=False)
+                Dim sControl As String = Path.Combine(s.Settings, "control.xml")
+                ' The Admin's save registered this seat; a second one as the splash registers it.
+                RunIn("XmlModule", "WriteXMLNode", sControl, "Config", "Users", New String() {"UName,ben", "Machine,pc-ben"})
+                ' As MainForm's Load opens it when the splash found the seats exceeded.
+                Using oDialog As New RemoveUserDialog()
+                    oDialog.Show()
+                    Dim oList As ListView = Ctl(Of ListView)(oDialog, "ListViewUsers")
+                    Assert.Equal({My.User.Name, "ben"}, oList.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+                    oList.Items(1).Selected = True
+                    Reach.Run(oDialog, "btnRemoveUser_Click", Nothing, EventArgs.Empty)
+                    Assert.Equal(1, oList.Items.Count)
+                End Using
+                Assert.DoesNotContain("ben", File.ReadAllText(sControl))
             End Using
         End Sub
     End Class
