@@ -99,8 +99,8 @@ Partial Public Class MainForm
                                 'Copy the file
                                 oFile.CopyTo(CheckDirectory(CheckDirectory(sCloudPortalPath) & oDestNode.FullPath) & _sSelectedFilenameToCopy)
 
-                                'Write to undo list
-                                WriteUndoList(CheckDirectory(oDestNode.FullPath) & oFile.Name)
+                                'Write to undo list (the copy's full path, under the cloud folder, for Undo to delete)
+                                WriteUndoList(CheckDirectory(CheckDirectory(sCloudPortalPath) & oDestNode.FullPath) & oFile.Name)
                             End If
 
                             'Display message

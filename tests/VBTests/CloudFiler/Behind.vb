@@ -143,7 +143,7 @@ Namespace CloudFilerApp
                 If sText Is Nothing Then
                     If _oHandled.Contains(oForm) Then Continue For
                     _oHandled.Add(oForm)
-                    Seen.Add(oForm.Name)
+                    Seen.Add(oForm.GetType().Name)
                     ' Run after this tick, so the dialogs the form opens in turn are answered too.
                     Dim f As Form = oForm
                     If OnForm IsNot Nothing Then oForm.BeginInvoke(Sub() OnForm(f)) Else oForm.DialogResult = DialogResult.OK

@@ -1,0 +1,72 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports CloudFiler
+
+Namespace CloudFilerApp
+    ''' <summary>Destination views, filing by drag, undo, and drops onto the client document tree.</summary>
+    <Collection("CloudFiler jobs")>
+    Public Class DestinationJobs
+        ''' <summary>Client A001 picked; its cloud folder A001 (Shared) and a tablet folder exist.</summary>
+        Private Shared Function Picked(Optional sView As String = "Cloud Filer") As Seat
+            Dim s As New Seat(sView:=sView, bShow:=False)
+            ClientJobs.Clients(s)
+            s.Dir("cloud", "A001", "Shared")
+            s.Dir("tablet", "Board")
+            s.Show()
+            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
+            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            Return s
+        End Function
+
+        ''' <summary>Clicks the client's letter, then drops it on a destination folder node.</summary>
+        Private Shared Sub FileTheLetter(s As Seat, oTarget As TreeNode)
+            s.Click(s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0).Nodes(1))
+            s.Drop(s.Tree("FolderTreeView"), oTarget)
+        End Sub
+
+        <Fact>
+        Public Sub Views_CloudTabletPhone_AndRefreshByButtonF5AndMenu()
+            Using s As Seat = Picked()
+                Dim oFolders As TreeView = s.Tree("FolderTreeView")
+                Assert.Equal("A001", oFolders.Nodes(0).Text)
+                Assert.Equal({"Shared"}, oFolders.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                Assert.Equal({"Board"}, oFolders.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                Ctl(Of Button)(s.Form, "btnIphone").PerformClick()
+                Assert.Equal(s.Phone & "/", oFolders.Nodes(0).Text)
+                Ctl(Of Button)(s.Form, "btnDisplayCloud").PerformClick()
+                s.Dir("cloud", "A001", "New")
+                Ctl(Of Button)(s.Form, "btnRefresh").PerformClick()
+                Assert.Contains("New", s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                s.Dir("cloud", "A001", "Newer")
+                s.Run("MainForm_KeyDown", Nothing, New KeyEventArgs(Keys.F5))
+                Assert.Contains("Newer", s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                s.Dir("cloud", "A001", "Newest")
+                s.Item("RefreshF5ToolStripMenuItem").PerformClick()
+                Assert.Contains("Newest", s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub FilingByDrag_CopiesIntoTheCloudFolder_ThenUndoRemovesIt()
+            Using s As Seat = Picked()
+                FileTheLetter(s, s.Tree("FolderTreeView").Nodes(0).Nodes(0))
+                Dim sFiled As String = Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")
+                Assert.Equal("Dear client", File.ReadAllText(sFiled))
+                Assert.Contains("Upload the selected file?", s.Dialogs.Seen)
+                s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.False(File.Exists(sFiled))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub UndoWithAnEmptyLog_DeletesNothing()
+            Using s As Seat = Picked()
+                s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.True(CBool(Globals("bUndoFileIsEmpty")))
+                Assert.True(File.Exists(Path.Combine(s.Clients, "A001", "letter.txt")))
+            End Using
+        End Sub
+    End Class
+End Namespace
