@@ -63,16 +63,7 @@ Namespace CloudFilerApp
                     Ctl(Of ComboBox)(f, "ComboBoxTableViews").SelectedItem = "ClientList"
                     Ctl(Of ListBox)(f, "ListBoxClientList").Items.AddRange({"ClientCode", "ClientName"})
                 End If
-                ' Save's config.ini part, as SaveConfigFile writes it (the same IniModule), then its database part.
-                Dim sIni As String = Path.Combine(Config, "config.ini")
-                Directory.CreateDirectory(Config)
-                For i As Integer = 0 To 4
-                    Ini(sIni, {"systemsettings", "clientfolder", "portal", "mobiledevice", "phonedevice"}(i), sValues(i))
-                Next
-                Ini(sIni, "useclientlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxUseWithClientList").CheckState)))
-                Ini(sIni, "alwaysUseFolderlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxAlwaysUseFolderList").CheckState)))
-                Reach.Run(f, "SaveSystemSetting")
-                Reach.Run(f, "FinaliseConfig", Path.Combine(Settings, "control.xml"))
+                Reach.Run(f, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
             End Using
         End Sub
 
@@ -172,11 +163,6 @@ Namespace CloudFilerApp
                 GetType(MainForm).Assembly.GetType("CloudFiler.FriendModule").GetField(sName, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, value)
             End Set
         End Property
-
-        ''' <summary>CloudFiler's own IniModule.INIWrite (on the kernel32 stand-in), into section General.</summary>
-        Friend Sub Ini(sFile As String, sKey As String, sValue As String)
-            GetType(MainForm).Assembly.GetType("CloudFiler.IniModule").GetMethod("INIWrite").Invoke(Nothing, {sFile, "General", sKey, sValue})
-        End Sub
 
         Friend Function Field(o As Object, sName As String) As Object
             Dim t As Type = o.GetType()
