@@ -98,6 +98,9 @@ Partial Public Class MainForm
             DocumentDataTreeView.ShowRootLines = False
             DocumentDataTreeView.ShowNodeToolTips = True
             DocumentDataTreeView.ShowPlusMinus = True
+            ' A node's FullPath is its file's path on disk only when joined with the system's own
+            ' separator, which files opened outside .NET (images, PDF pages) need.
+            DocumentDataTreeView.PathSeparator = Path.DirectorySeparatorChar
 
             If sIntegrationType = "VALNEVIK_DM" Then
 

@@ -198,8 +198,10 @@ Partial Public Class MainForm
                                         _bNoDocumentLoaded = False
 
                                     Finally
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oRange)
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oWordDoc)
+                                        ' Only COM objects are released: ReleaseComObject throws for any other
+                                        ' (a stand-in, or Nothing), which would wipe the preview just pasted.
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oRange)
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oWordDoc) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oWordDoc)
                                         oWordDoc = Nothing
                                         ' This overwrites the clipboard with a single space so the
                                         ' copied document does not stay on it. Whatever the user
@@ -256,8 +258,8 @@ Partial Public Class MainForm
                                         _bNoDocumentLoaded = False
 
                                     Finally
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oRange)
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oExcelWorkBook)
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oRange) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oRange)
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oExcelWorkBook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oExcelWorkBook)
                                         oExcelWorkBook = Nothing
                                         Clipboard.SetText(" ")
                                         PreviewRichTextBox.ReadOnly = True
@@ -321,8 +323,8 @@ Partial Public Class MainForm
                                         _bNoDocumentLoaded = False
 
                                     Finally
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oSession)
-                                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oSession) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oSession)
+                                        If System.Runtime.InteropServices.Marshal.IsComObject(oMailItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oMailItem)
                                         oMailItem = Nothing
                                         oSession = Nothing
                                         Clipboard.SetText(" ")
