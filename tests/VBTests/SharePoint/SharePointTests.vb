@@ -53,7 +53,6 @@ Namespace SharePoint
                 f.CheckBoxSPUseCustomRootFolder.Checked = True
                 f.TextBoxUseSPCustomFolder.Text = sLibrary
                 Admin.Run(f, "SaveSystemSetting")
-                Admin.Run(f, "FinaliseConfig", Path.Combine(s.Settings, "control.xml"))
             End Using
         End Sub
 
