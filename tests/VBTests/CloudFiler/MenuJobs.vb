@@ -4,9 +4,78 @@ Imports Xunit
 Imports CloudFiler
 
 Namespace CloudFilerApp
-    ''' <summary>The folder menu, About and Exit.</summary>
+    ''' <summary>The folder and document menus, the date filter, Paper Buster settings, System settings, About and Exit.</summary>
     <Collection("CloudFiler jobs")>
     Public Class MenuJobs
+        Private Shared Function Picked() As Seat
+            Dim s As New Seat(bShow:=False)
+            ClientJobs.Clients(s)
+            s.Dir("cloud", "A001", "Shared")
+            s.Dir("tablet", "Board")
+            s.Show()
+            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
+            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            Return s
+        End Function
+
+        <Fact>
+        Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy()
+            Using s As Seat = Picked()
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                For i As Integer = 1 To 2
+                    Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
+                    oDocs.SelectedNode = oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "letter.txt")
+                    s.Run("CopyDocumentToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                    s.Click(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), MouseButtons.Right)
+                    s.Run("PasteToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Next
+                Assert.Equal({"letter(1).txt", "letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub DateFilter_KeepsTheChosenDate()
+            Using s As Seat = Picked()
+                s.Dialogs.OnForm = Sub(f)
+                                       f.Controls.OfType(Of DateTimePicker).First().Value = New Date(2026, 1, 2)
+                                       CType(f.AcceptButton, Button).PerformClick()
+                                   End Sub
+                s.Run("Button3_Click_1", Nothing, EventArgs.Empty)
+                Assert.Equal("02/01/2026", Globals("sSelectedDateFilter"))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PaperBusterSettings_PickTheTypeAndFolder_ThenTheViewShowsIt()
+            Using s As Seat = Picked()
+                Dim sPb As String = Path.Combine(Path.GetDirectoryName(s.Config), "JalvoNix " & Path.GetFileName(s.Root))
+                Directory.CreateDirectory(sPb)
+                Try
+                    RunIn("IniModule", "INIWrite", Path.Combine(sPb, "machine.ini"), "Program", "RegApplicationTitle", "Paper Buster")
+                    RunIn("IniModule", "INIWrite", Path.Combine(sPb, "machine.ini"), "Program", "ServerPath", s.Dir("pb"))
+                    s.Dialogs.OnForm = Sub(f)
+                                           Ctl(Of ListBox)(f, "lbJalvoNixTypes").SelectedItem = "Paper Buster"
+                                           Ctl(Of RadioButton)(f, "rbToBeFiledFolder").Checked = True
+                                           Ctl(Of Button)(f, "OK_Button").PerformClick()
+                                       End Sub
+                    s.Run("JalvoNixFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                    Assert.Equal({"Paper Buster", "ToBe Filed"}, {Globals("_PB_Type"), Globals("_PB_Folder")})
+
+                    ' The folder path comes from the user's Paper Buster settings, under a DOMAIN\user
+                    ' logon; it is stored here the same way, then the view is rebuilt.
+                    Dim sFolder As String = s.Dir("pb", "Users", "ROOT", "Scanned Documents", "Scanned Documents to be Filed")
+                    RunIn("FriendModule", "SaveUserOptions", "ToBeFolderPath", sFolder, [Enum].ToObject(GetType(MainForm).Assembly.GetType("CloudFiler.FriendModule+OPTIONTYPE"), 2), "ToBeFolderPath")
+                    File.WriteAllText(Path.Combine(sFolder, "scan1.pdf"), "")
+                    s.Item("RefreshF5ToolStripMenuItem").PerformClick()
+                    Ctl(Of Button)(s.Form, "btnJalvoNix").PerformClick()
+                    Assert.Equal("ToBe Filed", s.Tree("FolderTreeView").Nodes(0).Text)
+                    Assert.Equal({"scan1.pdf"}, s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                Finally
+                    Directory.Delete(sPb, True)
+                End Try
+            End Using
+        End Sub
+
         <Fact>
         Public Sub About_ShowsTheAboutDialog()
             Using s As New Seat()
