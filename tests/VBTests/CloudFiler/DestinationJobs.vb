@@ -61,6 +61,25 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
+        Public Sub DropOntoTheClientDocumentTree_CopiesTheClickedDestinationFile_ButNotOntoOneThatExists()
+            Using s As Seat = Picked()
+                File.WriteAllText(Path.Combine(s.Tablet, "Board", "minutes.txt"), "Minutes")
+                s.Item("RefreshF5ToolStripMenuItem").PerformClick()
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                Dim oBoard As TreeNode = s.Tree("FolderTreeView").Nodes(0).Nodes(0)
+                oBoard.Expand()
+                For i As Integer = 1 To 2
+                    Dim oMinutes As TreeNode = oBoard.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "minutes.txt")
+                    s.Click(s.Tree("FolderTreeView"), oMinutes)
+                    s.Drop(s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0))
+                Next
+                Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "minutes.txt")))
+                ' The second drop finds the file there: the copy refuses it and says so.
+                Assert.Contains(s.Dialogs.Seen, Function(m) m.Contains("exists"))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub UndoWithAnEmptyLog_DeletesNothing()
             Using s As Seat = Picked()
                 s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
