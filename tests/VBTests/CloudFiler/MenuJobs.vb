@@ -18,6 +18,29 @@ Namespace CloudFilerApp
             Return s
         End Function
 
+        ''' <summary>Types sName into the label editor the tree opened, and ends the edit as Enter does.</summary>
+        Private Shared Sub Type(oTree As TreeView, oNode As TreeNode, sName As String)
+            Dim oEditor As Object = GetType(TreeView).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(f) GetType(TextBox).IsAssignableFrom(f.FieldType)).GetValue(oTree)
+            CType(oEditor, TextBox).Text = sName
+            oNode.EndEdit(False)
+        End Sub
+
+        <Fact>
+        Public Sub FolderMenu_NewFolderThenRename()
+            Using s As Seat = Picked()
+                Dim oFolders As TreeView = s.Tree("FolderTreeView")
+                oFolders.SelectedNode = oFolders.Nodes(0).Nodes(0)
+                s.Run("NewFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Type(oFolders, oFolders.SelectedNode.Nodes(0), "Minutes")
+                Assert.True(Directory.Exists(Path.Combine(s.Cloud, "A001", "Shared", "Minutes")))
+                Dim oMinutes As TreeNode = oFolders.Nodes(0).Nodes(0).Nodes(0)
+                oFolders.LabelEdit = True
+                oMinutes.BeginEdit()
+                Type(oFolders, oMinutes, "Notes")
+                Assert.Equal({"Notes"}, Directory.GetDirectories(Path.Combine(s.Cloud, "A001", "Shared")).Select(Function(d) Path.GetFileName(d)))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy()
             Using s As Seat = Picked()
