@@ -41,6 +41,42 @@ Namespace CloudFilerApp
             End Using
         End Sub
 
+        ''' <summary>
+        ''' Runs oWhile with the shell tools the shell32 stand-in calls (xdg-open, lp, gdbus) replaced on PATH by ones
+        ''' that only note their command line; returns the lines noted.
+        ''' </summary>
+        Private Shared Function ShellCalls(s As Seat, oWhile As Action) As String()
+            Dim sBin As String = s.Dir("bin"), sLog As String = Path.Combine(s.Root, "shell.log"), sPath As String = Environment.GetEnvironmentVariable("PATH")
+            For Each sTool In {"xdg-open", "lp", "gdbus"}
+                File.WriteAllText(Path.Combine(sBin, sTool), "#!/bin/sh" & vbLf & "echo ""$(basename $0) $*"" >> '" & sLog & "'" & vbLf)
+                Process.Start("chmod", "+x """ & Path.Combine(sBin, sTool) & """").WaitForExit()
+            Next
+            Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
+            Try
+                oWhile()
+                Threading.Thread.Sleep(500)
+            Finally
+                Environment.SetEnvironmentVariable("PATH", sPath)
+            End Try
+            Return If(File.Exists(sLog), File.ReadAllLines(sLog), {})
+        End Function
+
+        <Fact>
+        Public Sub FolderMenu_Properties_GoesToTheFileManagerThroughTheShell()
+            Using s As Seat = Picked()
+                Dim sFile As String = Path.Combine(s.Tablet, "Board", "minutes.txt")
+                File.WriteAllText(sFile, "Minutes")
+                s.Item("RefreshF5ToolStripMenuItem").PerformClick()
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                Dim oFolders As TreeView = s.Tree("FolderTreeView")
+                Dim oBoard As TreeNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Board")
+                Assert.True(oBoard.Nodes.Count > 0, String.Join(",", oFolders.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.FullPath)))
+                oFolders.SelectedNode = oBoard.Nodes(0)
+                Dim sCalls() As String = ShellCalls(s, Sub() s.Run("PropertiesToolStripMenuItem_Click", Nothing, EventArgs.Empty))
+                Assert.Contains(sCalls, Function(c) c.StartsWith("gdbus call") AndAlso c.Contains("ShowItemProperties ['file://" & sFile & "']"))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy()
             Using s As Seat = Picked()
