@@ -81,7 +81,12 @@ Namespace CloudFilerApp
         End Function
 
         Public Function Item(sName As String) As ToolStripMenuItem
-            Return CType(GetType(MainForm).GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Form), ToolStripMenuItem)
+            Return CType(Member(sName), ToolStripMenuItem)
+        End Function
+
+        ''' <summary>A designer member of the main window (menu item, tooltip).</summary>
+        Public Function Member(sName As String) As Object
+            Return GetType(MainForm).GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Form)
         End Function
 
         Public Function Tree(sName As String) As TreeView

@@ -39,6 +39,9 @@ Namespace CloudFilerApp
                 Assert.Equal(Path.Combine(s.Clients, "A001"), oRoot.Text)
                 Assert.Equal({"Tax", "letter.txt"}, oRoot.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
                 Assert.Contains("Alder and Sons", CStr(Globals("sTooltipText")))
+                ' The client details tip: a click pins it.
+                s.Run("PictureBoxClientDetails_MouseClick", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Assert.True(CType(s.Member("ToolTipClientDetails"), ToolTip).ShowAlways)
                 Assert.Equal("", s.Form.sParam)
 
                 ' A client with no folder: nothing to show, the trees stay off.
