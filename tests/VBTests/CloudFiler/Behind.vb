@@ -63,15 +63,7 @@ Namespace CloudFilerApp
                     Ctl(Of ComboBox)(f, "ComboBoxTableViews").SelectedItem = "ClientList"
                     Ctl(Of ListBox)(f, "ListBoxClientList").Items.AddRange({"ClientCode", "ClientName"})
                 End If
-                ' Save's config.ini part, as SaveConfigFile writes it (the same IniModule), then its database part.
-                Dim sIni As String = Path.Combine(Config, "config.ini")
-                Directory.CreateDirectory(Config)
-                For i As Integer = 0 To 4
-                    Ini(sIni, {"systemsettings", "clientfolder", "portal", "mobiledevice", "phonedevice"}(i), sValues(i))
-                Next
-                Ini(sIni, "useclientlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxUseWithClientList").CheckState)))
-                Ini(sIni, "alwaysUseFolderlist", CStr(CInt(Ctl(Of CheckBox)(f, "CheckBoxAlwaysUseFolderList").CheckState)))
-                Reach.Run(f, "SaveSystemSetting")
+                Reach.Run(f, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
             End Using
         End Sub
 
@@ -89,7 +81,12 @@ Namespace CloudFilerApp
         End Function
 
         Public Function Item(sName As String) As ToolStripMenuItem
-            Return CType(GetType(MainForm).GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Form), ToolStripMenuItem)
+            Return CType(Member(sName), ToolStripMenuItem)
+        End Function
+
+        ''' <summary>A designer member of the main window (menu item, tooltip).</summary>
+        Public Function Member(sName As String) As Object
+            Return GetType(MainForm).GetProperty(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Form)
         End Function
 
         Public Function Tree(sName As String) As TreeView
@@ -125,8 +122,9 @@ Namespace CloudFilerApp
         Implements IDisposable
         Public ReadOnly Seen As New List(Of String)
         Public Answers As New Queue(Of DialogResult)
-        ''' <summary>For a modal form that is not a message box: what to do with it (then it is closed with OK).</summary>
+        ''' <summary>For a modal form that is not a message box: what to do with it, closing it included (without it the form is closed with OK).</summary>
         Public OnForm As Action(Of Form)
+        Private ReadOnly _oHandled As New HashSet(Of Form)
         Private ReadOnly _oTimer As New Timer With {.Interval = 50}
 
         Sub New()
@@ -139,9 +137,12 @@ Namespace CloudFilerApp
                 If Not oForm.Modal OrElse Not oForm.Visible Then Continue For
                 Dim sText As Object = Reach.Field(oForm, "msgbox_text")
                 If sText Is Nothing Then
-                    Seen.Add(oForm.Name)
-                    If OnForm IsNot Nothing Then OnForm(oForm)
-                    If oForm.Visible Then oForm.DialogResult = DialogResult.OK
+                    If _oHandled.Contains(oForm) Then Continue For
+                    _oHandled.Add(oForm)
+                    Seen.Add(oForm.GetType().Name)
+                    ' Run after this tick, so the dialogs the form opens in turn are answered too.
+                    Dim f As Form = oForm
+                    If OnForm IsNot Nothing Then oForm.BeginInvoke(Sub() OnForm(f)) Else oForm.DialogResult = DialogResult.OK
                 Else
                     Seen.Add(CStr(sText))
                     Dim bYesNo As Boolean = CInt(Reach.Field(oForm, "msgbox_buttons")) = MessageBoxButtons.YesNo
@@ -168,11 +169,6 @@ Namespace CloudFilerApp
             End Set
         End Property
 
-        ''' <summary>CloudFiler's own IniModule.INIWrite (on the kernel32 stand-in), into section General.</summary>
-        Friend Sub Ini(sFile As String, sKey As String, sValue As String)
-            GetType(MainForm).Assembly.GetType("CloudFiler.IniModule").GetMethod("INIWrite").Invoke(Nothing, {sFile, "General", sKey, sValue})
-        End Sub
-
         Friend Function Field(o As Object, sName As String) As Object
             Dim t As Type = o.GetType()
             While t IsNot Nothing
@@ -189,6 +185,11 @@ Namespace CloudFilerApp
 
         Friend Function Run(o As Object, sName As String, ParamArray oArgs() As Object) As Object
             Return o.GetType().GetMethod(sName, Flags).Invoke(o, oArgs)
+        End Function
+
+        ''' <summary>Runs a routine of one of CloudFiler's modules.</summary>
+        Friend Function RunIn(sModule As String, sName As String, ParamArray oArgs() As Object) As Object
+            Return GetType(MainForm).Assembly.GetType("CloudFiler." & sModule).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, oArgs)
         End Function
 
         Friend Function Ctl(Of T As Control)(f As Control, sName As String) As T
