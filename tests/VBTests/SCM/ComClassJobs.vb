@@ -33,7 +33,7 @@ Namespace SCM
         Public Sub InitDownloadWithDownloadForm_ThenCommencingDownload_MirrorTheAreasIntoAFolderTree()
             Dim bPlan() As Byte = ScmSite.Bytes(200000, 7)
             fx.Service.AddUserFile(fx.Area, fx.Folder, "Plan", "bin", bPlan)
-            Dim sDest As String = ScmSite.TempDir(), sShown As String = Nothing
+            Dim sDest As String = ScmSite.TempDir(), sShown As String = Nothing, bFirst() As Byte = Nothing
             Dim oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick, Sub()
                                         For Each f As DownloadForm In Application.OpenForms.OfType(Of DownloadForm).Where(Function(x) x.Visible).ToArray()
@@ -41,18 +41,21 @@ Namespace SCM
                                             f.Controls.Find("TextBoxDestinationpath", True)(0).Text = sDest
                                             CType(f.Controls.Find("ButtonCommence", True)(0), Button).PerformClick()
                                             sShown = f.Controls.Find("TextBoxDisplay", True)(0).Text
+                                            bFirst = File.ReadAllBytes(Path.Combine(sDest, "Acme Ltd", "Accounts", "Plan.bin"))
+                                            ' A file added since is fetched by the next start; those already here are kept.
+                                            fx.Service.AddUserFile(fx.Area, fx.Folder, "Later", "txt", ScmSite.Bytes(10))
+                                            File.WriteAllText(Path.Combine(sDest, "Acme Ltd", "Accounts", "Plan.bin"), "kept")
+                                            com.CommencingDownload(sDest, "", "", "")
                                             f.Close()
                                         Next
                                     End Sub
             Using oAside = ScmSite.ConfigAside(), oTicks As Timer = oTimer
                 oTimer.Start()
                 com.InitDownload()
-                Assert.Equal(bPlan, File.ReadAllBytes(Path.Combine(sDest, "Acme Ltd", "Accounts", "Plan.bin")))
+                Assert.Equal(bPlan, bFirst)
                 Assert.Contains("Processing..., WebSpace: Acme Ltd, FolderPath: /Accounts, Filename: Plan.bin", sShown)
-
-                fx.Service.AddUserFile(fx.Area, fx.Folder, "Later", "txt", ScmSite.Bytes(10))
-                com.CommencingDownload(sDest, "", "", "")
                 Assert.Equal(ScmSite.Bytes(10), File.ReadAllBytes(Path.Combine(sDest, "Acme Ltd", "Accounts", "Later.txt")))
+                Assert.Equal("kept", File.ReadAllText(Path.Combine(sDest, "Acme Ltd", "Accounts", "Plan.bin")))
             End Using
         End Sub
 

@@ -24,6 +24,9 @@ Namespace SCM
         Public ReadOnly Area, Folder As Integer
 
         Sub New()
+            ' The forms' handlers run on the test thread outside a message loop; a WinForms context
+            ' installed there would hold Mono's WCF client calls until they time out.
+            Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
             Server.Start(ScmServer.EnsureCertificate(Path.Combine(Path.GetTempPath(), "scmtest-cert")), ScmServer.FreePort(), ScmServer.FreePort())
             Area = Service.CreateSampleArea("Acme Ltd", "Accounts")
             Folder = Area + 1
@@ -53,13 +56,12 @@ Namespace SCM
             End Get
         End Property
 
-        ''' <summary>That data folder kept aside while a test writes folderInfo.xml there.</summary>
+        ''' <summary>The folderInfo.xml there kept aside while a test writes its own, then put back.</summary>
         Public Shared Function ConfigAside() As IDisposable
-            Dim sConfig As String = Path.GetDirectoryName(FolderInfo), sAside As String = sConfig & ".scm9"
-            If Directory.Exists(sConfig) Then Directory.Move(sConfig, sAside)
+            Dim bKept() As Byte = If(File.Exists(FolderInfo), File.ReadAllBytes(FolderInfo), Nothing)
             Return New Undo(Sub()
-                                If Directory.Exists(sConfig) Then Directory.Delete(sConfig, True)
-                                If Directory.Exists(sAside) Then Directory.Move(sAside, sConfig)
+                                File.Delete(FolderInfo)
+                                If bKept IsNot Nothing Then File.WriteAllBytes(FolderInfo, bKept)
                             End Sub)
         End Function
 
@@ -89,6 +91,7 @@ Namespace SCM
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Server.Stop()
+            Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = True
         End Sub
 
         Private Class Undo
