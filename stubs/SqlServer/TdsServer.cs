@@ -23,6 +23,8 @@ namespace SqlServerStandIn
         /// <summary>The stored procedures this server knows (the built-in ones plus any added).</summary>
         public readonly ProcedureRegistry Procedures = new ProcedureRegistry(true);
 
+        static TdsServer() { SqliteFunction.RegisterFunction(typeof(XmlExist)); }
+
         /// <summary>databasePath null gives a temporary file, deleted on Stop; port 0 picks a free port.</summary>
         public TdsServer(string databasePath = null, int port = 0)
         {
@@ -41,6 +43,13 @@ namespace SqlServerStandIn
             var cn = new SqliteConnection("Data Source=" + DatabasePath + ";BinaryGUID=False;Default Timeout=10");
             cn.Open();
             return cn;
+        }
+
+        /// <summary>Runs a SQLite script (such as dm.sql, the sample DM database) on the database.</summary>
+        public void Seed(string sqlFile)
+        {
+            using (var cn = OpenDatabase())
+            using (var cmd = new SqliteCommand(File.ReadAllText(sqlFile), cn)) cmd.ExecuteNonQuery();
         }
 
         public void Start()
@@ -105,7 +114,7 @@ namespace SqlServerStandIn
                     switch (type)
                     {
                         case 0x12: PreLogin(); break;
-                        case 0x10: Login(); break;
+                        case 0x10: Login(msg); break;
                         case 0x01: Batch(msg); break;
                         case 0x03: Rpc(msg); break;
                         case 0x0E: TransactionManager(msg); break;
@@ -181,9 +190,12 @@ namespace SqlServerStandIn
             foreach (var o in opts) Out.Bytes(o);
         }
 
-        private void Login()
+        private void Login(byte[] msg)
         {
-            EnvChange(1, w => { w.BVarChar("master"); w.BVarChar("master"); });
+            // LOGIN7 names the database at offset 68 (position, characters); it becomes the current one.
+            int at = BitConverter.ToUInt16(msg, 68), n = BitConverter.ToUInt16(msg, 70);
+            string db = n > 0 ? Encoding.Unicode.GetString(msg, at, n * 2) : "master";
+            EnvChange(1, w => { w.BVarChar(db); w.BVarChar("master"); });
             EnvChange(7, w => { w.Byte(5); w.Bytes(new byte[] { 0x09, 0x04, 0xD0, 0x00, 0x34 }); w.Byte(0); });
             EnvChange(4, w => { w.BVarChar("4096"); w.BVarChar("4096"); });
             var ack = new TokenWriter();
