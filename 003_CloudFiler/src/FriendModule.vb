@@ -1770,6 +1770,8 @@ Module FriendModule
                     ' CRITICAL BUG 13.03.2016
                     ' When connecting to any DM, the employee id is to be used as author id, otherwise it will not get searched.
                     If sUser <> "" Then
+                        ' GetEmpId connects with the lookup.xml connection string, so it is read first.
+                        GetMYOBAEDataConnectionString()
                         _DM_AUTHORID = GetEmpId(sUser, "")
                     End If
                 End If

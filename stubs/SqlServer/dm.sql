@@ -26,9 +26,9 @@ INSERT INTO DM_TaskSecurity VALUES ('#Contact #Check Out', 2);
 INSERT INTO CS_Permission VALUES ('#Contact #Check Out', 3);
 INSERT INTO Configuration VALUES ('DMFileStoreType', 'Local'), ('DMFileStore', '/var/lib/valnevik/dmfs_vpmser'),
   ('DMFileStoreServer', '127.0.0.1'), ('DMFileStoreServerPort', '5001');
--- Group 1 is everyone's; cabinet 3 is for group 9 only.
+-- Group 1 is everyone's; Tax is for group 2, Partners for group 9.
 INSERT INTO DM_FilingCabinet VALUES (1, 'Correspondence'), (2, 'Tax'), (3, 'Partners');
-INSERT INTO DM_FilingCabinetSecurity VALUES (1, 1, 1), (2, 1, 1), (3, 9, 1);
+INSERT INTO DM_FilingCabinetSecurity VALUES (1, 1, 1), (2, 2, 1), (3, 9, 1);
 INSERT INTO ExtraField VALUES (1, 'Year'), (2, 'Work Type');
 INSERT INTO ExtraValue VALUES (1, 1, '2024'), (2, 1, '2025'), (3, 2, 'Audit'), (4, 2, 'Tax Return');
 INSERT INTO DM_Document VALUES (1001, 10, 1, 'Engagement letter', 0), (1002, 10, 2, 'Tax return', 0), (1003, 10, 1, 'Old notes', 0),
