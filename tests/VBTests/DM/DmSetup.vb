@@ -47,8 +47,12 @@ Namespace DM
             oConn.Open()
             For Each sSql As String In {"CREATE TABLE [sysHeader] ([ID] COUNTER, [value] TEXT(255))", "CREATE TABLE [sysValue] ([ID] COUNTER, [headerId] int, [value] TEXT(255))",
                                         "CREATE TABLE [syssec] ([ID] COUNTER, [SecUser] TEXT(255), [SecPass] TEXT(255), [WinUser] TEXT(255))",
-                                        "CREATE TABLE [usertb] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))"}
+                                        "CREATE TABLE [usertb] ([ID] COUNTER, [OptionHeader] TEXT(50), [OptionValue] TEXT(255), [WinUser] TEXT(100))",
+                                        "CREATE TABLE [IntegrationsType] ([ID] COUNTER, [InterType] TEXT(255))"}
                 Call New JetOleDb.OleDbCommand(sSql, oConn).ExecuteNonQuery()
+            Next
+            For Each sType As String In {"Directory Structure", "VALNEVIK_DM", "Interwoven", "HandiSoft", "Topdocs"}
+                Call New JetOleDb.OleDbCommand("INSERT INTO [IntegrationsType] ([InterType]) VALUES ('" & sType & "')", oConn).ExecuteNonQuery()
             Next
             Dim sSettings() As String = {"integrations", "VALNEVIK_DM", "dsn", "DMClients", "dsnlogin", "sa", "tableview", "ClientList", "clientlist", "ClientCode", "defaultintegrationview", "Year"}
             For i As Integer = 0 To sSettings.Length - 1 Step 2
@@ -108,21 +112,16 @@ Namespace DM
         End Sub
     End Class
 
-    ''' <summary>
-    ''' CloudFiler in its own domain: the main window as the splash screen leaves it for a licensed seat
-    ''' (the licence check itself stays in force and is not run), message boxes answered OK and kept.
-    ''' </summary>
-    Public Class CloudFilerRun
+    ''' <summary>A program in its own domain; its message boxes are answered OK and their texts kept.</summary>
+    Public Class ProgramRun
         Inherits MarshalByRefObject
         Public Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
         Public ReadOnly Seen As New List(Of String)
-        Private ReadOnly _tFriends As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
-        Private _oForm As Global.CloudFiler.MainForm
-        Private _bDone As Boolean
+        Protected Done As Boolean
 
         Public Sub New()
             Dim oAnswer As New Threading.Thread(Sub()
-                                                    Do Until _bDone
+                                                    Do Until Done
                                                         Threading.Thread.Sleep(100)
                                                         Try
                                                             For Each oBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
@@ -136,13 +135,30 @@ Namespace DM
             oAnswer.Start()
         End Sub
 
+        ''' <summary>A field or property of o (of the type o, for statics).</summary>
+        Public Shared Function Value(o As Object, sName As String) As Object
+            Dim t As Type = If(TypeOf o Is Type, CType(o, Type), o.GetType())
+            Dim oField As FieldInfo = t.GetField(sName, ALL)
+            Dim oOf As Object = If(TypeOf o Is Type, Nothing, o)
+            Return If(oField IsNot Nothing, oField.GetValue(oOf), t.GetProperty(sName, ALL).GetValue(oOf))
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' CloudFiler's main window as the splash screen leaves it for a licensed seat (the licence check
+    ''' itself stays in force and is not run).
+    ''' </summary>
+    Public Class CloudFilerRun
+        Inherits ProgramRun
+        Private ReadOnly _tFriends As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
+        Private _oForm As Global.CloudFiler.MainForm
+
         Public Function Friend_(sName As String) As Object
-            Return _tFriends.GetField(sName, ALL).GetValue(Nothing)
+            Return Value(_tFriends, sName)
         End Function
 
         Public Function Member(sName As String) As Object
-            Dim oField As FieldInfo = GetType(Global.CloudFiler.MainForm).GetField(sName, ALL)
-            Return If(oField IsNot Nothing, oField.GetValue(_oForm), GetType(Global.CloudFiler.MainForm).GetProperty(sName, ALL).GetValue(_oForm))
+            Return Value(_oForm, sName)
         End Function
 
         ''' <summary>Shows the main window (its Load runs InitiateForm) with the settings in sSettings.</summary>
@@ -161,8 +177,7 @@ Namespace DM
 
         ''' <summary>Picks the client and presses Go; the document tree as "node[children]".</summary>
         Public Function Browse(sClient As String) As String
-            Dim oList As ComboBox = CType(Member("ComboBoxClientList"), ComboBox)
-            oList.SelectedItem = sClient
+            CType(Member("ComboBoxClientList"), ComboBox).SelectedItem = sClient
             CType(Member("ButtonGO"), Button).PerformClick()
             Return Tree(CType(Member("DocumentDataTreeView"), TreeView).Nodes)
         End Function
@@ -171,9 +186,56 @@ Namespace DM
             Return String.Join("; ", oNodes.Cast(Of TreeNode).Select(Function(n) n.Text & If(n.Nodes.Count > 0, "[" & Tree(n.Nodes) & "]", "")))
         End Function
 
-        Public Sub Close()
-            _oForm.Dispose()
-            _bDone = True
-        End Sub
+        ''' <summary>A left click on the document named sNode (under a view branch): the preview's text.</summary>
+        Public Function Preview(sNode As String) As String
+            Dim oTree As TreeView = CType(Member("DocumentDataTreeView"), TreeView)
+            Dim oNode As TreeNode = oTree.Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = sNode)
+            GetType(Global.CloudFiler.MainForm).GetMethod("DocumentDataTreeView_NodeMouseClick", ALL).Invoke(_oForm, {oTree, New TreeNodeMouseClickEventArgs(oNode, MouseButtons.Left, 1, 0, 0)})
+            Return CType(Member("PreviewRichTextBox"), RichTextBox).Text
+        End Function
+
+        ''' <summary>User Settings with a DM login typed in: Validate's answer, then OK's result (or what Validate throws).</summary>
+        Public Function UserSettings(sUser As String, sPassword As String) As String
+            Using oDialog As New Global.CloudFiler.UserOptionsDialog
+                oDialog.Show()
+                Dim oControl As Func(Of String, Control) = Function(s) oDialog.Controls.Find(s, True)(0)
+                oControl("txtValnevikUsername").Text = sUser
+                oControl("txtValnevikPassword").Text = sPassword
+                Try
+                    CType(oControl("btnValidate"), Button).PerformClick()
+                Catch ex As Exception
+                    Return ex.Message
+                End Try
+                Dim sValidate As String = oControl("lblDMError").Text
+                CType(oControl("OK_Button"), Button).PerformClick()
+                Return sValidate & ", " & oDialog.DialogResult.ToString()
+            End Using
+        End Function
+    End Class
+
+    ''' <summary>Cloud Filer Admin's window, its config.ini read from sSettings.</summary>
+    Public Class AdminRun
+        Inherits ProgramRun
+        Private ReadOnly _oForm As New Global.CloudFilerAdmin.Form1
+
+        Public Function Open(sSettings As String) As String
+            GetType(Global.CloudFilerAdmin.Form1).GetField("sConfigPath", ALL).SetValue(_oForm, sSettings)
+            _oForm.Show()
+            Return State(False)
+        End Function
+
+        ''' <summary>The integration chosen with the mouse, as its user does.</summary>
+        Public Function Choose(sIntegration As String) As String
+            Dim oList As ComboBox = CType(Value(_oForm, "cbxIntegrationType"), ComboBox)
+            GetType(Global.CloudFilerAdmin.Form1).GetMethod("cbxIntegrationType_MouseClick", ALL).Invoke(_oForm, {oList, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+            oList.SelectedItem = sIntegration
+            Return State(True)
+        End Function
+
+        Private Function State(bLabel As Boolean) As String
+            Application.DoEvents()
+            Return String.Join(", ", CType(Value(_oForm, "cbxIntegrationType"), ComboBox).SelectedItem, "file store " & CType(Value(_oForm, "GroupBoxFileStore"), GroupBox).Enabled,
+                               If(bLabel, CType(Value(_oForm, "lblModuleSupported"), Label).Text & ", ", "") & Value(_oForm, "_ValnevikAEConnectionString"), String.Join("|", Seen))
+        End Function
     End Class
 End Namespace
