@@ -242,7 +242,7 @@ namespace SqlServerStandIn
             Rule(@"(@@IDENTITY|\bSCOPE_IDENTITY\s*\(\s*\))", "last_insert_rowid()");
             Rule(@"\b(BEGIN|COMMIT|ROLLBACK)\s+TRAN\b", "$1 TRANSACTION");
             Rule(@"\bINT\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?\s+PRIMARY\s+KEY\b", "INTEGER PRIMARY KEY AUTOINCREMENT");
-            // CONVERT(XML, x).exist('xpath'): xml_exist (XmlFunctions) with each sql:variable("@v") as 'v', @v.
+            // CONVERT(XML, x).exist('xpath'): xml_exist (XmlExist) with each sql:variable("@v") as 'v', @v.
             Rule(@"\bCONVERT\s*\(\s*XML\s*,\s*(" + Arg + @")\)\s*\.\s*exist\s*\(\s*(\u0001\d+\u0001)\s*\)", m =>
             {
                 var vars = new StringBuilder();

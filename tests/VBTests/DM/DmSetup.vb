@@ -105,10 +105,11 @@ Namespace DM
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            SetRegistry(False)
+            Registry.LocalMachine.DeleteSubKeyTree(CENTRAL, False)
+            Registry.CurrentUser.DeleteSubKeyTree(LOGIN, False)
             Server.Stop()
             Process.Start(New ProcessStartInfo("odbcinst", "-u -s -l -n DMClients") With {.UseShellExecute = False}).WaitForExit()
-            If Environment.GetEnvironmentVariable("DM_KEEP") Is Nothing Then Directory.Delete(Root, True)
+            Directory.Delete(Root, True)
         End Sub
     End Class
 
