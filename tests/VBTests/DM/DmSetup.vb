@@ -118,21 +118,20 @@ Namespace DM
         Inherits MarshalByRefObject
         Public Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
         Public ReadOnly Seen As New List(Of String)
-        Protected Done As Boolean
 
         Public Sub New()
             Dim oAnswer As New Threading.Thread(Sub()
-                                                    Do Until Done
-                                                        Threading.Thread.Sleep(100)
-                                                        Try
-                                                            For Each oBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
-                                                                Seen.Add(oBox.GetType().GetField("msgbox_text", ALL).GetValue(oBox).ToString())
-                                                                oBox.Invoke(Sub() oBox.DialogResult = DialogResult.OK)
-                                                            Next
-                                                        Catch ex As InvalidOperationException
-                                                        End Try
-                                                    Loop
-                                                End Sub) With {.IsBackground = True}
+                Do
+                    Threading.Thread.Sleep(100)
+                    Try
+                        For Each oBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
+                            Seen.Add(oBox.GetType().GetField("msgbox_text", ALL).GetValue(oBox).ToString())
+                            oBox.Invoke(Sub() oBox.DialogResult = DialogResult.OK)
+                        Next
+                    Catch ex As InvalidOperationException
+                    End Try
+                Loop
+            End Sub) With {.IsBackground = True}
             oAnswer.Start()
         End Sub
 

@@ -27,9 +27,9 @@ Namespace DM
         Public Sub BrowsesTheClientsDocumentsByYearAndWorkType(sView As String, sTree As String)
             _oDm.Settings(sView, "jsmith", "secret")
             Assert.Equal(sTree, _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                                r.Open(_oDm.Root)
-                                                                Return r.Browse("A001") & String.Join("|", r.Seen)
-                                                            End Function))
+                r.Open(_oDm.Root)
+                Return r.Browse("A001") & String.Join("|", r.Seen)
+            End Function))
         End Sub
 
         ''' <summary>
@@ -45,22 +45,22 @@ Namespace DM
             _oDm.Settings("Year", sUser, sPassword)
             Assert.Equal("employee " & sEmployee & ", access True, author 1, client A001, store " & Path.Combine(_oDm.Root, "dmfs") & " Local 127.0.0.1:5001",
                          _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                        r.Open(_oDm.Root)
-                                                        r.Browse("A001")
-                                                        Return String.Format("employee {0}, access {1}, author {2}, client {3}, store {4} {5} {6}:{7}{8}", r.Friend_("_DM_AUTHORITYID"), r.Friend_("sCurrentUserHaveAccess"),
-                                                                             r.Friend_("_DM_AUTHORID"), r.Member("sDMRootNode"), r.Friend_("_DM_FILESTORE"), r.Friend_("_DM_FILESTORE_MODE"),
-                                                                             r.Friend_("_DM_FILESTORE_SERVER"), r.Friend_("_DM_FILESTORE_PORT"), String.Join("|", r.Seen))
-                                                    End Function))
+                r.Open(_oDm.Root)
+                r.Browse("A001")
+                Return String.Format("employee {0}, access {1}, author {2}, client {3}, store {4} {5} {6}:{7}{8}", r.Friend_("_DM_AUTHORITYID"), r.Friend_("sCurrentUserHaveAccess"),
+                                     r.Friend_("_DM_AUTHORID"), r.Member("sDMRootNode"), r.Friend_("_DM_FILESTORE"), r.Friend_("_DM_FILESTORE_MODE"),
+                                     r.Friend_("_DM_FILESTORE_SERVER"), r.Friend_("_DM_FILESTORE_PORT"), String.Join("|", r.Seen))
+            End Function))
         End Sub
 
         ''' <summary>A click on a DM document previews the file its version names under the file store.</summary>
         <Fact>
         Public Sub PreviewsTheDocumentFromItsFilePath()
             Assert.Equal("Alder and Sons: engagement", _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                                                       r.Open(_oDm.Root)
-                                                                                       r.Browse("A001")
-                                                                                       Return r.Preview("Engagement letter.txt")
-                                                                                   End Function))
+                r.Open(_oDm.Root)
+                r.Browse("A001")
+                Return r.Preview("Engagement letter.txt")
+            End Function))
         End Sub
 
         ''' <summary>User Settings validates the DM login against DM, then saves it to the settings database.</summary>
@@ -68,9 +68,9 @@ Namespace DM
         Public Sub UserSettingsValidatesTheDmLoginThenSavesIt()
             _oDm.Settings("Year", "", "")
             Assert.Equal("User have sufficient right in DM, OK", _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                                                                 r.Open(_oDm.Root)
-                                                                                                 Return r.UserSettings("jsmith", "secret")
-                                                                                             End Function))
+                r.Open(_oDm.Root)
+                Return r.UserSettings("jsmith", "secret")
+            End Function))
             Dim oConn As New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_oDm.Root, "cpconfig.mdb"))
             oConn.Open()
             Dim oRead As JetOleDb.OleDbDataReader = New JetOleDb.OleDbCommand("SELECT [SecUser], [SecPass] FROM [syssec] WHERE [SecUser] <> ''", oConn).ExecuteReader()
@@ -88,9 +88,9 @@ Namespace DM
         <InlineData("bjones", "letmein", "2")>
         Public Sub UserSettingsRefusesALoginDmRefusesAndAUserWithoutPermission(sUser As String, sPassword As String, sEmployee As String)
             Assert.Equal("User do not have sufficient right in DM, None, employee " & sEmployee, _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                                                                                                  r.Open(_oDm.Root)
-                                                                                                                                  Return r.UserSettings(sUser, sPassword) & ", employee " & r.Friend_("_DM_AUTHORITYID")
-                                                                                                                              End Function))
+                r.Open(_oDm.Root)
+                Return r.UserSettings(sUser, sPassword) & ", employee " & r.Friend_("_DM_AUTHORITYID")
+            End Function))
         End Sub
 
         ''' <summary>Cloud Filer Admin checks the DM deployment at start, and the file store opens when VALNEVIK_DM is chosen.</summary>
@@ -109,9 +109,9 @@ Namespace DM
             _oDm.Settings("Year", "", "")
             Try
                 Assert.Equal("|Current user does not have sufficient access right on Document Manager to use this feature|" & NOT_INSTALLED, _oDm.Run(Of CloudFilerRun)(Function(r)
-                                                                                   r.Open(_oDm.Root)
-                                                                                   Return r.Browse("A001") & "|" & String.Join("|", r.Seen) & "|" & r.UserSettings("jsmith", "secret")
-                                                                                End Function))
+                    r.Open(_oDm.Root)
+                    Return r.Browse("A001") & "|" & String.Join("|", r.Seen) & "|" & r.UserSettings("jsmith", "secret")
+                End Function))
                 Assert.Equal("VALNEVIK_DM, file store False, , Load - Error: " & NOT_INSTALLED, _oDm.Run(Of AdminRun)(Function(r) r.Open(_oDm.Root)))
             Finally
                 _oDm.SetRegistry(True)
