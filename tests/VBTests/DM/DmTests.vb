@@ -19,12 +19,13 @@ Namespace DM
 
         ''' <summary>
         ''' Go on client A001 reads its contact from DM and lists the documents its author's groups may
-        ''' read, filed in the last 14 days and not binned, under the settings' default view.
+        ''' read, filed in the last 14 days and not binned, under the default view (year, work type, cabinet).
         ''' </summary>
         <Theory>
         <InlineData("Year", "Alder,Mr Tom (A001)[2024[Tax return.txt]; 2025[Engagement letter.txt]]")>
         <InlineData("Work Type", "Alder,Mr Tom (A001)[Audit[Engagement letter.txt]; Tax Return[Tax return.txt]]")>
-        Public Sub BrowsesTheClientsDocumentsByYearAndWorkType(sView As String, sTree As String)
+        <InlineData("Filing Cabinet", "Alder,Mr Tom (A001)[Correspondence[Engagement letter.txt]; Partners; Tax[Tax return.txt]]")>
+        Public Sub BrowsesTheClientsDocumentsByYearWorkTypeOrCabinet(sView As String, sTree As String)
             _oDm.Settings(sView, "jsmith", "secret")
             Assert.Equal(sTree, _oDm.Run(Of CloudFilerRun)(Function(r)
                 r.Open(_oDm.Root)
