@@ -465,7 +465,7 @@ Public NotInheritable Class IPortalSplashScreen
     Public Sub SetProgressText(ByVal intext As String)
         Dim oSplashScreen As IPortalSplashScreen
         Dim oDialog As IPortalSplashScreen.UpdateProgress
-        If Me.lblProgress.InvokeRequired Then
+        If Me.InvokeRequired Then
 
             oSplashScreen = Me
             oDialog = AddressOf SetProgressText
