@@ -65,21 +65,24 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
-        Public Sub SeatsExceeded_RemoveUserListsTheSeatsInControlXml_AndRemovesOne()
+        Public Sub SeatsExceeded_RemoveUserListsTheSeatsInControlXml_RemovesOne_AndTheWindowCloses()
             Using s As New Seat(bShow:=False)
                 Dim sControl As String = Path.Combine(s.Settings, "control.xml")
                 ' The Admin's save registered this seat; a second one as the splash registers it.
                 RunIn("XmlModule", "WriteXMLNode", sControl, "Config", "Users", New String() {"UName,ben", "Machine,pc-ben"})
-                ' As MainForm's Load opens it when the splash found the seats exceeded.
-                Using oDialog As New RemoveUserDialog()
-                    oDialog.Show()
-                    Dim oList As ListView = Ctl(Of ListView)(oDialog, "ListViewUsers")
-                    Assert.Equal({My.User.Name, "ben"}, oList.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
-                    oList.Items(1).Selected = True
-                    Reach.Run(oDialog, "btnRemoveUser_Click", Nothing, EventArgs.Empty)
-                    Assert.Equal(1, oList.Items.Count)
-                End Using
+                Globals("bUserExceeds") = True
+                Dim sListed As String = ""
+                s.Dialogs.OnForm = Sub(f)
+                                       Dim oList As ListView = Ctl(Of ListView)(f, "ListViewUsers")
+                                       sListed = String.Join(",", oList.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+                                       oList.Items(1).Selected = True
+                                       Reach.Run(f, "btnRemoveUser_Click", Nothing, EventArgs.Empty)
+                                       Reach.Run(f, "Cancel_Button_Click", Nothing, EventArgs.Empty)
+                                   End Sub
+                s.Show()
+                Assert.Equal(My.User.Name & ",ben", sListed)
                 Assert.DoesNotContain("ben", File.ReadAllText(sControl))
+                Assert.False(s.Form.Visible)
             End Using
         End Sub
     End Class
