@@ -144,8 +144,11 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
-        Public Sub Exit_ClosesTheWindow_AndCleansTheUndoList()
+        Public Sub Exit_ClosesTheWindow_CleansTheUndoList_AndQuitsWordAndExcel()
             Using s As New Seat()
+                ' Word and Excel were started with the window, for the previews; Exit quits them.
+                Assert.NotNull(Reach.Field(s.Form, "oWordApp"))
+                Assert.NotNull(Reach.Field(s.Form, "oExcelApp"))
                 Dim sUndo As String = Path.Combine(s.Config, "cf_undo_log.txt")
                 File.WriteAllText(sUndo, "/tmp/x" & vbLf)
                 s.Item("ExitToolStripMenuItem").PerformClick()
