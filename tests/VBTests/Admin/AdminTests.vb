@@ -20,12 +20,14 @@ Namespace Admin
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             Process.Start(New ProcessStartInfo("odbcinst", "-u -s -l -n CFClients") With {.UseShellExecute = False}).WaitForExit()
+            File.Delete(Path.Combine(Path.GetTempPath(), "cfadmin-clients.db"))
         End Sub
     End Class
 
     ''' <summary>
     ''' Answers the modal dialogs a handler opens: message boxes (Yes/OK unless told otherwise) and
-    ''' folder pickers (the next queued folder), and keeps the message texts.
+    ''' folder pickers (the next queued folder, else Cancel), and keeps the message texts. The one
+    ''' made last answers, until it is disposed.
     ''' </summary>
     Friend Class Dialogs
         Implements IDisposable
@@ -34,22 +36,30 @@ Namespace Admin
         Private ReadOnly _oFolders As New Queue(Of String)
         Private ReadOnly _oAnswers As New Queue(Of DialogResult)
         Private ReadOnly _oShown As New HashSet(Of Form), _oAnswered As New HashSet(Of Form)
+        Private Shared _oCurrent As Dialogs
+        Private ReadOnly _oPrevious As Dialogs = _oCurrent
 
         Sub New(Optional sFolders() As String = Nothing, Optional oAnswers() As DialogResult = Nothing)
             If sFolders IsNot Nothing Then Array.ForEach(sFolders, AddressOf _oFolders.Enqueue)
             If oAnswers IsNot Nothing Then Array.ForEach(oAnswers, AddressOf _oAnswers.Enqueue)
+            _oCurrent = Me
             AddHandler _oTimer.Tick, AddressOf Answer
             _oTimer.Start()
         End Sub
 
         Private Sub Answer(sender As Object, e As EventArgs)
+            If _oCurrent IsNot Me Then Exit Sub
             For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
                 ' A dialog is answered on the tick after the one that first sees it shown.
                 If Not oForm.Modal OrElse Not oForm.Visible OrElse _oShown.Add(oForm) OrElse Not _oAnswered.Add(oForm) Then Continue For
                 Dim oOwner As Object = Field(oForm, "owner")
                 If TypeOf oOwner Is FolderBrowserDialog Then
-                    SetField(oOwner, "selectedPath", _oFolders.Dequeue())
-                    oForm.DialogResult = DialogResult.OK
+                    If _oFolders.Count = 0 Then
+                        oForm.DialogResult = DialogResult.Cancel
+                    Else
+                        SetField(oOwner, "selectedPath", _oFolders.Dequeue())
+                        oForm.DialogResult = DialogResult.OK
+                    End If
                 Else
                     Seen.Add(CStr(Field(oForm, "msgbox_text")))
                     Dim bYesNo As Boolean = CInt(Field(oForm, "msgbox_buttons")) = MessageBoxButtons.YesNo
@@ -60,6 +70,7 @@ Namespace Admin
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _oTimer.Dispose()
+            _oCurrent = _oPrevious
         End Sub
     End Class
 
@@ -81,7 +92,7 @@ Namespace Admin
             Return GetType(Form1).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, oArgs)
         End Function
         Friend Function NewFolder() As String
-            Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-" & Guid.NewGuid().ToString("N").Substring(0, 8))
+            Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-tests", Guid.NewGuid().ToString("N").Substring(0, 8))
             Directory.CreateDirectory(s)
             Return s
         End Function
@@ -93,6 +104,7 @@ Namespace Admin
         Private ReadOnly _oForm As Form1
         Private ReadOnly _sConfig As String
         Private ReadOnly _bKept As Byte()
+        Private ReadOnly _oStray As New Dialogs()
 
         Public Sub New()
             _oForm = New Form1()
@@ -102,9 +114,12 @@ Namespace Admin
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            _oStray.Dispose()
             _oForm.Dispose()
             File.Delete(Ini())
             If _bKept IsNot Nothing Then File.WriteAllBytes(Ini(), _bKept)
+            If Directory.Exists(Path.Combine(Path.GetTempPath(), "cfadmin-tests")) Then Directory.Delete(Path.Combine(Path.GetTempPath(), "cfadmin-tests"), True)
+            Assert.Empty(_oStray.Seen)
         End Sub
 
         ''' <summary>A settings folder with a new settings database, picked through the system settings button.</summary>
@@ -140,57 +155,71 @@ Namespace Admin
             Assert.Equal(sFolders, {_oForm.txtDirectoryStrucPath.Text, _oForm.txtPortalPath.Text, _oForm.txtMobileDevice.Text, _oForm.txtSmartPhonePath.Text})
         End Sub
 
-        <Fact>
-        Public Sub Start_LoadsConfigIniSettingsDatabaseDsnListAndIntegrationTypes_MissingConfigIniLeavesSettingsOff()
+        <Theory>
+        <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
+        <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
+        Public Sub Start_AsCloudFilerStartsIt_LoadsConfigIniSettingsDatabaseDsnListAndIntegrationTypes_MissingConfigIniLeavesSettingsOff(sStart As String, sPrompt As String)
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Assert.Equal("No configuration database found", _oForm.lblDatabasename.Text)
             Assert.False(_oForm.SettingsGroupBox.Enabled)
-            Assert.Contains("CFClients", _oForm.cbxDsnName.Items.Cast(Of String))
-
             Dim sSettings As String = NewSettings(_oForm)
             _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
             _oForm.txtPortalPath.Text = "/tmp/cloud"
             Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
 
-            Using oAgain As New Form1()
-                Run(oAgain, "Form1_Load", Nothing, EventArgs.Empty)
-                Assert.Equal(sSettings, oAgain.txtSystemSettings.Text)
-                Assert.Equal("/tmp/cloud", oAgain.txtPortalPath.Text)
-                Assert.Equal("cpconfig.mdb", oAgain.lblDatabasename.Text)
-                Assert.Equal("Topdocs", oAgain.cbxIntegrationType.SelectedItem)
-                Assert.Equal(6, oAgain.cbxIntegrationType.Items.Count)
-                Assert.Contains("CFClients", oAgain.cbxDsnName.Items.Cast(Of String))
-            End Using
+            ' The program itself, started with CloudFiler's argument; File > Save prompts and closes it.
+            Dim oProgram As New Threading.Thread(Sub() GetType(Form1).Assembly.EntryPoint.Invoke(Nothing, {New String() {sStart}}))
+            oProgram.SetApartmentState(Threading.ApartmentState.STA)
+            oProgram.Start()
+            Dim oShown As Form1 = Nothing
+            Do Until oShown IsNot Nothing OrElse Not oProgram.IsAlive
+                Threading.Thread.Sleep(100)
+                Try
+                    oShown = Application.OpenForms.OfType(Of Form1).FirstOrDefault(Function(f) f.Visible)
+                Catch ex As InvalidOperationException
+                End Try
+            Loop
+            Dim oDialogs As Dialogs = CType(oShown.Invoke(Function() New Dialogs()), Dialogs)
+            oShown.Invoke(Sub()
+                              Assert.Equal({sSettings, "/tmp/cloud", "cpconfig.mdb", "Topdocs"}, {oShown.txtSystemSettings.Text, oShown.txtPortalPath.Text, oShown.lblDatabasename.Text, oShown.cbxIntegrationType.SelectedItem})
+                              Assert.Equal(6, oShown.cbxIntegrationType.Items.Count)
+                              Assert.Contains("CFClients", oShown.cbxDsnName.Items.Cast(Of String))
+                          End Sub)
+            oShown.BeginInvoke(Sub() oShown.SaveToolStripMenuItem1.PerformClick())
+            Assert.True(oProgram.Join(TimeSpan.FromSeconds(30)))
+            oDialogs.Dispose()
+            Assert.Equal({sPrompt}, oDialogs.Seen)
         End Sub
 
-        <Theory>
-        <InlineData("-a", "Click on REFRESH button on Main application to apply the changes")>
-        <InlineData("-l", "Please RELOAD Cloud Filer to apply the changes")>
-        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml(sStart As String, sPrompt As String)
+        <Fact>
+        Public Sub SaveAndExit_WriteConfigIniSettingsDatabaseAndControlXml_CloudFilerReadsThemBack()
             Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
             Dim sSettings As String = NewSettings(_oForm), sClients As String = NewFolder()
-            SetField(_oForm, "bLaunchFromApplication", True)
-            SetField(_oForm, "sStartupType", sStart)
             _oForm.cbxIntegrationType.SelectedItem = "Directory Structure"
             _oForm.txtDirectoryStrucPath.Text = sClients
             _oForm.txtMobileDevice.Text = "/tmp/tablet"
             _oForm.CheckBoxUseWithClientList.Checked = True
             _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
+            _oForm.chkAlwaysShowFile.Checked = True
+            _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
             _oForm.CheckBoxUseSP.Checked = True
             _oForm.TextBoxSPPassword.Text = "sp secret"
             _oForm.CheckBoxInterwoven.Checked = True
             For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
                 oBox.Text = "127.0.0.1"
             Next
-            Using oDialogs As New Dialogs()
-                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
-                Assert.Equal({sPrompt}, oDialogs.Seen)
-            End Using
+            Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
 
             Assert.Equal({sSettings, sClients, "/tmp/tablet", "1"}, {Ini("systemsettings"), Ini("clientfolder"), Ini("mobiledevice"), Ini("useclientlist")})
             Dim oControl As New Xml.XmlDocument()
             oControl.Load(Path.Combine(sSettings, "control.xml"))
             Assert.Equal("1", oControl.SelectSingleNode("/Config/Users/@userId").Value)
+            Dim oFriend As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
+            Dim oField As Func(Of String, FieldInfo) = Function(s) oFriend.GetField(s, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
+            oField("_sConfigDBFullpath").SetValue(Nothing, Path.Combine(sSettings, "cpconfig.mdb"))
+            oFriend.GetMethod("LoadSystemSetting", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Assert.Equal({"Directory Structure", "True", "Tablet Device", "http://127.0.0.1/portal", "sp secret", "127.0.0.1"},
+                         {"sIntegrationType", "bAlwaysShowFiles", "sDefaultCloudView", "_sPortalURL", "sSPPassword", "sFileSiteServer"}.Select(Function(s) CStr(oField(s).GetValue(Nothing))).ToArray())
             File.Delete(Ini())
             Using oAgain As New Form1(), oDialogs As New Dialogs(Nothing, {DialogResult.Yes})
                 ' Without config.ini the start takes the user's rows from the settings database.
@@ -207,34 +236,6 @@ Namespace Admin
                 Assert.Equal({"You have made changes on some of the settings, would you like to save them?"}, oDialogs.Seen)
             End Using
             Assert.Equal({sSettings, sClients}, {Ini("systemsettings"), Ini("clientfolder")})
-        End Sub
-
-        <Fact>
-        Public Sub CloudFilersLoadSystemSettingReadsBackWhatTheAdminSaved()
-            Run(_oForm, "Form1_Load", Nothing, EventArgs.Empty)
-            Dim sSettings As String = NewSettings(_oForm)
-            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
-            _oForm.chkAlwaysShowFile.Checked = True
-            _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
-            _oForm.txtPortalURL.Text = "http://127.0.0.1/portal"
-            _oForm.TextBoxSPPassword.Text = "sp secret"
-            _oForm.CheckBoxInterwoven.Checked = True
-            For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
-                oBox.Text = "127.0.0.1"
-            Next
-            Using New Dialogs()
-                Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
-            End Using
-
-            Dim oFriend As Type = GetType(Global.CloudFiler.MainForm).Assembly.GetType("CloudFiler.FriendModule")
-            Dim oField As Func(Of String, FieldInfo) = Function(s) oFriend.GetField(s, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
-            oField("_sConfigDBFullpath").SetValue(Nothing, Path.Combine(sSettings, "cpconfig.mdb"))
-            Using oDialogs As New Dialogs()
-                oFriend.GetMethod("LoadSystemSetting", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, Nothing)
-                Assert.Empty(oDialogs.Seen)
-            End Using
-            Assert.Equal({"Topdocs", "True", "Tablet Device", "http://127.0.0.1/portal", "sp secret", "127.0.0.1"},
-                         {"sIntegrationType", "bAlwaysShowFiles", "sDefaultCloudView", "_sPortalURL", "sSPPassword", "sFileSiteServer"}.Select(Function(s) CStr(oField(s).GetValue(Nothing))).ToArray())
         End Sub
 
         <Fact>
