@@ -55,7 +55,8 @@ Namespace CloudFilerApp
                 Dim sFiled As String = Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")
                 Assert.Equal("Dear client", File.ReadAllText(sFiled))
                 Assert.Contains("Upload the selected file?", s.Dialogs.Seen)
-                s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.True(s.Item("UToolStripMenuItem").Enabled)
+                s.Item("UToolStripMenuItem").PerformClick()
                 Assert.False(File.Exists(sFiled))
             End Using
         End Sub
