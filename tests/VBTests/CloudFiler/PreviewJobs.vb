@@ -63,5 +63,20 @@ Namespace CloudFilerApp
                                                                 End Using
                                                             End Sub, Sub(c) Assert.Contains("Rent", c.Text))
         End Sub
+
+        <Fact>
+        Public Sub OutlookMessage_ThroughTheRedemptionStandIn()
+            Preview("mail.msg", Sub(f)
+                                    Using m As New MsgKit.Email(New MsgKit.Sender("anna@127.0.0.1", "Anna"), "Your return")
+                                        m.Recipients.AddTo("ben@127.0.0.1", "Ben")
+                                        m.BodyText = "Please sign."
+                                        m.SentOn = New Date(2026, 3, 4)
+                                        m.Save(f)
+                                    End Using
+                                End Sub, Sub(c)
+                                             Assert.StartsWith("Your return" & vbCrLf & "Anna (anna@127.0.0.1)" & vbCrLf & "To: " & vbTab & "Ben", c.Text)
+                                             Assert.EndsWith("Please sign.", c.Text.TrimEnd())
+                                         End Sub)
+        End Sub
     End Class
 End Namespace
