@@ -21,16 +21,30 @@ Namespace CloudFilerApp
         Public ReadOnly Dialogs As New Dialogs()
 
         ''' <param name="sDsn">the client list DSN (table ClientList), or Nothing for the list from folder names</param>
-        Sub New(Optional sDsn As String = Nothing, Optional sView As String = "Cloud Filer", Optional bShow As Boolean = True)
+        Sub New(Optional sDsn As String = Nothing, Optional bShow As Boolean = True)
             Settings = Dir("settings") : Clients = Dir("clients") : Cloud = Dir("cloud") : Tablet = Dir("tablet") : Phone = Dir("phone")
             If Directory.Exists(Config) Then Directory.Move(Config, Config & Path.GetFileName(Root))
-            AdminSaves(sDsn, sView)
+            AdminSaves(sDsn)
             For Each s In {"bApplicationCanLoad"} : Globals(s) = True : Next
             For Each s In {"bApplicationError", "bRegistrationCancel", "bUserExceeds", "bFirstTimeLoad"} : Globals(s) = False : Next
             Globals("sSelectedClientOnTheList") = ""
             Globals("sCurrentViewDisplay") = ""
             If bShow Then Show()
         End Sub
+
+        ''' <summary>A seat with client A001 (Tax, letter.txt) and B002, cloud folder A001\Shared, tablet folder Board; A001 picked with Go.</summary>
+        Public Shared Function Picked() As Seat
+            Dim s As New Seat(bShow:=False)
+            s.Dir("clients", "A001", "Tax")
+            File.WriteAllText(Path.Combine(s.Clients, "A001", "letter.txt"), "Dear client")
+            s.Dir("clients", "B002")
+            s.Dir("cloud", "A001", "Shared")
+            s.Dir("tablet", "Board")
+            s.Show()
+            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
+            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            Return s
+        End Function
 
         Public Function Dir(ParamArray sParts() As String) As String
             Dim s As String = Path.Combine({Root}.Concat(sParts).ToArray())
@@ -39,7 +53,7 @@ Namespace CloudFilerApp
         End Function
 
         ''' <summary>Cloud Filer Admin's own Save, with the folders above and the Directory Structure integration.</summary>
-        Private Sub AdminSaves(sDsn As String, sView As String)
+        Private Sub AdminSaves(sDsn As String)
             Using f As New CloudFilerAdmin.Form1()
                 Reach.SetField(f, "_sConfigDBFullpath", Path.Combine(Settings, "cpconfig.mdb"))
                 Reach.Run(f, "CreateDatabase")
@@ -51,7 +65,7 @@ Namespace CloudFilerApp
                     Ctl(Of TextBox)(f, sBoxes(i)).Text = sValues(i)
                 Next
                 Ctl(Of ComboBox)(f, "cbxIntegrationType").SelectedItem = "Directory Structure"
-                Ctl(Of ComboBox)(f, "cbCloudDefaultView").SelectedItem = sView
+                Ctl(Of ComboBox)(f, "cbCloudDefaultView").SelectedItem = "Cloud Filer"
                 Ctl(Of CheckBox)(f, "chkAlwaysShowFile").Checked = True
                 Ctl(Of CheckBox)(f, "CheckBoxUseWithClientList").Checked = True
                 Ctl(Of CheckBox)(f, "CheckBoxAlwaysUseFolderList").Checked = sDsn Is Nothing

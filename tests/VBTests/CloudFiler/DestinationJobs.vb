@@ -7,18 +7,6 @@ Namespace CloudFilerApp
     ''' <summary>Destination views, filing by drag, undo, and drops onto the client document tree.</summary>
     <Collection("CloudFiler jobs")>
     Public Class DestinationJobs
-        ''' <summary>Client A001 picked; its cloud folder A001 (Shared) and a tablet folder exist.</summary>
-        Private Shared Function Picked(Optional sView As String = "Cloud Filer") As Seat
-            Dim s As New Seat(sView:=sView, bShow:=False)
-            ClientJobs.Clients(s)
-            s.Dir("cloud", "A001", "Shared")
-            s.Dir("tablet", "Board")
-            s.Show()
-            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
-            Return s
-        End Function
-
         ''' <summary>Clicks the client's letter, then drops it on a destination folder node.</summary>
         Private Shared Sub FileTheLetter(s As Seat, oTarget As TreeNode)
             s.Click(s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0).Nodes(1))
@@ -27,7 +15,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub Views_CloudTabletPhone_AndRefreshByButtonF5AndMenu()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 Dim oFolders As TreeView = s.Tree("FolderTreeView")
                 Assert.Equal("A001", oFolders.Nodes(0).Text)
                 Assert.Equal({"Shared"}, oFolders.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
@@ -50,7 +38,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub FilingByDrag_CopiesIntoTheCloudFolder_ThenUndoRemovesIt()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 FileTheLetter(s, s.Tree("FolderTreeView").Nodes(0).Nodes(0))
                 Dim sFiled As String = Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")
                 Assert.Equal("Dear client", File.ReadAllText(sFiled))
@@ -63,7 +51,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub DropOntoTheClientDocumentTree_CopiesTheClickedDestinationFile_ButNotOntoOneThatExists()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 File.WriteAllText(Path.Combine(s.Tablet, "Board", "minutes.txt"), "Minutes")
                 s.Item("RefreshF5ToolStripMenuItem").PerformClick()
                 Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
@@ -82,7 +70,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub UndoWithAnEmptyLog_DeletesNothing()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                 Assert.True(CBool(Globals("bUndoFileIsEmpty")))
                 Assert.True(File.Exists(Path.Combine(s.Clients, "A001", "letter.txt")))

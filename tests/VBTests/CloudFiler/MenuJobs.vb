@@ -7,17 +7,6 @@ Namespace CloudFilerApp
     ''' <summary>The folder and document menus, the date filter, Paper Buster settings, System settings, About and Exit.</summary>
     <Collection("CloudFiler jobs")>
     Public Class MenuJobs
-        Private Shared Function Picked() As Seat
-            Dim s As New Seat(bShow:=False)
-            ClientJobs.Clients(s)
-            s.Dir("cloud", "A001", "Shared")
-            s.Dir("tablet", "Board")
-            s.Show()
-            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
-            Return s
-        End Function
-
         ''' <summary>Types sName into the label editor the tree opened, and ends the edit as Enter does.</summary>
         Private Shared Sub Type(oTree As TreeView, oNode As TreeNode, sName As String)
             Dim oEditor As Object = GetType(TreeView).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(f) GetType(TextBox).IsAssignableFrom(f.FieldType)).GetValue(oTree)
@@ -27,7 +16,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub FolderMenu_NewFolderThenRename()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 Dim oFolders As TreeView = s.Tree("FolderTreeView")
                 oFolders.SelectedNode = oFolders.Nodes(0).Nodes(0)
                 s.Run("NewFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
@@ -42,15 +31,13 @@ Namespace CloudFilerApp
         End Sub
 
         ''' <summary>
-        ''' Runs oWhile with the shell tools the shell32 stand-in calls (xdg-open, lp, gdbus) replaced on PATH by ones
-        ''' that only note their command line; returns the lines noted.
+        ''' Runs oWhile with gdbus, which the shell32 stand-in calls for "properties", replaced on PATH by
+        ''' one that only notes its command line; returns the lines noted.
         ''' </summary>
         Private Shared Function ShellCalls(s As Seat, oWhile As Action) As String()
             Dim sBin As String = s.Dir("bin"), sLog As String = Path.Combine(s.Root, "shell.log"), sPath As String = Environment.GetEnvironmentVariable("PATH")
-            For Each sTool In {"xdg-open", "lp", "gdbus"}
-                File.WriteAllText(Path.Combine(sBin, sTool), "#!/bin/sh" & vbLf & "echo ""$(basename $0) $*"" >> '" & sLog & "'" & vbLf)
-                Process.Start("chmod", "+x """ & Path.Combine(sBin, sTool) & """").WaitForExit()
-            Next
+            File.WriteAllText(Path.Combine(sBin, "gdbus"), "#!/bin/sh" & vbLf & "echo ""gdbus $*"" >> '" & sLog & "'" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(sBin, "gdbus") & """").WaitForExit()
             Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
             Try
                 oWhile()
@@ -63,14 +50,13 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub FolderMenu_Properties_GoesToTheFileManagerThroughTheShell()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 Dim sFile As String = Path.Combine(s.Tablet, "Board", "minutes.txt")
                 File.WriteAllText(sFile, "Minutes")
                 s.Item("RefreshF5ToolStripMenuItem").PerformClick()
                 Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
                 Dim oFolders As TreeView = s.Tree("FolderTreeView")
                 Dim oBoard As TreeNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Board")
-                Assert.True(oBoard.Nodes.Count > 0, String.Join(",", oFolders.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.FullPath)))
                 oFolders.SelectedNode = oBoard.Nodes(0)
                 Dim sCalls() As String = ShellCalls(s, Sub() s.Run("PropertiesToolStripMenuItem_Click", Nothing, EventArgs.Empty))
                 Assert.Contains(sCalls, Function(c) c.StartsWith("gdbus call") AndAlso c.Contains("ShowItemProperties ['file://" & sFile & "']"))
@@ -79,7 +65,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
                 For i As Integer = 1 To 2
                     Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
@@ -94,7 +80,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub DateFilter_KeepsTheChosenDate()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 s.Dialogs.OnForm = Sub(f)
                                        f.Controls.OfType(Of DateTimePicker).First().Value = New Date(2026, 1, 2)
                                        CType(f.AcceptButton, Button).PerformClick()
@@ -106,7 +92,7 @@ Namespace CloudFilerApp
 
         <Fact>
         Public Sub PaperBusterSettings_PickTheTypeAndFolder_ThenTheViewShowsIt()
-            Using s As Seat = Picked()
+            Using s As Seat = Seat.Picked()
                 Dim sPb As String = Path.Combine(Path.GetDirectoryName(s.Config), "JalvoNix " & Path.GetFileName(s.Root))
                 Directory.CreateDirectory(sPb)
                 Try
