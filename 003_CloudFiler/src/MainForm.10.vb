@@ -700,6 +700,9 @@ Partial Public Class MainForm
         If Not sSelectedFileCurrentlyDragged = "" Then
             ToolTipSelectedNode.Show(sSelectedFileCurrentlyDragged, Me, Cursor.Position.X, Cursor.Position.Y, 100)
         End If
+        ' The drag from a destination folder: the client document tree's DragDrop copies
+        ' _sSelectedFileToCopy, the file last clicked in this tree.
+        FolderTreeView.DoDragDrop(e.Item, DragDropEffects.Copy)
     End Sub
 
 End Class
