@@ -3,8 +3,23 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
 Imports CloudFiler
+Imports Xunit.Abstractions
+
+<Assembly: TestCollectionOrderer("VBTests.CloudFilerApp.StartFirst", "VBTests")>
 
 Namespace CloudFilerApp
+    ''' <summary>
+    ''' Runs the start test first: it runs the program in a domain of its own, and Mono's Windows Forms
+    ''' there can't marshal the splash's calls once windows were shown in this domain (the splash's
+    ''' Invoke recurses until the stack overflows). The rest keep their order by name.
+    ''' </summary>
+    Public Class StartFirst
+        Implements ITestCollectionOrderer
+        Public Function OrderTestCollections(oCollections As IEnumerable(Of ITestCollection)) As IEnumerable(Of ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+            Return oCollections.OrderBy(Function(c) If(c.DisplayName.Contains("StartTests"), 0, 1)).ThenBy(Function(c) c.DisplayName)
+        End Function
+    End Class
+
     ''' <summary>
     ''' Starts CloudFiler's main window behind the licence check, as a licensed seat reaches it:
     ''' the splash's outcome (can load, no error, not cancelled, seats not exceeded) is set, Cloud
@@ -120,7 +135,10 @@ Namespace CloudFilerApp
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close() : Form.Dispose()
+            If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close()
+            ' The window and the dialogs it kept (default instances are hidden, not disposed, on close).
+            For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray() : oForm.Dispose() : Next
+            If Form IsNot Nothing Then Form.Dispose()
             Dialogs.Dispose()
             If Directory.Exists(Config) Then Directory.Delete(Config, True)
             If Directory.Exists(Config & Path.GetFileName(Root)) Then Directory.Move(Config & Path.GetFileName(Root), Config)
