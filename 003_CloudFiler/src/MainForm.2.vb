@@ -60,13 +60,6 @@ Partial Public Class MainForm
     Private _sMobileDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sPhoneDevicePath As String = "" 'Used by Ipad or Iphone, set path
     Private _sClientFolderPath As String = "" 'Used by to easily access client folder
-    'Cloud switch button used to display the Cloud product panels
-    Private _bDisplayCloudView As Boolean = False
-    Private _bDisplayIpadView As Boolean = False
-    Private _bDisplayIphoneView As Boolean = False
-    Private _bDisplayPBView As Boolean = False
-    Private _bDisplaySCMView As Boolean = False
-    Private _bDisplaySPView As Boolean = False
     Public bLoadAdminProgramm As Boolean = False 'Used to load admin interface if user has changed config files and need to master user
     Private oRegEx As Regex = New Regex("'")
     Public sScmRootNode As String = "Dashboard"
@@ -249,11 +242,13 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            ' The wait spins on the UI thread with no pause, so another thread must set
-            ' bApplicationCanLoad or bApplicationError. An error ends the wait, and loading
-            ' carries on anyway.
+            ' The wait runs on the UI thread, so another thread must set bApplicationCanLoad or
+            ' bApplicationError. It keeps handling messages, since the splash screen, whose check
+            ' reports its progress through Invoke, can share this thread. An error ends the wait,
+            ' and loading carries on anyway.
             Do While bApplicationError OrElse bApplicationCanLoad = False
                 If bApplicationError = True Then Exit Do
+                Application.DoEvents()
             Loop
 
             'Ver 2.6.2 Get windows user information
