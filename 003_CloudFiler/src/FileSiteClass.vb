@@ -48,6 +48,7 @@ Public Class FileSiteClass
             pSession.Login(sUserID, sPass)
             If pSession.Connected = True Then
                 writeReport("Login to interwoven was Successful on dms : " & sFileSiteDatabase, 0)
+                pDatabase = pSession.Databases.ItemByName(sFileSiteDatabase)
                 LoginToInterwoven = True
             Else
                 writeReport("Login to interwoven was not successful - Import routine can not proceed", 0)
@@ -131,7 +132,7 @@ Public Class FileSiteClass
             ' Tries one reconnect; the check below is made again rather than relying on the login
             ' result.
             If pSession.Connected = False Then
-                LoginToInterwoven(sFileSiteServer, sFileServerName, sFileSitePassword, sFileSiteServer)
+                LoginToInterwoven(sFileSiteServer, sFileSiteLogin, sFileSitePassword, sFileSiteServer)
             End If
             If pSession.Connected Then
 

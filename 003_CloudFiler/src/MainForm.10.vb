@@ -663,10 +663,20 @@ Partial Public Class MainForm
 
                     RefreshApplication()
 
+                ' Interwoven logs in with the stored settings and lists, under the client's node,
+                ' the documents of the profile search that are filed in the client's folder.
+                Case "Interwoven"
+                    If bUseFileSite AndAlso oFileSIte.LoginToInterwoven("", "", "") Then
+                        oFileSiteContents = oFileSIte.GetFolderListing()
+                        oDocTopRootNode = DocumentDataTreeView.Nodes.Add(sFolderToCopyFromSource)
+                        For Each oDocument As IManage.IManDocument In oFileSiteContents
+                            If oFileSIte.FindFolder(oDocument.Folders, sFolderToCopyFromSource) IsNot Nothing Then oDocTopRootNode.Nodes.Add(oDocument.Name)
+                        Next
+                        oDocTopRootNode.Expand()
+                    End If
+
                 ' These integration types load nothing. The trees stay cleared and the tree views
                 ' stay disabled from the earlier step.
-                Case "Interwoven"
-
                 Case "HandiSoft"
 
                 Case "Manuals"
