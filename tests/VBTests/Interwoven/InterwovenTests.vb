@@ -1,0 +1,127 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+Namespace Interwoven
+    ''' <summary>
+    ''' A WorkSite server "ws1" in the IManage stand-in's folder store (IMANAGE_ROOT): user jdoe with
+    ''' password secret, database Firm with the client folders Brown and Smith, documents profiled on
+    ''' Custom1.
+    ''' </summary>
+    Public Class InterwovenTests
+        Implements IDisposable
+        Friend Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+        Private ReadOnly _sRoot As String = Path.Combine(Path.GetTempPath(), "imanage-" & Guid.NewGuid().ToString("N"))
+
+        Public Sub New()
+            For Each sDoc As String In {"Brown/Letter.docx=Cloud", "Brown/Draft.docx=Draft", "Smith/Will.docx=Cloud"}
+                Dim sFile As String = Path.Combine(_sRoot, "ws1", "Firm", sDoc.Split("="c)(0))
+                Directory.CreateDirectory(Path.GetDirectoryName(sFile))
+                File.WriteAllText(sFile, "")
+                File.WriteAllText(sFile & ".profile", "imProfileCustom1=" & sDoc.Split("="c)(1))
+            Next
+            File.WriteAllText(Path.Combine(_sRoot, "ws1", "users.txt"), "jdoe" & vbTab & "secret")
+            Environment.SetEnvironmentVariable("IMANAGE_ROOT", _sRoot)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("IMANAGE_ROOT", Nothing)
+            Directory.Delete(_sRoot, True)
+        End Sub
+
+        ''' <summary>Runs the action, answering OK to the message boxes it opens; returns their texts.</summary>
+        Friend Shared Function Answered(oAction As Action) As List(Of String)
+            Dim sSeen As New List(Of String)
+            Using oTimer As New Timer With {.Interval = 100}
+                AddHandler oTimer.Tick, Sub()
+                                            For Each oBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
+                                                sSeen.Add(CStr(oBox.GetType().GetField("msgbox_text", ALL).GetValue(oBox)))
+                                                oBox.DialogResult = DialogResult.OK
+                                            Next
+                                        End Sub
+                oTimer.Start()
+                oAction()
+            End Using
+            Return sSeen
+        End Function
+
+        ''' <summary>
+        ''' The Admin's Interwoven group enabled and Validate pressed with the login typed in: a good
+        ''' login is validated, a wrong password is not.
+        ''' </summary>
+        <Theory>
+        <InlineData("secret", "Credential validated...")>
+        <InlineData("wrong", "Cannot validate the credential provided, please revise and try again.")>
+        Public Sub AdminValidatesTheInterwovenLogin(sPassword As String, sMessage As String)
+            Dim tForm As Type = GetType(CloudFilerAdmin.Form1)
+            Using oForm As New CloudFilerAdmin.Form1
+                CType(tForm.GetProperty("CheckBoxInterwoven", ALL).GetValue(oForm), CheckBox).Checked = True
+                For Each sField As String In {"Server=ws1", "DMS=Firm", "Login=jdoe", "Password=" & sPassword}
+                    CType(tForm.GetProperty("TextBoxFileSite" & sField.Split("="c)(0), ALL).GetValue(oForm), TextBox).Text = sField.Split("="c)(1)
+                Next
+                Assert.Equal({sMessage}, Answered(Sub() tForm.GetMethod("ButtonTestLogin_Click", ALL).Invoke(oForm, {Nothing, EventArgs.Empty})))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' CloudFiler reads the Interwoven settings from config.ini and the settings database (laid
+        ''' out as the Admin saves them), and the client's document view shows the profile search's
+        ''' documents filed in the client's folder. Its own domain keeps the program's globals apart.
+        ''' </summary>
+        <Fact>
+        Public Sub CloudFilerListsTheClientsIManageDocuments()
+            File.WriteAllText(Path.Combine(_sRoot, "config.ini"), "[General]" & vbCrLf & "systemsettings=" & _sRoot & vbCrLf)
+            Dim sMdb As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_sRoot, "cpconfig.mdb")
+            Call New ADOX.CatalogClass().Create(sMdb)
+            Dim oConn As New JetOleDb.OleDbConnection(sMdb)
+            oConn.Open()
+            For Each sTable As String In {"sysHeader ([ID] COUNTER, [value]", "sysValue ([ID] COUNTER, [headerId] int, [value]", "syssec ([ID] COUNTER, [SecUser] TEXT(255), [SecPass] TEXT(255), [WinUser]"}
+                Call New JetOleDb.OleDbCommand("CREATE TABLE " & sTable & " TEXT(255))", oConn).ExecuteNonQuery()
+            Next
+            Dim sPassword As String = String.Concat("secret".Select(Function(c) "&#" & AscW(c) & ";"))
+            Dim sSettings() As String = {"integrations", "Interwoven", "filesiteenable", "True", "filesiteserver", "ws1", "filesitedatabase", "Firm",
+                                         "filesitelogin", "jdoe", "filesitepassword", sPassword, "filesitecustom1", "Cloud"}
+            For i As Integer = 0 To sSettings.Length - 1 Step 2
+                Dim oCmd As New JetOleDb.OleDbCommand("INSERT INTO [sysHeader] ([value]) VALUES (?)", oConn)
+                oCmd.Parameters.AddWithValue("?", sSettings(i))
+                oCmd.ExecuteNonQuery()
+                oCmd = New JetOleDb.OleDbCommand("INSERT INTO [sysValue] ([headerId], [value]) VALUES (?, ?)", oConn)
+                oCmd.Parameters.AddWithValue("?", i \ 2 + 1)
+                oCmd.Parameters.AddWithValue("?", sSettings(i + 1))
+                oCmd.ExecuteNonQuery()
+            Next
+            oConn.Close()
+
+            Dim oDomain As AppDomain = AppDomain.CreateDomain("Interwoven", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory})
+            Try
+                Dim oRun As ClientRun = CType(oDomain.CreateInstanceAndUnwrap(GetType(ClientRun).Assembly.FullName, GetType(ClientRun).FullName), ClientRun)
+                Assert.Equal("Brown: Letter.docx", oRun.Run(_sRoot, "Brown"))
+            Finally
+                AppDomain.Unload(oDomain)
+            End Try
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Starts CloudFiler's main form behind the licence check (InitiateForm with config.ini in
+    ''' sConfig; the message boxes it opens, such as the read-only notice, are answered OK), picks
+    ''' the client and returns the document tree as "node: children".
+    ''' </summary>
+    Public Class ClientRun
+        Inherits MarshalByRefObject
+
+        Public Function Run(sConfig As String, sClient As String) As String
+            Dim tForm As Type = GetType(Global.CloudFiler.MainForm)
+            tForm.Assembly.GetType("CloudFiler.FriendModule").GetField("_sConfigDefaultPath", InterwovenTests.ALL).SetValue(Nothing, sConfig)
+            Using oForm As New Global.CloudFiler.MainForm
+                InterwovenTests.Answered(Sub()
+                                             tForm.GetMethod("InitiateForm", InterwovenTests.ALL).Invoke(oForm, Nothing)
+                                             tForm.GetMethod("DisplaySelectedClientDocument", InterwovenTests.ALL).Invoke(oForm, New Object() {sClient})
+                                         End Sub)
+                Dim oTree As TreeView = CType(tForm.GetProperty("DocumentDataTreeView", InterwovenTests.ALL).GetValue(oForm), TreeView)
+                Return String.Join("; ", oTree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ": " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Select(Function(c) c.Text))))
+            End Using
+        End Function
+    End Class
+End Namespace
