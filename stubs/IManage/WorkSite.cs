@@ -72,7 +72,7 @@ namespace IManage
         public IManContents SearchDocuments(IManProfileSearchParameters parameters, bool searchSubfolders)
         {
             var files = Directory.EnumerateFiles(folder, "*", searchSubfolders ? SearchOption.AllDirectories : SearchOption.TopDirectoryOnly)
-                .Where(f => !f.EndsWith(".profile", StringComparison.OrdinalIgnoreCase) && f != Path.Combine(folder, "users.txt"));
+                .Where(f => !f.EndsWith(".profile", StringComparison.OrdinalIgnoreCase));
             return new IManContents(files.Select(f => new IManDocument(f, folder)).Where(d => parameters.All(p => p.Value == "" || string.Equals(d.Profile(p.Key), p.Value, StringComparison.OrdinalIgnoreCase))).ToList());
         }
     }
@@ -96,8 +96,6 @@ namespace IManage
     {
         readonly List<IManDocument> items;
         internal IManContents(List<IManDocument> items) { this.items = items; }
-        public int Count => items.Count;
-        public IManDocument ItemByIndex(int index) => items[index - 1];
         public IEnumerator<IManDocument> GetEnumerator() => items.GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
     }
@@ -110,7 +108,7 @@ namespace IManage
         public IManFolders SubFolders => new IManFolders(Directory.GetDirectories(folder).OrderBy(d => d, StringComparer.OrdinalIgnoreCase));
     }
 
-    // Items are indexed from 1 to Count, by name.
+    // Items are indexed from 1 to Count (subfolders in name order).
     public class IManFolders
     {
         readonly string[] folders;
