@@ -7,8 +7,9 @@ Namespace Interwoven
     ''' <summary>
     ''' A WorkSite server "ws1" in the IManage stand-in's folder store (IMANAGE_ROOT): user jdoe with
     ''' password secret, database Firm with the client folders Brown and Smith, documents profiled on
-    ''' Custom1.
+    ''' Custom1. In the Admin's collection, as its message boxes are answered the same way.
     ''' </summary>
+    <Collection("Cloud Filer Admin")>
     Public Class InterwovenTests
         Implements IDisposable
         Friend Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
@@ -30,22 +31,6 @@ Namespace Interwoven
             Directory.Delete(_sRoot, True)
         End Sub
 
-        ''' <summary>Runs the action, answering OK to the message boxes it opens; returns their texts.</summary>
-        Friend Shared Function Answered(oAction As Action) As List(Of String)
-            Dim sSeen As New List(Of String)
-            Using oTimer As New Timer With {.Interval = 100}
-                AddHandler oTimer.Tick, Sub()
-                                            For Each oBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
-                                                sSeen.Add(CStr(oBox.GetType().GetField("msgbox_text", ALL).GetValue(oBox)))
-                                                oBox.DialogResult = DialogResult.OK
-                                            Next
-                                        End Sub
-                oTimer.Start()
-                oAction()
-            End Using
-            Return sSeen
-        End Function
-
         ''' <summary>
         ''' The Admin's Interwoven group enabled and Validate pressed with the login typed in: a good
         ''' login is validated, a wrong password is not.
@@ -54,13 +39,14 @@ Namespace Interwoven
         <InlineData("secret", "Credential validated...")>
         <InlineData("wrong", "Cannot validate the credential provided, please revise and try again.")>
         Public Sub AdminValidatesTheInterwovenLogin(sPassword As String, sMessage As String)
-            Dim tForm As Type = GetType(CloudFilerAdmin.Form1)
-            Using oForm As New CloudFilerAdmin.Form1
-                CType(tForm.GetProperty("CheckBoxInterwoven", ALL).GetValue(oForm), CheckBox).Checked = True
-                For Each sField As String In {"Server=ws1", "DMS=Firm", "Login=jdoe", "Password=" & sPassword}
-                    CType(tForm.GetProperty("TextBoxFileSite" & sField.Split("="c)(0), ALL).GetValue(oForm), TextBox).Text = sField.Split("="c)(1)
-                Next
-                Assert.Equal({sMessage}, Answered(Sub() tForm.GetMethod("ButtonTestLogin_Click", ALL).Invoke(oForm, {Nothing, EventArgs.Empty})))
+            Using oForm As New CloudFilerAdmin.Form1, oDialogs As New Admin.Dialogs
+                oForm.CheckBoxInterwoven.Checked = True
+                oForm.TextBoxFileSiteServer.Text = "ws1"
+                oForm.TextBoxFileSiteDMS.Text = "Firm"
+                oForm.TextBoxFileSiteLogin.Text = "jdoe"
+                oForm.TextBoxFileSitePassword.Text = sPassword
+                Admin.Run(oForm, "ButtonTestLogin_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({sMessage}, oDialogs.Seen)
             End Using
         End Sub
 
@@ -115,10 +101,10 @@ Namespace Interwoven
             Dim tForm As Type = GetType(Global.CloudFiler.MainForm)
             tForm.Assembly.GetType("CloudFiler.FriendModule").GetField("_sConfigDefaultPath", InterwovenTests.ALL).SetValue(Nothing, sConfig)
             Using oForm As New Global.CloudFiler.MainForm
-                InterwovenTests.Answered(Sub()
-                                             tForm.GetMethod("InitiateForm", InterwovenTests.ALL).Invoke(oForm, Nothing)
-                                             tForm.GetMethod("DisplaySelectedClientDocument", InterwovenTests.ALL).Invoke(oForm, New Object() {sClient})
-                                         End Sub)
+                Using New Admin.Dialogs
+                    tForm.GetMethod("InitiateForm", InterwovenTests.ALL).Invoke(oForm, Nothing)
+                    tForm.GetMethod("DisplaySelectedClientDocument", InterwovenTests.ALL).Invoke(oForm, New Object() {sClient})
+                End Using
                 Dim oTree As TreeView = CType(tForm.GetProperty("DocumentDataTreeView", InterwovenTests.ALL).GetValue(oForm), TreeView)
                 Return String.Join("; ", oTree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ": " & String.Join(", ", n.Nodes.Cast(Of TreeNode).Select(Function(c) c.Text))))
             End Using
