@@ -7,9 +7,9 @@ Namespace Interwoven
     ''' <summary>
     ''' A WorkSite server "ws1" in the IManage stand-in's folder store (IMANAGE_ROOT): user jdoe with
     ''' password secret, database Firm with the client folders Brown and Smith, documents profiled on
-    ''' Custom1. In the Admin's collection, as its message boxes are answered the same way.
+    ''' Custom1. Each program runs in a domain of its own, which keeps its globals and message boxes
+    ''' apart from other tests.
     ''' </summary>
-    <Collection("Cloud Filer Admin")>
     Public Class InterwovenTests
         Implements IDisposable
         Friend Const ALL As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
@@ -31,6 +31,15 @@ Namespace Interwoven
             Directory.Delete(_sRoot, True)
         End Sub
 
+        Private Shared Function InDomain(Of T)(oCall As Func(Of ProgramRun, T)) As T
+            Dim oDomain As AppDomain = AppDomain.CreateDomain("Interwoven", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory})
+            Try
+                Return oCall(CType(oDomain.CreateInstanceAndUnwrap(GetType(ProgramRun).Assembly.FullName, GetType(ProgramRun).FullName), ProgramRun))
+            Finally
+                AppDomain.Unload(oDomain)
+            End Try
+        End Function
+
         ''' <summary>
         ''' The Admin's Interwoven group enabled and Validate pressed with the login typed in: a good
         ''' login is validated, a wrong password is not.
@@ -39,15 +48,7 @@ Namespace Interwoven
         <InlineData("secret", "Credential validated...")>
         <InlineData("wrong", "Cannot validate the credential provided, please revise and try again.")>
         Public Sub AdminValidatesTheInterwovenLogin(sPassword As String, sMessage As String)
-            Using oForm As New CloudFilerAdmin.Form1, oDialogs As New Admin.Dialogs
-                oForm.CheckBoxInterwoven.Checked = True
-                oForm.TextBoxFileSiteServer.Text = "ws1"
-                oForm.TextBoxFileSiteDMS.Text = "Firm"
-                oForm.TextBoxFileSiteLogin.Text = "jdoe"
-                oForm.TextBoxFileSitePassword.Text = sPassword
-                Admin.Run(oForm, "ButtonTestLogin_Click", Nothing, EventArgs.Empty)
-                Assert.Equal({sMessage}, oDialogs.Seen)
-            End Using
+            Assert.Equal({sMessage}, InDomain(Function(r) r.Validate("ws1", "Firm", "jdoe", sPassword)))
         End Sub
 
         ''' <summary>
@@ -79,25 +80,32 @@ Namespace Interwoven
             Next
             oConn.Close()
 
-            Dim oDomain As AppDomain = AppDomain.CreateDomain("Interwoven", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory})
-            Try
-                Dim oRun As ClientRun = CType(oDomain.CreateInstanceAndUnwrap(GetType(ClientRun).Assembly.FullName, GetType(ClientRun).FullName), ClientRun)
-                Assert.Equal("Brown: Letter.docx", oRun.Run(_sRoot, "Brown"))
-            Finally
-                AppDomain.Unload(oDomain)
-            End Try
+            Assert.Equal("Brown: Letter.docx", InDomain(Function(r) r.ListClient(_sRoot, "Brown")))
         End Sub
     End Class
 
-    ''' <summary>
-    ''' Starts CloudFiler's main form behind the licence check (InitiateForm with config.ini in
-    ''' sConfig; the message boxes it opens, such as the read-only notice, are answered OK), picks
-    ''' the client and returns the document tree as "node: children".
-    ''' </summary>
-    Public Class ClientRun
+    ''' <summary>The programs' own code, run in the test's domain; message boxes are answered OK.</summary>
+    Public Class ProgramRun
         Inherits MarshalByRefObject
 
-        Public Function Run(sConfig As String, sClient As String) As String
+        ''' <summary>Fills the Admin's Interwoven group, presses Validate and returns the messages shown.</summary>
+        Public Function Validate(sServer As String, sDMS As String, sLogin As String, sPassword As String) As String()
+            Using oForm As New CloudFilerAdmin.Form1, oDialogs As New Admin.Dialogs
+                oForm.CheckBoxInterwoven.Checked = True
+                oForm.TextBoxFileSiteServer.Text = sServer
+                oForm.TextBoxFileSiteDMS.Text = sDMS
+                oForm.TextBoxFileSiteLogin.Text = sLogin
+                oForm.TextBoxFileSitePassword.Text = sPassword
+                Admin.Run(oForm, "ButtonTestLogin_Click", Nothing, EventArgs.Empty)
+                Return oDialogs.Seen.ToArray()
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Starts CloudFiler's main form behind the licence check (InitiateForm with config.ini in
+        ''' sConfig), picks the client and returns the document tree as "node: children".
+        ''' </summary>
+        Public Function ListClient(sConfig As String, sClient As String) As String
             Dim tForm As Type = GetType(Global.CloudFiler.MainForm)
             tForm.Assembly.GetType("CloudFiler.FriendModule").GetField("_sConfigDefaultPath", InterwovenTests.ALL).SetValue(Nothing, sConfig)
             Using oForm As New Global.CloudFiler.MainForm
