@@ -537,6 +537,9 @@ Partial Public Class MainForm
                             End If
                         End If
 
+                        ' The client list the user picks from: the client folders' names.
+                        SetContactDetailsUsingFolders("")
+
                         ImportDocumentToolStripMenuItem.Enabled = False
                         UToolStripMenuItem.Enabled = False
                         PasteDocumentToolStripMenuItem.Enabled = False
