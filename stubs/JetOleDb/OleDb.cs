@@ -34,7 +34,10 @@ namespace JetOleDb
             return Path.DirectorySeparatorChar == '/' ? file?.Replace('\\', '/') : file;
         }
 
-        public void Open() { Inner.Open(); }
+        // Mono's WCF client leaves a completed TransactionScope on the thread that opened its channel
+        // (the SCM calls), and SQLite's Open then throws on reading Transaction.Current; Jet takes
+        // part in no ambient transaction, so the open suppresses it.
+        public void Open() { using (new System.Transactions.TransactionScope(System.Transactions.TransactionScopeOption.Suppress)) Inner.Open(); }
         public void Close() { Inner.Close(); }
     }
 

@@ -11,12 +11,14 @@ Namespace CloudFilerApp
     ''' <summary>
     ''' Runs the start test first: it runs the program in a domain of its own, and Mono's Windows Forms
     ''' there can't marshal the splash's calls once windows were shown in this domain (the splash's
-    ''' Invoke recurses until the stack overflows). The rest keep their order by name.
+    ''' Invoke recurses until the stack overflows). The SCM stand-in's collection runs last: Mono's WCF
+    ''' client leaves a completed TransactionScope on the test thread, on which the other collections'
+    ''' SqlClient and ODBC connections then fail to open. The rest keep their order by name.
     ''' </summary>
     Public Class StartFirst
         Implements ITestCollectionOrderer
         Public Function OrderTestCollections(oCollections As IEnumerable(Of ITestCollection)) As IEnumerable(Of ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
-            Return oCollections.OrderBy(Function(c) If(c.DisplayName.Contains("StartTests"), 0, 1)).ThenBy(Function(c) c.DisplayName)
+            Return oCollections.OrderBy(Function(c) If(c.DisplayName.Contains("StartTests"), 0, If(c.DisplayName = "SCM stand-in", 2, 1))).ThenBy(Function(c) c.DisplayName)
         End Function
     End Class
 
