@@ -10,8 +10,8 @@ Imports Xunit.Abstractions
 Namespace CloudFilerApp
     ''' <summary>
     ''' Runs the start test first: it runs the program in a domain of its own, and Mono's Windows Forms
-    ''' there can't marshal the splash's calls once windows were shown in this domain (the splash's
-    ''' Invoke recurses until the stack overflows). The SCM stand-in's collection runs last: Mono's WCF
+    ''' there marshals the splash's calls slowly once windows were shown in this domain (the whole run
+    ''' takes minutes longer). The SCM stand-in's collection runs last: Mono's WCF
     ''' client leaves a completed TransactionScope on the test thread, on which the other collections'
     ''' SqlClient and ODBC connections then fail to open. The rest keep their order by name.
     ''' </summary>
