@@ -2267,7 +2267,7 @@ Module FriendModule
 
     End Function
 
-    Friend Sub DisplayFileProperties(ByVal sFileFullPath As String)
+    Friend Sub DisplayFileProperties(ByVal sFileFullPath As String, Optional ByVal sVerb As String = "properties")
 
         Dim objfileStruct As SHELLEXECUTEINFO
 
@@ -2302,7 +2302,7 @@ Module FriendModule
 
                 ' Setting the lpVerb to the verb of the item that we
                 ' want to execute through the Shell
-                .lpVerb = "properties"
+                .lpVerb = sVerb
 
             End With
 

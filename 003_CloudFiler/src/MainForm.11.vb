@@ -420,7 +420,7 @@ Partial Public Class MainForm
             ' Nothing is sent from this method. The browser opens inURL only on OK, and the method
             ' returns True in every case.
             If MsgBox("This will open your default browser, continue?", MsgBoxStyle.OkCancel, "Open Browser") = MsgBoxResult.Ok Then
-                Process.Start(inURL)
+                DisplayFileProperties(inURL, "open")
             End If
 
         Catch ex As Exception
@@ -746,9 +746,9 @@ Partial Public Class MainForm
                 startinfo.FileName = oCurrentNode.FullPath
             End If
 
-            ' Process.Start can return Nothing when the shell passes the file to a program that is
-            ' already running. The wait then throws, and the attributes set above stay in place.
-            osSelectedFile = Process.Start(startinfo)
+            ' The shell starts the file's program and hands back no process, so the wait below
+            ' throws and the attributes set above stay in place.
+            DisplayFileProperties(startinfo.FileName, startinfo.Verb)
 
             ' This blocks until the opened process exits, because the attribute reset below must
             ' not run while the file is still open.

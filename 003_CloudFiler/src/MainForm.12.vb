@@ -93,8 +93,7 @@ Partial Public Class MainForm
             psi.UseShellExecute = True
             psi.Verb = "print"
             psi.WindowStyle = ProcessWindowStyle.Normal
-            ' If no branch matches, FileName stays empty, Process.Start throws, and the error is
-            ' only logged.
+            ' If no branch matches, FileName stays empty and the shell finds no file; nothing is printed.
             If _bDisplayCloudView = True Then
                 psi.FileName = CheckDirectory(sCloudPortalPath) & oSelectedNode.FullPath
             ElseIf _bDisplayIpadView = True Then
@@ -104,7 +103,7 @@ Partial Public Class MainForm
             ElseIf _bDisplayIphoneView = True Then
                 psi.FileName = oSelectedNode.FullPath
             End If
-            Process.Start(psi)
+            DisplayFileProperties(psi.FileName, psi.Verb)
         Catch ex As Exception
             Console.WriteLine("PrintToolStripMenuItem_Click: " & ex.Message)
         End Try

@@ -569,9 +569,8 @@ Partial Public Class MainForm
     Private Sub btnPortalURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPortalURL.Click
 
         If MsgBox("Click OK button to launch\open your default browser" & vbNewLine & "Continue?", vbOKCancel, "Open URL") = vbOK Then
-            ' Process.Start with a URL passes it to the shell, which opens the default browser.
-            ' Nothing opens on Cancel.
-            System.Diagnostics.Process.Start(GetWebSiteUrl(_sPortalURL))
+            ' The shell opens the URL in the default browser. Nothing opens on Cancel.
+            DisplayFileProperties(GetWebSiteUrl(_sPortalURL), "open")
         End If
 
     End Sub

@@ -1,6 +1,6 @@
 /* Stand-in for shell32.dll (ShellExecuteEx, SHGetFileInfo), which can't be had off Windows.
-   ShellExecuteEx starts this machine's own tools without waiting: "open" (or none) with xdg-open,
-   "print" with lp, "properties" with the desktop's file manager (its FileManager1 ShowItemProperties
+   ShellExecuteEx starts this machine's own tools without waiting: "open" (or none) with xdg-open, for a
+   file or a URL, "print" with lp, "properties" with the desktop's file manager (its FileManager1 ShowItemProperties
    call, through gdbus). SHGetFileInfo gives the file's small or large icon, drawn for its type (folder,
    or a page marked by the extension's colour), as an HICON of libgdiplus, which Mono's
    Icon.FromHandle takes. Strings come as UTF-8, as Mono passes them for an Ansi Declare; backslashes in
@@ -71,7 +71,7 @@ int ShellExecuteEx(SHELLEXECUTEINFO *info)
     const char *verb = info->lpVerb && *info->lpVerb ? info->lpVerb : "open";
     int err = 0;
     struct stat st;
-    if (stat(file, &st)) { info->hInstApp = SE_ERR_FNF; err = ENOENT; }
+    if (!strstr(file, "://") && stat(file, &st)) { info->hInstApp = SE_ERR_FNF; err = ENOENT; }
     else if (!strcasecmp(verb, "open")) {
         char *argv[] = { "xdg-open", file, NULL };
         err = spawn(argv, dir);

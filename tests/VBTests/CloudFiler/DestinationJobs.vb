@@ -7,12 +7,6 @@ Namespace CloudFilerApp
     ''' <summary>Destination views, filing by drag, undo, and drops onto the client document tree.</summary>
     <Collection("CloudFiler jobs")>
     Public Class DestinationJobs
-        ''' <summary>Clicks the client's letter, then drops it on a destination folder node.</summary>
-        Private Shared Sub FileTheLetter(s As Seat, oTarget As TreeNode)
-            s.Click(s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0).Nodes(1))
-            s.Drop(s.Tree("FolderTreeView"), oTarget)
-        End Sub
-
         <Fact>
         Public Sub Views_CloudTabletPhone_AndRefreshByButtonF5AndMenu()
             Using s As Seat = Seat.Picked()
@@ -39,8 +33,26 @@ Namespace CloudFilerApp
         <Fact>
         Public Sub FilingByDrag_CopiesIntoTheCloudFolder_ThenUndoRemovesIt()
             Using s As Seat = Seat.Picked()
-                FileTheLetter(s, s.Tree("FolderTreeView").Nodes(0).Nodes(0))
+                ' A real mouse drag on the X display, from the client's letter to the cloud folder.
+                Dim oDocs As TreeView = s.Tree("DocumentDataTreeView"), oFolders As TreeView = s.Tree("FolderTreeView")
+                s.Form.Location = New Drawing.Point(0, 0)
+                s.Form.Activate()
+                Application.DoEvents()
+                Dim a As Drawing.Point = oDocs.PointToScreen(New Drawing.Point(oDocs.Nodes(0).Nodes(1).Bounds.X + 4, oDocs.Nodes(0).Nodes(1).Bounds.Y + 4))
+                Dim b As Drawing.Point = oFolders.PointToScreen(New Drawing.Point(oFolders.Nodes(0).Nodes(0).Bounds.X + 4, oFolders.Nodes(0).Nodes(0).Bounds.Y + 4))
+                Dim sMoves As String = String.Join(" ", Enumerable.Range(1, 10).Select(Function(i) String.Format("mousemove {0} {1} sleep 0.05", a.X + (b.X - a.X) * i \ 10, a.Y + (b.Y - a.Y) * i \ 10)))
                 Dim sFiled As String = Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")
+                ' Click the letter, press on it, and drag it slowly enough for the drag to begin before the release.
+                Dim t As Date = Now
+                Dim oMouse As Process = Process.Start("xdotool", String.Format("sleep 0.3 mousemove {0} {1} click 1 sleep 1 mousedown 1 sleep 0.2 mousemove {3} {1} sleep 1.5 {2} sleep 1 mouseup 1", a.X, a.Y, sMoves, a.X + 12))
+                ' Should the release still come first, the drag waits for another: press and release again.
+                Using oLate As New Threading.Timer(Sub(o) If Not File.Exists(sFiled) Then Process.Start("xdotool", "mousedown 1 mouseup 1"), Nothing, 12000, Threading.Timeout.Infinite)
+                    Do While Not File.Exists(sFiled) AndAlso Now < t.AddSeconds(15)
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop
+                End Using
+                oMouse.WaitForExit()
                 Assert.Equal("Dear client", File.ReadAllText(sFiled))
                 Assert.Contains("Upload the selected file?", s.Dialogs.Seen)
                 Assert.True(s.Item("UToolStripMenuItem").Enabled)

@@ -31,13 +31,16 @@ Namespace CloudFilerApp
         End Sub
 
         ''' <summary>
-        ''' Runs oWhile with gdbus, which the shell32 stand-in calls for "properties", replaced on PATH by
-        ''' one that only notes its command line; returns the lines noted.
+        ''' Runs oWhile with gdbus, xdg-open and lp, which the shell32 stand-in calls for "properties",
+        ''' "open" and "print", replaced on PATH by ones that only note their command line; returns the
+        ''' lines noted.
         ''' </summary>
         Private Shared Function ShellCalls(s As Seat, oWhile As Action) As String()
             Dim sBin As String = s.Dir("bin"), sLog As String = Path.Combine(s.Root, "shell.log"), sPath As String = Environment.GetEnvironmentVariable("PATH")
-            File.WriteAllText(Path.Combine(sBin, "gdbus"), "#!/bin/sh" & vbLf & "echo ""gdbus $*"" >> '" & sLog & "'" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(sBin, "gdbus") & """").WaitForExit()
+            For Each sTool As String In {"gdbus", "xdg-open", "lp"}
+                File.WriteAllText(Path.Combine(sBin, sTool), "#!/bin/sh" & vbLf & "echo """ & sTool & " $*"" >> '" & sLog & "'" & vbLf)
+                Process.Start("chmod", "+x """ & Path.Combine(sBin, sTool) & """").WaitForExit()
+            Next
             Environment.SetEnvironmentVariable("PATH", sBin & ":" & sPath)
             Try
                 oWhile()
@@ -48,18 +51,41 @@ Namespace CloudFilerApp
             Return If(File.Exists(sLog), File.ReadAllLines(sLog), {})
         End Function
 
+        ''' <summary>Selects Board\minutes.txt in the tablet view; returns the file.</summary>
+        Private Shared Function TabletFile(s As Seat) As String
+            Dim sFile As String = Path.Combine(s.Tablet, "Board", "minutes.txt")
+            File.WriteAllText(sFile, "Minutes")
+            s.Item("RefreshF5ToolStripMenuItem").PerformClick()
+            Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+            Dim oFolders As TreeView = s.Tree("FolderTreeView")
+            oFolders.SelectedNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Board").Nodes(0)
+            Return sFile
+        End Function
+
         <Fact>
-        Public Sub FolderMenu_Properties_GoesToTheFileManagerThroughTheShell()
+        Public Sub FolderMenu_OpenReadOnly_Print_AndProperties_GoThroughTheShell()
             Using s As Seat = Seat.Picked()
-                Dim sFile As String = Path.Combine(s.Tablet, "Board", "minutes.txt")
-                File.WriteAllText(sFile, "Minutes")
-                s.Item("RefreshF5ToolStripMenuItem").PerformClick()
-                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
-                Dim oFolders As TreeView = s.Tree("FolderTreeView")
-                Dim oBoard As TreeNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Board")
-                oFolders.SelectedNode = oBoard.Nodes(0)
-                Dim sCalls() As String = ShellCalls(s, Sub() s.Run("PropertiesToolStripMenuItem_Click", Nothing, EventArgs.Empty))
-                Assert.Contains(sCalls, Function(c) c.StartsWith("gdbus call") AndAlso c.Contains("ShowItemProperties ['file://" & sFile & "']"))
+                Dim sFile As String = TabletFile(s)
+                Dim sCalls() As String = ShellCalls(s, Sub()
+                                                           s.Run("OpenReadOnlyToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                           s.Run("PrintToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                           s.Run("PropertiesToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                                       End Sub)
+                Assert.Equal({"xdg-open " & sFile, "lp " & sFile}, sCalls.Take(2).Select(Function(c) c.Replace("//", "/")))
+                Assert.StartsWith("gdbus call", sCalls(2))
+                Assert.Contains("ShowItemProperties ['file://" & sFile & "']", sCalls(2))
+                ' The opened file stays read-only: the shell hands back no process to wait for.
+                Assert.True(New FileInfo(sFile).IsReadOnly)
+                File.SetAttributes(sFile, FileAttributes.Normal)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PortalUrl_OpensTheBrowserThroughTheShell()
+            Using s As New Seat()
+                Dim oButton As Button = Ctl(Of Button)(s.Form, "btnPortalURL")
+                Assert.Equal({"xdg-open http://127.0.0.1:18790/portal"}, ShellCalls(s, Sub() oButton.PerformClick()))
+                Assert.Contains("Continue?", s.Dialogs.Seen.Last())
             End Using
         End Sub
 
@@ -118,6 +144,29 @@ Namespace CloudFilerApp
                 Finally
                     Directory.Delete(sPb, True)
                 End Try
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SystemSettings_StartsCloudFilerAdminWithA()
+            Using s As New Seat()
+                ' The window starts the Admin from its own folder, which under the test host is the
+                ' host's: the Admin built beside the tests is linked there for the click.
+                Dim sLink As String = Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe")
+                Process.Start("ln", String.Format("-s ""{0}"" ""{1}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cloud Filer Admin.exe"), sLink)).WaitForExit()
+                Dim oAdmin As Process = Nothing
+                Try
+                    s.Item("AdminToolStripMenuItem").PerformClick()
+                    For i As Integer = 1 To 100
+                        oAdmin = Process.GetProcesses().FirstOrDefault(Function(p) File.Exists("/proc/" & p.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("Cloud Filer Admin.exe" & vbNullChar & "-a"))
+                        If oAdmin IsNot Nothing Then Exit For
+                        Threading.Thread.Sleep(100)
+                    Next
+                Finally
+                    File.Delete(sLink)
+                End Try
+                Assert.NotNull(oAdmin)
+                oAdmin.Kill()
             End Using
         End Sub
 
