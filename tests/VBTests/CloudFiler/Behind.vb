@@ -136,6 +136,34 @@ Namespace CloudFilerApp
             Run(oTree.Name & "_DragDrop", oTree, New DragEventArgs(New DataObject(), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy))
         End Sub
 
+        ''' <summary>
+        ''' Runs oWhile, in which the window starts Cloud Filer Admin from its own folder (under the test
+        ''' host that is the host's, so the Admin built beside the tests is linked there meanwhile). True
+        ''' when an Admin started with sSwitch, which is then ended.
+        ''' </summary>
+        Public Shared Function AdminStarted(sSwitch As String, oWhile As Action) As Boolean
+            Dim sLink As String = Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe")
+            Process.Start("ln", String.Format("-s ""{0}"" ""{1}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cloud Filer Admin.exe"), sLink)).WaitForExit()
+            Dim oSeen As Task(Of Boolean) = Task.Run(Function()
+                                                         For i As Integer = 1 To 150
+                                                             For Each p As Process In Process.GetProcesses()
+                                                                 Try
+                                                                     If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("Cloud Filer Admin.exe" & vbNullChar & sSwitch) Then p.Kill() : Return True
+                                                                 Catch ex As Exception
+                                                                 End Try
+                                                             Next
+                                                             Threading.Thread.Sleep(100)
+                                                         Next
+                                                         Return False
+                                                     End Function)
+            Try
+                oWhile()
+                Return oSeen.Result
+            Finally
+                File.Delete(sLink)
+            End Try
+        End Function
+
         Public Sub Dispose() Implements IDisposable.Dispose
             If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.Close()
             ' The window and the dialogs it kept (default instances are hidden, not disposed, on close).

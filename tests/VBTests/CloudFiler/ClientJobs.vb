@@ -27,6 +27,15 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
+        Public Sub MainWindow_WithoutConfigIni_RunsTheAdminWithL_ThenCloses()
+            Using s As New Seat(bShow:=False)
+                File.Delete(Path.Combine(s.Config, "config.ini"))
+                Assert.True(Seat.AdminStarted("-l", Sub() s.Show()))
+                Assert.False(s.Form.Visible)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub ClientList_FromTheDsn_GoShowsTheClientsDocuments_AndTheirDetails()
             Using oDsn = SampleDsn("CFJobs", Path.Combine(Path.GetTempPath(), "cfjobs-clients.db")), s As New Seat("CFJobs", bShow:=False)
                 Clients(s)

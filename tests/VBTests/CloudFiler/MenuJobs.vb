@@ -150,23 +150,7 @@ Namespace CloudFilerApp
         <Fact>
         Public Sub SystemSettings_StartsCloudFilerAdminWithA()
             Using s As New Seat()
-                ' The window starts the Admin from its own folder, which under the test host is the
-                ' host's: the Admin built beside the tests is linked there for the click.
-                Dim sLink As String = Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe")
-                Process.Start("ln", String.Format("-s ""{0}"" ""{1}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cloud Filer Admin.exe"), sLink)).WaitForExit()
-                Dim oAdmin As Process = Nothing
-                Try
-                    s.Item("AdminToolStripMenuItem").PerformClick()
-                    For i As Integer = 1 To 100
-                        oAdmin = Process.GetProcesses().FirstOrDefault(Function(p) File.Exists("/proc/" & p.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("Cloud Filer Admin.exe" & vbNullChar & "-a"))
-                        If oAdmin IsNot Nothing Then Exit For
-                        Threading.Thread.Sleep(100)
-                    Next
-                Finally
-                    File.Delete(sLink)
-                End Try
-                Assert.NotNull(oAdmin)
-                oAdmin.Kill()
+                Assert.True(Seat.AdminStarted("-a", Sub() s.Item("AdminToolStripMenuItem").PerformClick()))
             End Using
         End Sub
 
