@@ -4,7 +4,7 @@ Imports Xunit
 Imports CloudFiler
 
 Namespace CloudFilerApp
-    ''' <summary>The folder and document menus, the date filter, Paper Buster settings, System settings, About and Exit.</summary>
+    ''' <summary>The folder and document menus, the portal URL, Paper Buster settings, System settings, About and Exit.</summary>
     <Collection("CloudFiler jobs")>
     Public Class MenuJobs
         ''' <summary>Types sName into the label editor the tree opened, and ends the edit as Enter does.</summary>
@@ -101,18 +101,6 @@ Namespace CloudFilerApp
                     s.Run("PasteToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                 Next
                 Assert.Equal({"letter(1).txt", "letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-            End Using
-        End Sub
-
-        <Fact>
-        Public Sub DateFilter_KeepsTheChosenDate()
-            Using s As Seat = Seat.Picked()
-                s.Dialogs.OnForm = Sub(f)
-                                       f.Controls.OfType(Of DateTimePicker).First().Value = New Date(2026, 1, 2)
-                                       CType(f.AcceptButton, Button).PerformClick()
-                                   End Sub
-                s.Run("Button3_Click_1", Nothing, EventArgs.Empty)
-                Assert.Equal("02/01/2026", Globals("sSelectedDateFilter"))
             End Using
         End Sub
 

@@ -186,6 +186,22 @@ Namespace DM
             Return String.Join("; ", oNodes.Cast(Of TreeNode).Select(Function(n) n.Text & If(n.Nodes.Count > 0, "[" & Tree(n.Nodes) & "]", "")))
         End Function
 
+        ''' <summary>The date filter button, with dFrom picked in its dialog; the document tree after.</summary>
+        Public Function Filter(dFrom As Date) As String
+            Dim oTimer As New Timer With {.Interval = 100}
+            AddHandler oTimer.Tick, Sub()
+                                        For Each f As Global.CloudFiler.FilterForm In Application.OpenForms.OfType(Of Global.CloudFiler.FilterForm).Where(Function(x) x.Visible).ToArray()
+                                            oTimer.Stop()
+                                            f.Controls.OfType(Of DateTimePicker).First().Value = dFrom
+                                            CType(f.AcceptButton, Button).PerformClick()
+                                        Next
+                                    End Sub
+            oTimer.Start()
+            CType(Member("Button3"), Button).PerformClick()
+            oTimer.Dispose()
+            Return Tree(CType(Member("DocumentDataTreeView"), TreeView).Nodes)
+        End Function
+
         ''' <summary>A left click on the document named sNode (under a view branch): the preview's text.</summary>
         Public Function Preview(sNode As String) As String
             Dim oTree As TreeView = CType(Member("DocumentDataTreeView"), TreeView)

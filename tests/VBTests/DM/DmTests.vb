@@ -118,5 +118,22 @@ Namespace DM
                 _oDm.SetRegistry(True)
             End Try
         End Sub
+
+        ''' <summary>The date filter: the picked date replaces the last 14 days, so a document filed 400 days ago joins the grid.</summary>
+        <Fact>
+        Public Sub DateFilterListsTheDocumentsFromThePickedDate()
+            Try
+                Assert.Equal("Alder,Mr Tom (A001)[2024[Tax return.txt; Old notes.txt]; 2025[Engagement letter.txt]]", _oDm.Run(Of CloudFilerRun)(Function(r)
+                    r.Open(_oDm.Root)
+                    r.Browse("A001")
+                    Return r.Filter(Today.AddDays(-500))
+                End Function))
+            Finally
+                Dim oConn As New JetOleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(_oDm.Root, "cpconfig.mdb"))
+                oConn.Open()
+                Call New JetOleDb.OleDbCommand("DELETE FROM [usertb] WHERE [OptionHeader]='UserDateFilter'", oConn).ExecuteNonQuery()
+                oConn.Close()
+            End Try
+        End Sub
     End Class
 End Namespace
