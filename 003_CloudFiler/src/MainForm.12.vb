@@ -147,7 +147,8 @@ Partial Public Class MainForm
 
         Try
             If Clipboard.ContainsFileDropList Then
-                For Each sFileName As String In Clipboard.GetFileDropList
+                ' The names come back as the array the copy put there (Mono's GetFileDropList can't cast it).
+                For Each sFileName As String In CType(Clipboard.GetData(DataFormats.FileDrop), String())
                     Console.WriteLine(sFileName)
                     Dim oFileInfo As New FileInfo(sFileName)
 

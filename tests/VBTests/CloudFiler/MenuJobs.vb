@@ -105,6 +105,19 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
+        Public Sub FolderCopy_ThenDocumentPasteIntoAClientFolder()
+            Using s As Seat = Seat.Picked()
+                Dim sFile As String = TabletFile(s)
+                s.Run("CopyToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
+                s.Click(oDocs, oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Tax"), MouseButtons.Right)
+                s.Run("ToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+                Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "Tax", "minutes.txt")))
+                Assert.False(s.Item("PasteDocumentToolStripMenuItem").Enabled)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub PaperBusterSettings_PickTheTypeAndFolder_ThenTheViewShowsIt()
             Using s As Seat = Seat.Picked()
                 Dim sPb As String = Path.Combine(Path.GetDirectoryName(s.Config), "JalvoNix " & Path.GetFileName(s.Root))
