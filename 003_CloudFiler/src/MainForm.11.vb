@@ -715,7 +715,6 @@ Partial Public Class MainForm
     Private Sub OpenReadOnlyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenReadOnlyToolStripMenuItem.Click
         Dim ofileinfo As FileInfo
         Dim startinfo As New ProcessStartInfo()
-        Dim osSelectedFile As Process
 
         Try
 
@@ -746,22 +745,14 @@ Partial Public Class MainForm
                 startinfo.FileName = oCurrentNode.FullPath
             End If
 
-            ' The shell starts the file's program and hands back no process, so the wait below
-            ' throws and the attributes set above stay in place.
+            ' The shell starts the file's program and hands back no process to wait for, so the
+            ' attributes set above stay in place.
             DisplayFileProperties(startinfo.FileName, startinfo.Verb)
-
-            ' This blocks until the opened process exits, because the attribute reset below must
-            ' not run while the file is still open.
-            Do
-            Loop While Not osSelectedFile.HasExited
-
-            ofileinfo.Attributes = FileAttributes.Normal
 
         Catch ex As Exception
             Console.WriteLine("OpenToolStripMenuItem_Click: " & ex.Message)
         Finally
             ofileinfo = Nothing
-            osSelectedFile = Nothing
 
         End Try
     End Sub
