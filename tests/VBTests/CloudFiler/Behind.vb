@@ -268,7 +268,20 @@ Namespace CloudFilerApp
             Return New Undo(Sub() Process.Start(New ProcessStartInfo("odbcinst", "-u -s -l -n " & sDsn) With {.UseShellExecute = False}).WaitForExit())
         End Function
 
-        Private Class Undo
+        ''' <summary>Header and value pairs written to a settings database's sysHeader and sysValue, as the Admin saves them.</summary>
+        Friend Sub WriteSettings(oConn As JetOleDb.OleDbConnection, sSettings() As String)
+            For i As Integer = 0 To sSettings.Length - 1 Step 2
+                Dim oCmd As New JetOleDb.OleDbCommand("INSERT INTO [sysHeader] ([value]) VALUES (?)", oConn)
+                oCmd.Parameters.AddWithValue("?", sSettings(i))
+                oCmd.ExecuteNonQuery()
+                oCmd = New JetOleDb.OleDbCommand("INSERT INTO [sysValue] ([headerId], [value]) VALUES (?, ?)", oConn)
+                oCmd.Parameters.AddWithValue("?", i \ 2 + 1)
+                oCmd.Parameters.AddWithValue("?", sSettings(i + 1))
+                oCmd.ExecuteNonQuery()
+            Next
+        End Sub
+
+        Friend Class Undo
             Implements IDisposable
             Private ReadOnly _a As Action
             Sub New(a As Action)

@@ -55,15 +55,7 @@ Namespace DM
                 Call New JetOleDb.OleDbCommand("INSERT INTO [IntegrationsType] ([InterType]) VALUES ('" & sType & "')", oConn).ExecuteNonQuery()
             Next
             Dim sSettings() As String = {"integrations", "VALNEVIK_DM", "dsn", "DMClients", "dsnlogin", "sa", "tableview", "ClientList", "clientlist", "ClientCode", "defaultintegrationview", "Year"}
-            For i As Integer = 0 To sSettings.Length - 1 Step 2
-                Dim oCmd As New JetOleDb.OleDbCommand("INSERT INTO [sysHeader] ([value]) VALUES (?)", oConn)
-                oCmd.Parameters.AddWithValue("?", sSettings(i))
-                oCmd.ExecuteNonQuery()
-                oCmd = New JetOleDb.OleDbCommand("INSERT INTO [sysValue] ([headerId], [value]) VALUES (?, ?)", oConn)
-                oCmd.Parameters.AddWithValue("?", i \ 2 + 1)
-                oCmd.Parameters.AddWithValue("?", sSettings(i + 1))
-                oCmd.ExecuteNonQuery()
-            Next
+            CloudFilerApp.WriteSettings(oConn, sSettings)
             oConn.Close()
             Settings("Year", "jsmith", "secret")
         End Sub

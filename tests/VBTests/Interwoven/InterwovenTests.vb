@@ -69,15 +69,7 @@ Namespace Interwoven
             Dim sPassword As String = String.Concat("secret".Select(Function(c) "&#" & AscW(c) & ";"))
             Dim sSettings() As String = {"integrations", "Interwoven", "filesiteenable", "True", "filesiteserver", "ws1", "filesitedatabase", "Firm",
                                          "filesitelogin", "jdoe", "filesitepassword", sPassword, "filesitecustom1", "Cloud"}
-            For i As Integer = 0 To sSettings.Length - 1 Step 2
-                Dim oCmd As New JetOleDb.OleDbCommand("INSERT INTO [sysHeader] ([value]) VALUES (?)", oConn)
-                oCmd.Parameters.AddWithValue("?", sSettings(i))
-                oCmd.ExecuteNonQuery()
-                oCmd = New JetOleDb.OleDbCommand("INSERT INTO [sysValue] ([headerId], [value]) VALUES (?, ?)", oConn)
-                oCmd.Parameters.AddWithValue("?", i \ 2 + 1)
-                oCmd.Parameters.AddWithValue("?", sSettings(i + 1))
-                oCmd.ExecuteNonQuery()
-            Next
+            CloudFilerApp.WriteSettings(oConn, sSettings)
             oConn.Close()
 
             Assert.Equal("Brown: Letter.docx", InDomain(Function(r) r.ListClient(_sRoot, "Brown")))

@@ -59,10 +59,10 @@ Namespace SCM
         ''' <summary>The folderInfo.xml there kept aside while a test writes its own, then put back.</summary>
         Public Shared Function ConfigAside() As IDisposable
             Dim bKept() As Byte = If(File.Exists(FolderInfo), File.ReadAllBytes(FolderInfo), Nothing)
-            Return New Undo(Sub()
-                                File.Delete(FolderInfo)
-                                If bKept IsNot Nothing Then File.WriteAllBytes(FolderInfo, bKept)
-                            End Sub)
+            Return New CloudFilerApp.Undo(Sub()
+                                              File.Delete(FolderInfo)
+                                              If bKept IsNot Nothing Then File.WriteAllBytes(FolderInfo, bKept)
+                                          End Sub)
         End Function
 
         Public Shared Function Field(o As Object, sName As String) As Object
@@ -93,16 +93,5 @@ Namespace SCM
             Server.Stop()
             Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = True
         End Sub
-
-        Private Class Undo
-            Implements IDisposable
-            Private ReadOnly _a As Action
-            Sub New(a As Action)
-                _a = a
-            End Sub
-            Public Sub Dispose() Implements IDisposable.Dispose
-                _a()
-            End Sub
-        End Class
     End Class
 End Namespace
