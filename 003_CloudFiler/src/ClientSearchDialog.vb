@@ -67,7 +67,7 @@ Public Class ClientSearchDialog
             If MsgBox("Data Connection required is missing" & vbNewLine &
                       "would you like to launch Cloud Filer setting?", MsgBoxStyle.YesNo, "DSN Missing") = MsgBoxResult.Yes Then
                 Try
-                    System.Diagnostics.Process.Start(Application.StartupPath & "\Cloud Filer Admin.exe", "-a")
+                    System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe"), "-a")
                 Catch ex As Exception
                 End Try
             Else

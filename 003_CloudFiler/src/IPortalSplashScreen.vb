@@ -433,7 +433,7 @@ Public NotInheritable Class IPortalSplashScreen
             If MsgBox(ex.Message, MsgBoxStyle.Critical, "Application error") = MsgBoxResult.Ok Then
                 If ex.Message.Contains("Control file corrupted!") Then
                     Try
-                        System.Diagnostics.Process.Start(System.Windows.Forms.Application.StartupPath & "\Cloud Filer Admin.exe")
+                        System.Diagnostics.Process.Start(System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "Cloud Filer Admin.exe"))
                     Catch exe As Exception
 
                     End Try

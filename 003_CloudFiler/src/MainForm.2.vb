@@ -314,7 +314,7 @@ Partial Public Class MainForm
                 ' start, the error is swallowed and the form stays open without InitiateForm.
                 If Not File.Exists(CheckDirectory(sConfigPath) & sConfigFile) Then
                     Try
-                        oSystemSettingProcess = Process.Start(Application.StartupPath & "\Cloud Filer Admin.exe", "-l")
+                        oSystemSettingProcess = Process.Start(Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe"), "-l")
                         Do Until oSystemSettingProcess.HasExited
                         Loop
                         writeReport("Application terminated - Reason: System setting has changed, Please reload application", 0)

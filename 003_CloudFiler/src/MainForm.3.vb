@@ -777,7 +777,7 @@ Partial Public Class MainForm
 
                     ' A failure to start the administration tool is ignored, and the form stays
                     ' open.
-                    System.Diagnostics.Process.Start(Application.StartupPath & "\" & "Cloud Filer Admin.exe", "-a")
+                    System.Diagnostics.Process.Start(Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe"), "-a")
 
                 Catch ex2 As Exception
 

@@ -576,7 +576,7 @@ Partial Public Class MainForm
 
             ' The admin tool is started from the application folder with "-a". The Tools menu is
             ' hidden first, and a failed start is swallowed, leaving the menu hidden.
-            System.Diagnostics.Process.Start(Application.StartupPath & "\" & "Cloud Filer Admin.exe", "-a")
+            System.Diagnostics.Process.Start(Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe"), "-a")
         Catch ex As Exception
 
         End Try

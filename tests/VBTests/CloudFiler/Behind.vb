@@ -137,18 +137,23 @@ Namespace CloudFilerApp
         End Sub
 
         ''' <summary>
-        ''' Runs oWhile, in which the window starts Cloud Filer Admin from its own folder (under the test
-        ''' host that is the host's, so the Admin built beside the tests is linked there meanwhile). True
-        ''' when an Admin started with sSwitch, which is then ended.
+        ''' Runs oWhile, in which the window starts Cloud Filer Admin from its own folder: Mono's
+        ''' Application.StartupPath is the folder of the process's first argument, which is CloudFiler.exe
+        ''' meanwhile instead of the test host. True when an Admin started with sSwitch shows its window
+        ''' on the X display; it is then ended.
         ''' </summary>
         Public Shared Function AdminStarted(sSwitch As String, oWhile As Action) As Boolean
-            Dim sLink As String = Path.Combine(Application.StartupPath, "Cloud Filer Admin.exe")
-            Process.Start("ln", String.Format("-s ""{0}"" ""{1}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cloud Filer Admin.exe"), sLink)).WaitForExit()
+            Dim sHost() As String = Environment.GetCommandLineArgs()
+            mono_runtime_set_main_args(1, {GetType(MainForm).Assembly.Location})
             Dim oSeen As Task(Of Boolean) = Task.Run(Function()
-                                                         For i As Integer = 1 To 150
+                                                         For i As Integer = 1 To 300
                                                              For Each p As Process In Process.GetProcesses()
                                                                  Try
-                                                                     If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("Cloud Filer Admin.exe" & vbNullChar & sSwitch) Then p.Kill() : Return True
+                                                                     If Not File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("Cloud Filer Admin.exe" & vbNullChar & sSwitch) Then Continue For
+                                                                     Using x As Process = Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --pid " & p.Id & " --name ""^Cloud Filer Administration$""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                                                         x.WaitForExit()
+                                                                         If x.ExitCode = 0 Then p.Kill() : Return True
+                                                                     End Using
                                                                  Catch ex As Exception
                                                                  End Try
                                                              Next
@@ -160,8 +165,12 @@ Namespace CloudFilerApp
                 oWhile()
                 Return oSeen.Result
             Finally
-                File.Delete(sLink)
+                mono_runtime_set_main_args(sHost.Length, sHost)
             End Try
+        End Function
+
+        <Runtime.InteropServices.DllImport("__Internal")>
+        Private Shared Function mono_runtime_set_main_args(iArgc As Integer, sArgv() As String) As Integer
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose

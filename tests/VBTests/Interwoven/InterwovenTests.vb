@@ -100,7 +100,7 @@ Namespace Interwoven
         Public Function ListClient(sConfig As String, sClient As String) As String
             Dim tForm As Type = GetType(Global.CloudFiler.MainForm)
             tForm.Assembly.GetType("CloudFiler.FriendModule").GetField("_sConfigDefaultPath", InterwovenTests.ALL).SetValue(Nothing, sConfig)
-            Using oForm As New Global.CloudFiler.MainForm
+            Using oForm As New Global.CloudFiler.MainForm With {.sConfigPath = sConfig}
                 Using New Admin.Dialogs
                     tForm.GetMethod("InitiateForm", InterwovenTests.ALL).Invoke(oForm, Nothing)
                     tForm.GetMethod("DisplaySelectedClientDocument", InterwovenTests.ALL).Invoke(oForm, New Object() {sClient})
