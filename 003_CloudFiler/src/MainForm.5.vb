@@ -362,16 +362,12 @@ Partial Public Class MainForm
         Dim oDirectoryInf As DirectoryInfo
         Try
             e.Node.EndEdit(False)
-            ' The first view flag that is set picks the base folder. iPad and iPhone views share
-            ' the mobile device path.
+            ' The first view flag that is set picks the base folder. The tablet and phone trees'
+            ' root nodes hold their full device paths, so those views take none.
             If _bDisplayCloudView Then
                 sParPath = CheckDirectory(sCloudPortalPath)
-            ElseIf _bDisplayIpadView Then
-                sParPath = CheckDirectory(_sMobileDevicePath)
             ElseIf _bDisplayPBView Then
                 sParPath = CheckDirectory(_PB_FolderPath)
-            ElseIf _bDisplayIphoneView Then
-                sParPath = CheckDirectory(_sMobileDevicePath)
             End If
             ' With the default TreeView PathSeparator, FullPath joins the ancestor node texts with
             ' backslashes, giving the folder path relative to sParPath.
@@ -381,12 +377,13 @@ Partial Public Class MainForm
 
                     Dim iResult As Integer
 
-                    ' Categories under a parent node with no Tag are looked up with parent id "0".
-                    ' The node Tags hold category ids and TopNode.Tag holds the webspace id.
+                    ' Categories under a parent node with no Tag, or under the area node (the root,
+                    ' whose Tag is the webspace id), have parent id "0", as the service keeps a
+                    ' top-level category. The other node Tags hold category ids.
                     Dim sParentCatId As String = "0"
                     sOldFolderPath = e.Node.Text
                     sNewFolderPath = e.Label
-                    If Not e.Node.Parent.Tag Is Nothing Then
+                    If Not e.Node.Parent.Tag Is Nothing And Not e.Node.Parent.Parent Is Nothing Then
                         sParentCatId = e.Node.Parent.Tag
                     End If
 
@@ -402,11 +399,11 @@ Partial Public Class MainForm
                         ' already exists, so it is renamed. Otherwise a new category is created
                         ' with the new name.
                         If Not oScmMelrilix.GetFolderIdFromName(FolderTreeView.TopNode.Tag, sOldFolderPath, sParentCatId) = "" Then 'Update
-                            iResult = oScmMelrilix.UpdateCategory(FolderTreeView.TopNode.Tag, e.Node.Tag, sNewFolderPath, e.Node.Parent.Tag)
+                            iResult = oScmMelrilix.UpdateCategory(FolderTreeView.TopNode.Tag, e.Node.Tag, sNewFolderPath, sParentCatId)
                             Console.WriteLine(iResult)
                             Exit Sub
                         Else
-                            iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewFolderPath, String.Empty, e.Node.Parent.Tag)
+                            iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewFolderPath, String.Empty, sParentCatId)
                             Console.WriteLine(iResult)
                             Exit Sub
                         End If
@@ -445,7 +442,7 @@ Partial Public Class MainForm
                         Loop
                         ' The category is created under the parent's id using the free name found
                         ' above.
-                        iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewNameCat, String.Empty, e.Node.Parent.Tag)
+                        iResult = oScmMelrilix.CreateNewCategory(FolderTreeView.TopNode.Tag, sNewNameCat, String.Empty, sParentCatId)
                         Console.WriteLine(iResult)
                         e.Node.EndEdit(True)
                         Exit Sub
@@ -457,7 +454,11 @@ Partial Public Class MainForm
                     ' e.Label is Nothing when the edit is cancelled or left unchanged. In that
                     ' case no folder is renamed or created.
                     If Not e.Label Is Nothing Then ' we are good to go.
-                        If IO.Directory.Exists(sOldFolderPath) Then
+                        If _bDisplaySPView Then
+                            ' The SharePoint tree's paths are the library's: a folder the listing
+                            ' named is renamed there, a new node's folder is made there.
+                            If e.Node.Name = "" Then _oSharepoint.CheckAndCreateFolder(sNewFolderPath) Else _oSharepoint.RenameFolder(sOldFolderPath, sNewFolderPath)
+                        ElseIf IO.Directory.Exists(sOldFolderPath) Then
                             ' An existing folder is renamed in place; RenameDirectory takes only
                             ' the new name, not a full path. Otherwise the folder is created only
                             ' if nothing exists at the new path yet.

@@ -8,7 +8,7 @@ Namespace CloudFilerApp
     <Collection("CloudFiler jobs")>
     Public Class MenuJobs
         ''' <summary>Types sName into the label editor the tree opened, and ends the edit as Enter does.</summary>
-        Private Shared Sub Type(oTree As TreeView, oNode As TreeNode, sName As String)
+        Friend Shared Sub Type(oTree As TreeView, oNode As TreeNode, sName As String)
             Dim oEditor As Object = GetType(TreeView).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).First(Function(f) GetType(TextBox).IsAssignableFrom(f.FieldType)).GetValue(oTree)
             CType(oEditor, TextBox).Text = sName
             oNode.EndEdit(False)
@@ -27,6 +27,25 @@ Namespace CloudFilerApp
                 oMinutes.BeginEdit()
                 Type(oFolders, oMinutes, "Notes")
                 Assert.Equal({"Notes"}, Directory.GetDirectories(Path.Combine(s.Cloud, "A001", "Shared")).Select(Function(d) Path.GetFileName(d)))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub FolderMenu_NewFolderInTheTabletView_RenameInThePhoneView_WhereTheTreeShows()
+            Using s As Seat = Seat.Picked()
+                s.Dir("phone", "Calls")
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                Dim oFolders As TreeView = s.Tree("FolderTreeView")
+                oFolders.SelectedNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Board")
+                s.Run("NewFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Type(oFolders, oFolders.SelectedNode.Nodes(0), "Agenda")
+                Assert.True(Directory.Exists(Path.Combine(s.Tablet, "Board", "Agenda")))
+                Ctl(Of Button)(s.Form, "btnIphone").PerformClick()
+                Dim oCalls As TreeNode = oFolders.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Calls")
+                oFolders.LabelEdit = True
+                oCalls.BeginEdit()
+                Type(oFolders, oCalls, "Messages")
+                Assert.Equal({"Messages"}, Directory.GetDirectories(s.Phone).Select(Function(d) Path.GetFileName(d)))
             End Using
         End Sub
 

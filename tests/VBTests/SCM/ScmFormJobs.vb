@@ -40,6 +40,16 @@ Namespace SCM
             End Using
         End Function
 
+        ''' <summary>SCM enabled as above, the window shown, sClient picked with Go and the SCM view; its folder tree.</summary>
+        Private Function ScmView(s As CloudFilerApp.Seat, sClient As String) As TreeView
+            AdminEnablesScmAndValidates(s)
+            s.Show()
+            CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = sClient
+            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            s.Run("ButtonSCM_Click", Nothing, EventArgs.Empty)
+            Return s.Tree("FolderTreeView")
+        End Function
+
         <Fact>
         Public Sub Admin_EnableScmAndValidate()
             Using oAside = ScmSite.ConfigAside(), s As New CloudFilerApp.Seat(bShow:=False)
@@ -52,12 +62,7 @@ Namespace SCM
         Public Sub CloudFiler_ScmView_FilingByDrag_CategoryCreatedAndRenamedByLabel()
             Using oAside = ScmSite.ConfigAside(), s As New CloudFilerApp.Seat(bShow:=False)
                 File.WriteAllText(Path.Combine(s.Dir("clients", "Acme Ltd"), "letter.txt"), "Dear client")
-                AdminEnablesScmAndValidates(s)
-                s.Show()
-                CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "Acme Ltd"
-                s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
-                s.Run("ButtonSCM_Click", Nothing, EventArgs.Empty)
-                Dim oTree As TreeView = s.Tree("FolderTreeView")
+                Dim oTree As TreeView = ScmView(s, "Acme Ltd")
                 Dim oAccounts As TreeNode = oTree.Nodes(0).Nodes("Accounts")
                 Assert.Equal("SCM", CloudFilerApp.Globals("sCurrentViewDisplay"))
                 Assert.Equal({"Acme Ltd", CStr(fx.Area), CStr(fx.Folder)}, {oTree.Nodes(0).Text, oTree.Nodes(0).Tag, oAccounts.Tag})
@@ -88,6 +93,24 @@ Namespace SCM
                 s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
                 s.Run("ButtonSCM_Click", Nothing, EventArgs.Empty)
                 Assert.Equal({"Wages 2025"}, oTree.Nodes(0).Nodes("Accounts").Nodes.Cast(Of TreeNode).Where(Function(n) Equals(n.Tag, oWages.Tag)).Select(Function(n) n.Text))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub CloudFiler_ScmView_TopLevelCategoryRenamedAndCreatedByLabel_StayInTheArea()
+            Dim iArea As Integer = fx.Service.CreateSampleArea("Baker Ltd", "Documents")
+            Using oAside = ScmSite.ConfigAside(), s As New CloudFilerApp.Seat(bShow:=False)
+                s.Dir("clients", "Baker Ltd")
+                Dim oTree As TreeView = ScmView(s, "Baker Ltd")
+                oTree.LabelEdit = True
+                oTree.Nodes.Add("x").BeginEdit()
+                oTree.Nodes(1).Remove()
+                s.Run("FolderTreeView_AfterLabelEdit", oTree, New NodeLabelEditEventArgs(oTree.Nodes(0).Nodes("Documents"), "Papers"))
+                s.Run("FolderTreeView_AfterLabelEdit", oTree, New NodeLabelEditEventArgs(oTree.Nodes(0).Nodes.Add("New Folder"), "Letters"))
+                s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+                s.Run("ButtonSCM_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({"Baker Ltd", CStr(iArea + 1)}, {oTree.Nodes(0).Text, oTree.Nodes(0).Nodes("Papers").Tag})
+                Assert.NotNull(oTree.Nodes(0).Nodes("Letters"))
             End Using
         End Sub
     End Class

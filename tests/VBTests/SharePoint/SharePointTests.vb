@@ -56,19 +56,25 @@ Namespace SharePoint
             End Using
         End Sub
 
+        ''' <summary>The saved settings, the window shown, client A001 picked with Go and the SharePoint view; its folder tree.</summary>
+        Private Shared Function SharePointView(s As CloudFilerApp.Seat) As TreeView
+            ' A new start has no SharePoint session yet; the module keeps an earlier test's, on that test's site.
+            CloudFilerApp.Globals("_oSharepoint") = Nothing
+            AdminSavesSharePoint(s, "Filing")
+            s.Show()
+            CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
+            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            s.Run("ButtonSP_Click", Nothing, EventArgs.Empty)
+            Return s.Tree("FolderTreeView")
+        End Function
+
         <Fact>
         Public Sub View_ShowsTheLibraryFolders_DraggedDocumentIsFiledCheckedInAndApproved()
             Using oSite As New Site(), s As New CloudFilerApp.Seat(bShow:=False)
                 File.WriteAllText(Path.Combine(s.Dir("clients", "A001"), "note.txt"), "note")
                 ' The library holds a pending status for the coming file, as a moderated library gives it.
                 File.AppendAllText(Path.Combine(oSite.Library, "A001", "Tax", ".spfields"), "note.txt" & vbTab & "_ModerationStatus" & vbTab & "Int32" & vbTab & "2" & vbLf)
-                AdminSavesSharePoint(s, "Filing")
-                s.Show()
-                CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-                s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
-                s.Run("ButtonSP_Click", Nothing, EventArgs.Empty)
-
-                Dim oTree As TreeView = s.Tree("FolderTreeView")
+                Dim oTree As TreeView = SharePointView(s)
                 Assert.Equal("Sharepoint", CloudFilerApp.Globals("sCurrentViewDisplay"))
                 Dim oTax As TreeNode = oTree.Nodes(0).Nodes("Tax")
                 Assert.Equal({"A001", "old.pdf"}, {oTree.Nodes(0).Text, oTax.Nodes(0).Text})
@@ -82,6 +88,24 @@ Namespace SharePoint
                 ' UploadDocument tells the drop that the upload succeeded.
                 Dim sLog As String = Directory.GetFiles(Path.Combine(s.Config, "Logfiles"), "*_AuditTrail.log").Single()
                 Assert.Contains("Uploading file to Sharepoint server ... success", File.ReadAllText(sLog))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub View_NewFolderAndRename_AreMadeInTheLibrary()
+            Using oSite As New Site(), s As New CloudFilerApp.Seat(bShow:=False)
+                s.Dir("clients", "A001")
+                Dim oTree As TreeView = SharePointView(s)
+                oTree.SelectedNode = oTree.Nodes(0).Nodes("Tax")
+                s.Run("NewFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                CloudFilerApp.MenuJobs.Type(oTree, oTree.SelectedNode.Nodes.Cast(Of TreeNode).Last(), "Payroll")
+                Assert.True(Directory.Exists(Path.Combine(oSite.Library, "A001", "Tax", "Payroll")))
+                Dim oTax As TreeNode = oTree.Nodes(0).Nodes("Tax")
+                oTree.LabelEdit = True
+                oTax.BeginEdit()
+                CloudFilerApp.MenuJobs.Type(oTree, oTax, "Tax2026")
+                Assert.Equal({"Tax2026"}, Directory.GetDirectories(Path.Combine(oSite.Library, "A001")).Select(AddressOf Path.GetFileName))
+                Assert.True(File.Exists(Path.Combine(oSite.Library, "A001", "Tax2026", "old.pdf")))
             End Using
         End Sub
 
