@@ -847,7 +847,7 @@ Partial Public Class MainForm
                 ToolTipClientDetails.ShowAlways = True
             End If
 
-            ToolTipClientDetails.Show(sTooltipText, PictureBoxClientDetails, 10000)
+            ToolTipClientDetails.Show(sTooltipText, PictureBoxClientDetails, PictureBoxClientDetails.Width, PictureBoxClientDetails.Height, 10000)
         Else
             ToolTipClientDetails.RemoveAll()
         End If
@@ -860,7 +860,7 @@ Partial Public Class MainForm
     Private Sub PictureBoxClientDetails_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBoxClientDetails.MouseHover
         If Not sTooltipText = "" Then
             ToolTipClientDetails.UseAnimation = True
-            ToolTipClientDetails.Show(sTooltipText, PictureBoxClientDetails, 10000)
+            ToolTipClientDetails.Show(sTooltipText, PictureBoxClientDetails, PictureBoxClientDetails.Width, PictureBoxClientDetails.Height, 10000)
         Else
             ToolTipClientDetails.RemoveAll()
         End If

@@ -360,8 +360,6 @@ Partial Public Class Form1
                     Case "usescm"
                         If streader.Item("cfValue") = 1 Then
                             CheckBoxUseSCM.Checked = True
-                            ' The iUse fields are only ever set to 1 here and never reset to 0. A
-                            ' 1 from an earlier load survives a later 0.
                             iUseSCM = 1
                         Else
                             CheckBoxUseSCM.Checked = False

@@ -365,9 +365,7 @@ Partial Public Class Form1
                         oSystemSettingCmd.CommandText = "INSERT INTO " & headerTable & " ([value]) VALUES ('TableView')"
                         oSystemSettingCmd.ExecuteNonQuery()
                     End If
-                    ' This insert reads SelectedItem, not Text as the update path does. With
-                    ' nothing selected it throws, and the catch ends the save.
-                    oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(ComboBoxTableViews.SelectedItem.ToString(), "'", "''") + "' FROM [" & headerTable & "] WHERE LCASE([" & headerTable & "].[value])=LCASE('TableView')"
+                    oSystemSettingCmd.CommandText = "INSERT INTO [" & valueTable & "] ([headerId], [value]) SELECT [" & headerTable & "].[ID], '" + Replace(ComboBoxTableViews.Text, "'", "''") + "' FROM [" & headerTable & "] WHERE LCASE([" & headerTable & "].[value])=LCASE('TableView')"
                     oSystemSettingCmd.ExecuteNonQuery()
                 End If
 

@@ -172,7 +172,7 @@ Partial Public Class Form1
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub cbxIntegrationType_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cbxIntegrationType.MouseClick
+    Private Sub cbxIntegrationType_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cbxIntegrationType.MouseClick, cbxIntegrationType.MouseDown
         ' This flag gates the integration-type change handler. Programmatic selections, such as
         ' ClearIntegrationType during setup, then do not reset the fields or mark the form
         ' changed. A change made by keyboard alone does not set it.
@@ -297,31 +297,31 @@ Partial Public Class Form1
             "Please only select the top level only"
         ' The tooltip stays for 5000 ms, which is 5 seconds. Chr(13) and Chr(10) form the line
         ' break in the message.
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxHelpDatabase, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxHelpDatabase, PictureBoxHelpDatabase.Width, PictureBoxHelpDatabase.Height, 5000)
     End Sub
     Private Sub PictureBoxClientFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxClientFolder.MouseClick
         sToolTipMessage = "Your firm Document Management repository path (Only works with Directory Structure Integrations)" & Chr(13) & Chr(10) &
             "Please only select the top level only"
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxClientFolder, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxClientFolder, PictureBoxClientFolder.Width, PictureBoxClientFolder.Height, 5000)
     End Sub
     Private Sub PictureBoxPortalURL_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxPortalURL.MouseClick
         sToolTipMessage = "Portal Practice Login, provided when you registered with portal provider"
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxPortalURL, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxPortalURL, PictureBoxPortalURL.Width, PictureBoxPortalURL.Height, 5000)
     End Sub
     Private Sub PictureBoxTabletFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxTabletFolder.MouseClick
         sToolTipMessage = "Tablet device sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxTabletFolder, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxTabletFolder, PictureBoxTabletFolder.Width, PictureBoxTabletFolder.Height, 5000)
     End Sub
     Private Sub PictureBoxSmartPhoneFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxSmartPhoneFolder.MouseClick
         sToolTipMessage = "Smart phone sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxSmartPhoneFolder, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxSmartPhoneFolder, PictureBoxSmartPhoneFolder.Width, PictureBoxSmartPhoneFolder.Height, 5000)
     End Sub
     Private Sub PictureBoxCloudFolder_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles PictureBoxCloudFolder.MouseClick
         sToolTipMessage = "Cloud sync folder" & Chr(13) & Chr(10) &
             "Please only select the top level only"
-        ToolTipHelp.Show(sToolTipMessage, PictureBoxCloudFolder, 5000)
+        ToolTipHelp.Show(sToolTipMessage, PictureBoxCloudFolder, PictureBoxCloudFolder.Width, PictureBoxCloudFolder.Height, 5000)
     End Sub
     Private Sub txtDirectoryStrucPath_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDirectoryStrucPath.TextChanged
         bValueChange = True

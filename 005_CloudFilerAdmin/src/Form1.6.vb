@@ -148,7 +148,7 @@ Partial Public Class Form1
 
 
     '====================================================================
-    Private Sub CheckBoxUseSP_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxUseSP.CheckStateChanged
+    Private Sub CheckBoxUseSP_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxUseSP.CheckStateChanged, CheckBoxUseSP.CheckedChanged
 
         ' The indeterminate state matches neither branch, so the fields and iUseSP keep their last
         ' values.
@@ -167,7 +167,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBoxSPUseCustomRootFolder_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxSPUseCustomRootFolder.CheckStateChanged
+    Private Sub CheckBoxSPUseCustomRootFolder_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxSPUseCustomRootFolder.CheckStateChanged, CheckBoxSPUseCustomRootFolder.CheckedChanged
         If CheckBoxSPUseCustomRootFolder.CheckState = CheckState.Checked Then
             TextBoxUseSPCustomFolder.Enabled = True
             iUseSPCustomFolder = 1
@@ -182,7 +182,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub CheckBoxUseSCM_CheckStateChanged1(sender As Object, e As EventArgs) Handles CheckBoxUseSCM.CheckStateChanged
+    Private Sub CheckBoxUseSCM_CheckStateChanged1(sender As Object, e As EventArgs) Handles CheckBoxUseSCM.CheckStateChanged, CheckBoxUseSCM.CheckedChanged
         If CheckBoxUseSCM.CheckState = CheckState.Checked Then
             TextBoxSCMURL.Enabled = True
             TextBoxSCMUsername.Enabled = True
@@ -310,7 +310,7 @@ Partial Public Class Form1
         TextBoxFileSitePassword.PasswordChar = "*"c
     End Sub
 
-    Private Sub CheckBoxInterwoven_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxInterwoven.CheckStateChanged
+    Private Sub CheckBoxInterwoven_CheckStateChanged(sender As Object, e As EventArgs) Handles CheckBoxInterwoven.CheckStateChanged, CheckBoxInterwoven.CheckedChanged
         ' As with SharePoint, the indeterminate state leaves the groups and bUseInterwoven
         ' unchanged.
         If CheckBoxInterwoven.CheckState = CheckState.Checked Then

@@ -91,6 +91,18 @@ Namespace Admin
         Friend Function Run(f As Form1, sName As String, ParamArray oArgs() As Object) As Object
             Return GetType(Form1).GetMethod(sName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, oArgs)
         End Function
+        ''' <summary>Clicks with the X pointer (xdotool) at a point of a control (its middle by default), the control's form moved so it is on the screen, and runs the events a second.</summary>
+        Friend Sub ClickOnScreen(c As Control, Optional x As Integer = -1, Optional y As Integer = -1)
+            Dim f As Form = c.FindForm(), p As Drawing.Point = c.PointToScreen(Drawing.Point.Empty)
+            f.Location = New Drawing.Point(f.Left + 100 - p.X, f.Top + 100 - p.Y)
+            Application.DoEvents()
+            Process.Start("xdotool", String.Format("mousemove {0} {1} click 1", 100 + If(x < 0, c.Width \ 2, x), 100 + If(y < 0, c.Height \ 2, y))).WaitForExit()
+            Dim t As Date = Now.AddSeconds(1)
+            Do While Now < t
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+        End Sub
         Friend Function NewFolder() As String
             Dim s As String = Path.Combine(Path.GetTempPath(), "cfadmin-tests", Guid.NewGuid().ToString("N").Substring(0, 8))
             Directory.CreateDirectory(s)
@@ -204,6 +216,7 @@ Namespace Admin
             _oForm.cbCloudDefaultView.SelectedItem = "Tablet Device"
             _oForm.CheckBoxUseSP.Checked = True
             _oForm.TextBoxSPPassword.Text = "sp secret"
+            _oForm.CheckBoxSPUseCustomRootFolder.Checked = True
             _oForm.CheckBoxInterwoven.Checked = True
             For Each oBox As TextBox In {_oForm.TextBoxFileSiteServer, _oForm.TextBoxFileSiteDMS, _oForm.TextBoxFileSiteLogin}
                 oBox.Text = "127.0.0.1"
@@ -226,7 +239,8 @@ Namespace Admin
                 SetField(oAgain, "_sConfigDBFullpath", Path.Combine(sSettings, "cpconfig.mdb"))
                 Run(oAgain, "Form1_Load", Nothing, EventArgs.Empty)
                 Assert.Equal({"Directory Structure", "http://127.0.0.1/portal", sClients}, {oAgain.cbxIntegrationType.SelectedItem, oAgain.txtPortalURL.Text, oAgain.txtDirectoryStrucPath.Text})
-                Assert.True(oAgain.TextBoxSPPassword.Enabled)
+                ' The loaded ticks enable their fields as a click does.
+                Assert.True(oAgain.TextBoxSPPassword.Enabled And oAgain.TextBoxUseSPCustomFolder.Enabled And oAgain.GroupBoxInterwoven.Enabled)
                 Assert.Equal("sp secret", SharedModule.sSPPassword)
                 Assert.Equal("127.0.0.1", Field(oAgain, "sFileSiteServer"))
                 Assert.Empty(oDialogs.Seen)
@@ -265,19 +279,41 @@ Namespace Admin
                 Run(_oForm, "btnTestDsn_Click", Nothing, EventArgs.Empty)
                 Assert.Single(oDialogs.Seen, Function(s) s.StartsWith("Test DSN Error: "))
             End Using
+
+            ' Ticking "Use client list" tests the DSN again, which empties Table/View; Save still writes the client list.
+            _oForm.cbxDsnName.SelectedItem = "CFClients"
+            _oForm.CheckBoxUseWithClientList.Checked = True
+            Run(_oForm, "CheckBoxUseWithClientList_MouseClick", Nothing, Nothing)
+            Assert.Null(_oForm.ComboBoxTableViews.SelectedItem)
+            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
+            Run(_oForm, "SaveToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+            Using oAgain As New Form1()
+                SetField(oAgain, "_sConfigDBFullpath", Field(_oForm, "_sConfigDBFullpath"))
+                Run(oAgain, "LoadSystemSetting")
+                Assert.Equal({"[ClientName]"}, oAgain.ListBoxClientList.Items.Cast(Of String).ToArray())
+            End Using
+        End Sub
+
+        ''' <summary>A pick from the integration type's list with the X pointer: its button opens the list, a click on the item picks it (Mono raises no MouseClick).</summary>
+        Private Sub Pick(sItem As String)
+            Dim oList As ComboBox = _oForm.cbxIntegrationType
+            ClickOnScreen(oList, oList.Width - 8)
+            ClickOnScreen(oList, 20, oList.Height + oList.ItemHeight * oList.Items.IndexOf(sItem) + oList.ItemHeight \ 2)
         End Sub
 
         <Fact>
         Public Sub IntegrationType_ChosenByMouseSetsItsOptions()
+            Using New Dialogs()
+                _oForm.Show()
+            End Using
+            _oForm.TabControlFolderStuct.SelectedTab = _oForm.TabPracticeManagement
             NewSettings(_oForm)
-            Run(_oForm, "cbxIntegrationType_MouseClick", Nothing, Nothing)
-            _oForm.cbxIntegrationType.SelectedItem = "Topdocs"
+            Pick("Topdocs")
             Assert.True(_oForm.TextBoxTopdocsKey.Enabled)
             Assert.Equal("DSN setup is MANDATORY for this module", _oForm.lblModuleSupported.Text)
 
             SetField(_oForm, "sFileServerName", "127.0.0.1")
-            Run(_oForm, "cbxIntegrationType_MouseClick", Nothing, Nothing)
-            _oForm.cbxIntegrationType.SelectedItem = "VALNEVIK_DM"
+            Pick("VALNEVIK_DM")
             Assert.False(_oForm.TextBoxTopdocsKey.Enabled)
             Assert.True(_oForm.GroupBoxFileStore.Enabled)
             Assert.Equal("127.0.0.1", _oForm.TextBoxFileStoreServer.Text)
@@ -289,7 +325,7 @@ Namespace Admin
                 _oForm.Show()
             End Using
             For Each oHelp As PictureBox In {_oForm.PictureBoxCloudFolder, _oForm.PictureBoxHelpDatabase, _oForm.PictureBoxSmartPhoneFolder}
-                GetType(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oHelp, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                ClickOnScreen(oHelp)
                 Dim oTip As Control = CType(Field(_oForm.ToolTipHelp, "tooltip_window"), Control)
                 Assert.True(oTip.Visible)
                 Assert.Equal(CStr(Field(_oForm, "sToolTipMessage")), oTip.Text)

@@ -48,9 +48,11 @@ Namespace CloudFilerApp
                 Assert.Equal(Path.Combine(s.Clients, "A001"), oRoot.Text)
                 Assert.Equal({"Tax", "letter.txt"}, oRoot.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
                 Assert.Contains("Alder and Sons", CStr(Globals("sTooltipText")))
-                ' The client details tip: a click pins it.
-                s.Run("PictureBoxClientDetails_MouseClick", Nothing, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-                Assert.True(CType(s.Member("ToolTipClientDetails"), ToolTip).ShowAlways)
+                ' The client details tip: a click on the spot shows it.
+                Admin.Reach.ClickOnScreen(Ctl(Of PictureBox)(s.Form, "PictureBoxClientDetails"))
+                Dim oTip As Control = CType(Field(s.Member("ToolTipClientDetails"), "tooltip_window"), Control)
+                Assert.True(oTip.Visible)
+                Assert.Contains("Alder and Sons", oTip.Text)
                 Assert.Equal("", s.Form.sParam)
 
                 ' A client with no folder: nothing to show, the trees stay off.
