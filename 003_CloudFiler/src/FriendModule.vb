@@ -980,7 +980,7 @@ Module FriendModule
 
                 If Not (oStreamWriter Is Nothing) Then
 
-                    For iLineCount = 0 To UBound(aEachLine) - 1
+                    For iLineCount = 1 To UBound(aEachLine) - 1
                         If Not aEachLine(iLineCount) Is Nothing Then
                             oStreamWriter.WriteLine(aEachLine(iLineCount))
                         End If

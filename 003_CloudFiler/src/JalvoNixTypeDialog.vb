@@ -171,7 +171,7 @@ Public Class JalvoNixTypeDialog
             Next
 
             If _PB_SVR <> "" Then
-                sAppSettingsPath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\")(1)) + "\personalfiler_" + UCase(sWindowsUserName.Split("\")(1)) + ".xml"
+                sAppSettingsPath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\").Last) + "\personalfiler_" + UCase(sWindowsUserName.Split("\").Last) + ".xml"
 
                 Try
 
@@ -181,10 +181,10 @@ Public Class JalvoNixTypeDialog
                     ' An empty setting falls back to the default folder under the user's Scanned
                     ' Documents.
                     If sToBeSplitFolderPath = "" Then
-                        sToBeSplitFolderPath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\")(1)) + "\Scanned Documents\Scanned Documents to be Split\"
+                        sToBeSplitFolderPath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\").Last) + "\Scanned Documents\Scanned Documents to be Split\"
                     End If
                     If sToBeFiledFoldePath = "" Then
-                        sToBeFiledFoldePath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\")(1)) + "\Scanned Documents\Scanned Documents to be Filed\"
+                        sToBeFiledFoldePath = CheckDirectory(_PB_SVR) + "Users\" + UCase(sWindowsUserName.Split("\").Last) + "\Scanned Documents\Scanned Documents to be Filed\"
                     End If
 
                     ' With no argument, only the cached paths and tooltips change. An unknown

@@ -711,8 +711,14 @@ Partial Public Class MainForm
             ToolTipSelectedNode.Show(sSelectedFileCurrentlyDragged, Me, Cursor.Position.X, Cursor.Position.Y, 100)
         End If
         ' The drag from a destination folder: the client document tree's DragDrop copies
-        ' _sSelectedFileToCopy, the file last clicked in this tree.
+        ' _sSelectedFileToCopy, the file dragged (the cloud view's paths are under the portal path).
+        _sSelectedFileToCopy = If(_bDisplayCloudView, CheckDirectory(sCloudPortalPath), "") & e.Item.FullPath
+        ' Mono's tree keeps the press that began the drag (the drag takes its release) and on its next
+        ' mouse move redraws its highlighted node, which a drop that clears the selection leaves
+        ' Nothing: the drag runs without the tree's capture, and a node is selected after it.
+        FolderTreeView.Capture = False
         FolderTreeView.DoDragDrop(e.Item, DragDropEffects.Copy)
+        If FolderTreeView.SelectedNode Is Nothing Then FolderTreeView.SelectedNode = FolderTreeView.TopNode
     End Sub
 
 End Class

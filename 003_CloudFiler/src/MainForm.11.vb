@@ -149,12 +149,13 @@ Partial Public Class MainForm
                 FolderTreeView.SelectedNode = FolderTreeView.GetNodeAt(e.Location)
 
                 ' The copy destination is the node's own path when that is a directory, otherwise
-                ' its parent's path.
-                If IO.Directory.Exists(FolderTreeView.SelectedNode.FullPath) Then
-                    sDestinationFileCurrentlyCopied = FolderTreeView.SelectedNode.FullPath
+                ' its parent's path; the cloud view's node paths are under the portal path.
+                Dim sViewPath As String = If(_bDisplayCloudView, CheckDirectory(sCloudPortalPath), "")
+                If IO.Directory.Exists(sViewPath & FolderTreeView.SelectedNode.FullPath) Then
+                    sDestinationFileCurrentlyCopied = sViewPath & FolderTreeView.SelectedNode.FullPath
 
-                ElseIf IO.Directory.Exists(FolderTreeView.SelectedNode.Parent.FullPath) Then
-                    sDestinationFileCurrentlyCopied = FolderTreeView.SelectedNode.Parent.FullPath
+                ElseIf IO.Directory.Exists(sViewPath & FolderTreeView.SelectedNode.Parent.FullPath) Then
+                    sDestinationFileCurrentlyCopied = sViewPath & FolderTreeView.SelectedNode.Parent.FullPath
                 End If
 
             ElseIf e.Button = Windows.Forms.MouseButtons.Left Then

@@ -1113,9 +1113,11 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' The drag starts here, from the client's document tree: the destination tree's DragDrop
-    ''' files _sSelectedFileToCopy, the document last clicked in this tree.
+    ''' files _sSelectedFileToCopy, the document dragged (in a directory structure; else the one
+    ''' last clicked).
     ''' </summary>
     Private Sub DocumentDataTreeView_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles DocumentDataTreeView.ItemDrag
+        If sIntegrationType = "Directory Structure" Then _sSelectedFileToCopy = e.Item.FullPath : _sSelectedFilenameToCopy = New IO.FileInfo(e.Item.FullPath).Name
         DocumentDataTreeView.DoDragDrop(e.Item, DragDropEffects.Copy)
     End Sub
 

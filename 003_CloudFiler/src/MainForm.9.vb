@@ -575,10 +575,11 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ComboBoxClientList_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles ComboBoxClientList.KeyDown
-        If e.KeyCode = Keys.Enter Then
+    Private Sub ComboBoxClientList_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBoxClientList.KeyPress
+        If e.KeyChar = ControlChars.Cr Then
             ' Enter in the client list behaves like the GO button, with the same check for an
-            ' empty selection.
+            ' empty selection. It is taken at KeyPress: with auto-complete, Mono hands Enter's
+            ' KeyDown to the list's own text box, not to the list.
             ButtonGO_Click(sender, e)
         End If
     End Sub

@@ -55,20 +55,30 @@ Namespace CloudFilerApp
 
                 ' A client with no folder: nothing to show, the trees stay off.
                 oList.SelectedIndex = 2
-                s.Run("ComboBoxClientList_KeyDown", oList, New KeyEventArgs(Keys.Enter))
+                s.Run("ComboBoxClientList_KeyPress", oList, New KeyPressEventArgs(ControlChars.Cr))
                 Assert.Equal(0, s.Tree("DocumentDataTreeView").Nodes.Count)
                 Assert.False(s.Tree("FolderTreeView").Enabled)
             End Using
         End Sub
 
         <Fact>
-        Public Sub ClientList_FromFolderNames_EnterShowsTheClientsDocuments()
+        Public Sub ClientList_FromFolderNames_TypedAndEnterShowsTheClientsDocuments()
             Using s As New Seat(bShow:=False)
                 Clients(s)
                 s.Show()
+                ' Typed into the list on the X display (xdotool); auto-complete fills in A001, and Enter.
                 Dim oList As ComboBox = Ctl(Of ComboBox)(s.Form, "ComboBoxClientList")
-                oList.SelectedItem = "A001"
-                s.Run("ComboBoxClientList_KeyDown", oList, New KeyEventArgs(Keys.Enter))
+                s.Form.Activate()
+                oList.Focus()
+                For Each sKeys As String In {"type --delay 150 A0", "key Return"}
+                    Dim oKeys As Process = Process.Start("xdotool", "sleep 0.3 " & sKeys)
+                    Dim t As Date = Now.AddSeconds(2)
+                    Do While Not oKeys.HasExited OrElse Now < t
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop
+                Next
+                Assert.Equal("A001", oList.Text)
                 Assert.Equal({"Tax", "letter.txt"}, s.Tree("DocumentDataTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
             End Using
         End Sub

@@ -30,35 +30,76 @@ Namespace CloudFilerApp
             End Using
         End Sub
 
+        ''' <summary>
+        ''' A real mouse drag on the X display (xdotool) of oNode onto oTarget, the node clicked first
+        ''' when bClick, until sFiled exists; then the mouse goes back over the tree dragged from.
+        ''' </summary>
+        Private Shared Sub Drag(s As Seat, oTree As TreeView, oNode As TreeNode, oTargetTree As TreeView, oTarget As TreeNode, sFiled As String, bClick As Boolean)
+            s.Form.Location = New Drawing.Point(0, 0)
+            s.Form.Activate()
+            Application.DoEvents()
+            Dim a As Drawing.Point = oTree.PointToScreen(New Drawing.Point(oNode.Bounds.X + 4, oNode.Bounds.Y + 4))
+            Dim b As Drawing.Point = oTargetTree.PointToScreen(New Drawing.Point(oTarget.Bounds.X + 4, oTarget.Bounds.Y + 4))
+            Dim sMoves As String = String.Join(" ", Enumerable.Range(1, 10).Select(Function(i) String.Format("mousemove {0} {1} sleep 0.05", a.X + (b.X - a.X) * i \ 10, a.Y + (b.Y - a.Y) * i \ 10)))
+            ' Press on the node and drag it slowly enough for the drag to begin before the release.
+            Dim t As Date = Now
+            Dim oMouse As Process = Process.Start("xdotool", String.Format("sleep 0.3 mousemove {0} {1} {4} sleep 1 mousedown 1 sleep 0.2 mousemove {3} {1} sleep 1.5 {2} sleep 1 mouseup 1", a.X, a.Y, sMoves, a.X + 12, If(bClick, "click 1", "")))
+            ' Should the release still come first, the drag waits for another: press and release again.
+            Using oLate As New Threading.Timer(Sub(o) If Not File.Exists(sFiled) Then Process.Start("xdotool", "mousedown 1 mouseup 1"), Nothing, 12000, Threading.Timeout.Infinite)
+                Do While Not File.Exists(sFiled) AndAlso Now < t.AddSeconds(15)
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop
+            End Using
+            oMouse.WaitForExit()
+            oMouse = Process.Start("xdotool", String.Format("mousemove {0} {1} sleep 0.3 mousemove {2} {3}", a.X + 40, a.Y + 30, a.X, a.Y - 10))
+            t = Now.AddSeconds(1)
+            Do While Not oMouse.HasExited OrElse Now < t
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+        End Sub
+
         <Fact>
         Public Sub FilingByDrag_CopiesIntoTheCloudFolder_ThenUndoRemovesIt()
             Using s As Seat = Seat.Picked()
-                ' A real mouse drag on the X display, from the client's letter to the cloud folder.
-                Dim oDocs As TreeView = s.Tree("DocumentDataTreeView"), oFolders As TreeView = s.Tree("FolderTreeView")
-                s.Form.Location = New Drawing.Point(0, 0)
-                s.Form.Activate()
-                Application.DoEvents()
-                Dim a As Drawing.Point = oDocs.PointToScreen(New Drawing.Point(oDocs.Nodes(0).Nodes(1).Bounds.X + 4, oDocs.Nodes(0).Nodes(1).Bounds.Y + 4))
-                Dim b As Drawing.Point = oFolders.PointToScreen(New Drawing.Point(oFolders.Nodes(0).Nodes(0).Bounds.X + 4, oFolders.Nodes(0).Nodes(0).Bounds.Y + 4))
-                Dim sMoves As String = String.Join(" ", Enumerable.Range(1, 10).Select(Function(i) String.Format("mousemove {0} {1} sleep 0.05", a.X + (b.X - a.X) * i \ 10, a.Y + (b.Y - a.Y) * i \ 10)))
+                ' From the client's letter, clicked first, to the cloud folder.
                 Dim sFiled As String = Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")
-                ' Click the letter, press on it, and drag it slowly enough for the drag to begin before the release.
-                Dim t As Date = Now
-                Dim oMouse As Process = Process.Start("xdotool", String.Format("sleep 0.3 mousemove {0} {1} click 1 sleep 1 mousedown 1 sleep 0.2 mousemove {3} {1} sleep 1.5 {2} sleep 1 mouseup 1", a.X, a.Y, sMoves, a.X + 12))
-                ' Should the release still come first, the drag waits for another: press and release again.
-                Using oLate As New Threading.Timer(Sub(o) If Not File.Exists(sFiled) Then Process.Start("xdotool", "mousedown 1 mouseup 1"), Nothing, 12000, Threading.Timeout.Infinite)
-                    Do While Not File.Exists(sFiled) AndAlso Now < t.AddSeconds(15)
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop
-                End Using
-                oMouse.WaitForExit()
+                Drag(s, s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0).Nodes(1), s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), sFiled, True)
                 Assert.Equal("Dear client", File.ReadAllText(sFiled))
                 Assert.Contains("Upload the selected file?", s.Dialogs.Seen)
                 Assert.True(s.Item("UToolStripMenuItem").Enabled)
                 s.Item("UToolStripMenuItem").PerformClick()
                 Assert.False(File.Exists(sFiled))
             End Using
+        End Sub
+
+        <Fact>
+        Public Sub FilingByDrag_OfAFileNotClickedFirst_FilesTheFileDragged_BothWays_AndTheWindowStaysUp()
+            Dim oErrors As New List(Of Exception)
+            Dim oOnError As New Threading.ThreadExceptionEventHandler(Sub(o, e) oErrors.Add(e.Exception))
+            AddHandler Application.ThreadException, oOnError
+            Try
+                Using s As Seat = Seat.Picked()
+                    File.WriteAllText(Path.Combine(s.Tablet, "Board", "minutes.txt"), "Minutes")
+                    Dim oDocs As TreeView = s.Tree("DocumentDataTreeView"), oFolders As TreeView = s.Tree("FolderTreeView")
+                    ' The client's root folder was the last click; the letter is dragged to the cloud folder.
+                    s.Click(oDocs, oDocs.Nodes(0))
+                    Drag(s, oDocs, oDocs.Nodes(0).Nodes(1), oFolders, oFolders.Nodes(0).Nodes(0), Path.Combine(s.Cloud, "A001", "Shared", "letter.txt"), False)
+                    Assert.Equal({"letter.txt"}, Directory.GetFileSystemEntries(Path.Combine(s.Cloud, "A001", "Shared")).Select(Function(f) Path.GetFileName(f)))
+
+                    ' The letter was the last click; the tablet's minutes are dragged onto the client's folder.
+                    Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                    oFolders.Nodes(0).Nodes(0).Expand()
+                    s.Click(oDocs, oDocs.Nodes(0).Nodes(1))
+                    Drag(s, oFolders, oFolders.Nodes(0).Nodes(0).Nodes(0), oDocs, oDocs.Nodes(0), Path.Combine(s.Clients, "A001", "minutes.txt"), False)
+                    Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "minutes.txt")))
+                    Assert.Empty(oErrors)
+                    Assert.True(s.Form.Visible)
+                End Using
+            Finally
+                RemoveHandler Application.ThreadException, oOnError
+            End Try
         End Sub
 
         <Fact>

@@ -89,18 +89,40 @@ Namespace CloudFilerApp
             End Using
         End Sub
 
+        ''' <summary>Copies the client's letter (document menu) and pastes it into the first folder of the view (folder menu, after a right-click on it).</summary>
+        Private Shared Sub PasteTheLetter(s As Seat)
+            Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
+            oDocs.SelectedNode = oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "letter.txt")
+            s.Run("CopyDocumentToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+            s.Click(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), MouseButtons.Right)
+            s.Run("PasteToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        End Sub
+
         <Fact>
-        Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy()
+        Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy_AndUndoTwiceTakesBothBack()
             Using s As Seat = Seat.Picked()
                 Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
-                For i As Integer = 1 To 2
-                    Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
-                    oDocs.SelectedNode = oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "letter.txt")
-                    s.Run("CopyDocumentToolStripMenuItem_Click", Nothing, EventArgs.Empty)
-                    s.Click(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), MouseButtons.Right)
-                    s.Run("PasteToolStripMenuItem_Click", Nothing, EventArgs.Empty)
-                Next
+                PasteTheLetter(s)
+                PasteTheLetter(s)
                 Assert.Equal({"letter(1).txt", "letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                ' Each Undo takes back the latest filing still in the undo log.
+                s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.Equal({"letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)))
+                s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                Assert.Empty(Directory.GetFiles(Path.Combine(s.Tablet, "Board")))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PasteInTheCloudView_GoesToTheFolderRightClicked_NotToAnEarlierDestination()
+            Using s As Seat = Seat.Picked()
+                ' A right-click in the tablet view first, then the paste in the cloud view.
+                Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
+                s.Click(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), MouseButtons.Right)
+                Ctl(Of Button)(s.Form, "btnDisplayCloud").PerformClick()
+                PasteTheLetter(s)
+                Assert.Equal("Dear client", File.ReadAllText(Path.Combine(s.Cloud, "A001", "Shared", "letter.txt")))
+                Assert.Empty(Directory.GetFiles(Path.Combine(s.Tablet, "Board")))
             End Using
         End Sub
 
@@ -125,6 +147,11 @@ Namespace CloudFilerApp
                 Try
                     RunIn("IniModule", "INIWrite", Path.Combine(sPb, "machine.ini"), "Program", "RegApplicationTitle", "Paper Buster")
                     RunIn("IniModule", "INIWrite", Path.Combine(sPb, "machine.ini"), "Program", "ServerPath", s.Dir("pb"))
+                    ' The user's default folder under the server; the logon name here has no DOMAIN\ part.
+                    Dim sUser As String = CStr(Globals("sWindowsUserName"))
+                    Assert.DoesNotContain("\", sUser)
+                    Dim sFolder As String = s.Dir("pb", "Users", sUser.ToUpper(), "Scanned Documents", "Scanned Documents to be Filed")
+                    File.WriteAllText(Path.Combine(sFolder, "scan1.pdf"), "")
                     s.Dialogs.OnForm = Sub(f)
                                            Ctl(Of ListBox)(f, "lbJalvoNixTypes").SelectedItem = "Paper Buster"
                                            Ctl(Of RadioButton)(f, "rbToBeFiledFolder").Checked = True
@@ -132,13 +159,6 @@ Namespace CloudFilerApp
                                        End Sub
                     s.Run("JalvoNixFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                     Assert.Equal({"Paper Buster", "ToBe Filed"}, {Globals("_PB_Type"), Globals("_PB_Folder")})
-
-                    ' The folder path comes from the user's Paper Buster settings, under a DOMAIN\user
-                    ' logon; it is stored here the same way, then the view is rebuilt.
-                    Dim sFolder As String = s.Dir("pb", "Users", "ROOT", "Scanned Documents", "Scanned Documents to be Filed")
-                    RunIn("FriendModule", "SaveUserOptions", "ToBeFolderPath", sFolder, [Enum].ToObject(GetType(MainForm).Assembly.GetType("CloudFiler.FriendModule+OPTIONTYPE"), 2), "ToBeFolderPath")
-                    File.WriteAllText(Path.Combine(sFolder, "scan1.pdf"), "")
-                    s.Item("RefreshF5ToolStripMenuItem").PerformClick()
                     Ctl(Of Button)(s.Form, "btnJalvoNix").PerformClick()
                     Assert.Equal("ToBe Filed", s.Tree("FolderTreeView").Nodes(0).Text)
                     Assert.Equal({"scan1.pdf"}, s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
