@@ -96,9 +96,13 @@ Namespace Admin
             Dim f As Form = c.FindForm(), p As Drawing.Point = c.PointToScreen(Drawing.Point.Empty)
             f.Location = New Drawing.Point(f.Left + 100 - p.X, f.Top + 100 - p.Y)
             Application.DoEvents()
-            Process.Start("xdotool", String.Format("mousemove {0} {1} click 1", 100 + If(x < 0, c.Width \ 2, x), 100 + If(y < 0, c.Height \ 2, y))).WaitForExit()
-            Dim t As Date = Now.AddSeconds(1)
+            Xdotool(String.Format("mousemove {0} {1} click 1", 100 + If(x < 0, c.Width \ 2, x), 100 + If(y < 0, c.Height \ 2, y)))
+        End Sub
+        ''' <summary>Runs xdotool with sArgs on the X display, and the events while it runs and a second after.</summary>
+        Friend Sub Xdotool(sArgs As String)
+            Dim oRun As Process = Process.Start("xdotool", sArgs), t As Date = Date.MaxValue
             Do While Now < t
+                If oRun.HasExited AndAlso t = Date.MaxValue Then t = Now.AddSeconds(1)
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop

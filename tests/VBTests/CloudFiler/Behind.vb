@@ -58,10 +58,15 @@ Namespace CloudFilerApp
             s.Dir("cloud", "A001", "Shared")
             s.Dir("tablet", "Board")
             s.Show()
-            Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            s.Go("A001")
             Return s
         End Function
+
+        ''' <summary>Picks sClient in the client list and presses Go.</summary>
+        Public Sub Go(sClient As String)
+            Ctl(Of ComboBox)(Form, "ComboBoxClientList").SelectedItem = sClient
+            Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+        End Sub
 
         Public Function Dir(ParamArray sParts() As String) As String
             Dim s As String = Path.Combine({Root}.Concat(sParts).ToArray())

@@ -73,12 +73,7 @@ Namespace CloudFilerApp
                 s.Form.Activate()
                 oList.Focus()
                 For Each sKeys As String In {"type --delay 150 A0", "key Return"}
-                    Dim oKeys As Process = Process.Start("xdotool", "sleep 0.3 " & sKeys)
-                    Dim t As Date = Now.AddSeconds(2)
-                    Do While Not oKeys.HasExited OrElse Now < t
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop
+                    Admin.Reach.Xdotool("sleep 0.3 " & sKeys)
                 Next
                 Assert.Equal("A001", oList.Text)
                 Assert.Equal({"Tax", "letter.txt"}, s.Tree("DocumentDataTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))

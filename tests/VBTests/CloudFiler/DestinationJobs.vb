@@ -52,12 +52,7 @@ Namespace CloudFilerApp
                 Loop
             End Using
             oMouse.WaitForExit()
-            oMouse = Process.Start("xdotool", String.Format("mousemove {0} {1} sleep 0.3 mousemove {2} {3}", a.X + 40, a.Y + 30, a.X, a.Y - 10))
-            t = Now.AddSeconds(1)
-            Do While Not oMouse.HasExited OrElse Now < t
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            Admin.Reach.Xdotool(String.Format("mousemove {0} {1} sleep 0.3 mousemove {2} {3}", a.X + 40, a.Y + 30, a.X, a.Y - 10))
         End Sub
 
         <Fact>

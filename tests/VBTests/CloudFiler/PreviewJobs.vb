@@ -16,8 +16,7 @@ Namespace CloudFilerApp
                 s.Dir("clients", "A001")
                 oWrite(Path.Combine(s.Clients, "A001", sName))
                 s.Show()
-                Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-                s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+                s.Go("A001")
                 Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
                 s.Click(oDocs, oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = sName))
                 oCheck(Ctl(Of SplitContainer)(s.Form, "SplitContainer1").Panel2.Controls.Cast(Of Control).Last())

@@ -44,8 +44,7 @@ Namespace SCM
         Private Function ScmView(s As CloudFilerApp.Seat, sClient As String) As TreeView
             AdminEnablesScmAndValidates(s)
             s.Show()
-            CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = sClient
-            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            s.Go(sClient)
             s.Run("ButtonSCM_Click", Nothing, EventArgs.Empty)
             Return s.Tree("FolderTreeView")
         End Function

@@ -62,8 +62,7 @@ Namespace SharePoint
             CloudFilerApp.Globals("_oSharepoint") = Nothing
             AdminSavesSharePoint(s, "Filing")
             s.Show()
-            CloudFilerApp.Ctl(Of ComboBox)(s.Form, "ComboBoxClientList").SelectedItem = "A001"
-            s.Run("ButtonGO_Click", Nothing, EventArgs.Empty)
+            s.Go("A001")
             s.Run("ButtonSP_Click", Nothing, EventArgs.Empty)
             Return s.Tree("FolderTreeView")
         End Function
