@@ -1022,8 +1022,8 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' This runs again and again while dragging. It clears the upper tree's selection and selects
-    ''' the hovered node, so the user sees the drop target. The tip sits 10 px right of and 10 px
-    ''' above the cursor.
+    ''' the hovered node, so the user sees the drop target. The tip sits 10 px right of and, one row
+    ''' high, 10 px above the cursor: under Mono a tip under the pointer would take the drop.
     ''' </summary>
     Private Sub DocumentDataTreeView_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DocumentDataTreeView.DragOver
         Try
@@ -1048,7 +1048,7 @@ Partial Public Class MainForm
                 sSelectedFileCurrentlyDragged = oNode.Text
 
                 ToolTipSelectedNode.ShowAlways = True
-                ToolTipSelectedNode.Show(sSelectedFileCurrentlyDragged, DocumentDataTreeView, DocumentDataTreeView.PointToClient(Cursor.Position).X + 10, DocumentDataTreeView.PointToClient(Cursor.Position).Y - 10, 10000)
+                ToolTipSelectedNode.Show(sSelectedFileCurrentlyDragged, DocumentDataTreeView, DocumentDataTreeView.PointToClient(Cursor.Position).X + 10, DocumentDataTreeView.PointToClient(Cursor.Position).Y - 10 - DocumentDataTreeView.ItemHeight, 10000)
             End If
 
         Catch ex As Exception

@@ -83,12 +83,12 @@ Namespace CloudFilerApp
                     Drag(s, oDocs, oDocs.Nodes(0).Nodes(1), oFolders, oFolders.Nodes(0).Nodes(0), Path.Combine(s.Cloud, "A001", "Shared", "letter.txt"), False)
                     Assert.Equal({"letter.txt"}, Directory.GetFileSystemEntries(Path.Combine(s.Cloud, "A001", "Shared")).Select(Function(f) Path.GetFileName(f)))
 
-                    ' The letter was the last click; the tablet's minutes are dragged onto the client's folder.
+                    ' The letter was the last click; the tablet's minutes are dragged onto the client's folder Tax.
                     Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
                     oFolders.Nodes(0).Nodes(0).Expand()
                     s.Click(oDocs, oDocs.Nodes(0).Nodes(1))
-                    Drag(s, oFolders, oFolders.Nodes(0).Nodes(0).Nodes(0), oDocs, oDocs.Nodes(0), Path.Combine(s.Clients, "A001", "minutes.txt"), False)
-                    Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "minutes.txt")))
+                    Drag(s, oFolders, oFolders.Nodes(0).Nodes(0).Nodes(0), oDocs, oDocs.Nodes(0).Nodes(0), Path.Combine(s.Clients, "A001", "Tax", "minutes.txt"), False)
+                    Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "Tax", "minutes.txt")))
                     Assert.Empty(oErrors)
                     Assert.True(s.Form.Visible)
                 End Using
