@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 using System.ComponentModel;
 using System.Data;
+using System.Diagnostics;
 
 using System.IO;
 
@@ -180,6 +181,10 @@ namespace Obdeno.SCMClient.Data
     private void DownloadSelectedBankLinkAreaFiles_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
     {
       mainFormView.HideBusy();
+      if (e.Error != null)
+      {
+        mainFormView.ShowUserMessage(TraceLevel.Error, e.Error.ToString());
+      }
     }
 
     /// <summary>
