@@ -39,9 +39,9 @@ namespace Obdeno.SCMClient.Data
 			RegistryKey rKey = Registry.LocalMachine.OpenSubKey(subKey);
 			if (rKey != null)
 			{
-				// A present key without the value makes GetValue return null, so ToString throws
-				// here.
-				return rKey.GetValue(keyName).ToString();
+				// A present key without the value makes GetValue return null, which is returned
+				// as null here.
+				return rKey.GetValue(keyName)?.ToString();
 			}
 			return null;
 		}
