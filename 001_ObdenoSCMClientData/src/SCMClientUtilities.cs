@@ -6,6 +6,7 @@ using System.IO;
 using System.Reflection;
 using System.Collections;
 using System.Diagnostics;
+using System.Globalization;
 using System.Security.Cryptography;
 using System.Text.RegularExpressions;
 using Microsoft.Win32;
@@ -334,22 +335,22 @@ namespace Obdeno.SCMClient.Data
                                         dr[fieldName] = Convert.ToByte(values.Item(r).InnerText);
                                         break;
                                     case "System.Int16":
-                                        dr[fieldName] = Convert.ToInt16(Double.Parse(values.Item(r).InnerText));
+                                        dr[fieldName] = Convert.ToInt16(Double.Parse(values.Item(r).InnerText, CultureInfo.InvariantCulture));
                                         break;
                                     case "System.Int32":
-                                        dr[fieldName] = Convert.ToInt32(Double.Parse(values.Item(r).InnerText));
+                                        dr[fieldName] = Convert.ToInt32(Double.Parse(values.Item(r).InnerText, CultureInfo.InvariantCulture));
                                         break;
                                     case "System.Int64":
-                                        dr[fieldName] = Convert.ToInt64(Double.Parse(values.Item(r).InnerText));
+                                        dr[fieldName] = Convert.ToInt64(Double.Parse(values.Item(r).InnerText, CultureInfo.InvariantCulture));
                                         break;
                                     case "System.Single":
-                                        dr[fieldName] = Convert.ToSingle(values.Item(r).InnerText);
+                                        dr[fieldName] = Convert.ToSingle(values.Item(r).InnerText, CultureInfo.InvariantCulture);
                                         break;
                                     case "System.Double":
-                                        dr[fieldName] = Convert.ToDouble(values.Item(r).InnerText);
+                                        dr[fieldName] = Convert.ToDouble(values.Item(r).InnerText, CultureInfo.InvariantCulture);
                                         break;
                                     case "System.Decimal":
-                                        dr[fieldName] = Convert.ToDecimal(values.Item(r).InnerText);
+                                        dr[fieldName] = Convert.ToDecimal(values.Item(r).InnerText, CultureInfo.InvariantCulture);
                                         break;
                                     default:
                                         Globals.Log.Error(string.Format("Unsupported wddx type \"{0}\"",
