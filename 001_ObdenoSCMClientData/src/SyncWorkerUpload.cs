@@ -125,7 +125,7 @@ namespace Obdeno.SCMClient.Data
 				// Scales the chunk so one transfer takes about preferredTransferDuration ms,
 				// capped at 4,000,000 bytes; e.g. 16384 bytes at 500 ms average gives 16384 * 3000
 				// / 500 = 98304.
-				chunkSize = (int)System.Math.Min(4000000, (chunkSize * preferredTransferDuration) / averageDuration);
+				chunkSize = (int)System.Math.Min(4000000, ((long)chunkSize * preferredTransferDuration) / averageDuration);
 			}
 		}
 		/// <summary>
