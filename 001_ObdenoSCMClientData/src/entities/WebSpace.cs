@@ -16,9 +16,10 @@ namespace Obdeno.SCMClient.Data.entities
 		}
 
 		/// <summary>
-		/// This constructor leaves folders null, so Folders returns null for such instances.
+		/// This constructor starts with an empty folder list.
 		/// </summary>
 		public WebSpace(int webspaceId, string webspaceName, int files, int size, int logins)
+			: this()
 		{
 			ID = webspaceId;
 			Name = webspaceName;
