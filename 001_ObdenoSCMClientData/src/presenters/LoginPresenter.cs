@@ -118,6 +118,12 @@ namespace Obdeno.SCMClient.Data.presenters
 
         private void LoginBackgroundWorker_RunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
         {
+            if (e.Error != null)
+            {
+                Globals.Log.Error(e.Error.ToString());
+                EndLogin(new LoginResult(LoginResultType.Login_Login_Error, "Login Failed"));
+                return;
+            }
             EndLogin((LoginResult)e.Result);
         }
 

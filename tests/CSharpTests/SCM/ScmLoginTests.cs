@@ -67,6 +67,8 @@ namespace CSharpTests.SCM
         public void LogIn_ErrorsAreMappedToTheirMessages()
         {
             Assert.StartsWith("Login error: Error connecting to website", ScmFixture.Login("127.0.0.1:" + SCMServiceStandIn.ScmServer.FreePort(), "admin", "secret").StatusText);
+            // A site address that is no URL fails outside the web calls and still ends the login.
+            Assert.Equal("Login error: Login Failed", ScmFixture.Login("bad host", "admin", "secret").StatusText);
             Assert.Equal("Login error: Login Failed. The specified Username/password combination is incorrect", ScmFixture.Login(fx.Server.SiteUrl, "admin", "wrong").StatusText);
             fx.Service.MinClientVersion = 99;
             try
