@@ -152,6 +152,8 @@ namespace Obdeno.SCMClient.Data.presenters
                 argList.AddExtensionObject("urn:obdeno-xslt-tools", conversions);
                 xslt.Load(transformFile, null, null);
 
+                try
+                {
                 using (FileStream fStream = new FileStream(e.FullPath, FileMode.Open, FileAccess.Read, FileShare.Read))
                 {
                     incomingXml.Load(fStream);
@@ -168,6 +170,12 @@ namespace Obdeno.SCMClient.Data.presenters
                 webspaceId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/webspaceid").InnerText);
                 categoryId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/categoryid").InnerText);
                 Title = handshakeXml.SelectSingleNode("xml/title").InnerText;
+                }
+                catch (Exception)
+                {
+                    // An entry that cannot be read or transformed is skipped without a balloon tip.
+                    return;
+                }
 
                 userMessage.Append("A file has been sent to the Upload Queue.\n\nSecureArea: ");
 
