@@ -126,8 +126,13 @@ namespace Obdeno.SCMClient.Data.presenters
                 SCMServiceFactory.WebService.SetDefaultFolders(Globals.WSSettings, folders);
             }
 
-            // Assumes the email settings loaded and all five IDs were present, otherwise the row
-            // or dataset is null here.
+            // Email settings are skipped until they have loaded; all five IDs are assumed present,
+            // otherwise a row is null here.
+            if (this.emailSettingsData == null)
+            {
+                return;
+            }
+
             this.SetRowProperties(this.emailFileRow, this.optionsView.FileEmailView);
             this.SetRowProperties(this.emailNewUserRow, this.optionsView.NewUserEmailView);
             this.SetRowProperties(this.emailBankLinkRow, this.optionsView.BankLinkEmailView);
