@@ -58,8 +58,7 @@ namespace Obdeno.SCMClient.Data.presenters
         /// </summary>
         private void GetCodeITFileListComplete(object sender, RunWorkerCompletedEventArgs e)
         {
-            // On error the busy indicator is not hidden by this branch; only the success path
-            // calls HideBusy.
+            // Both the success and the error path hide the busy indicator.
             if (e.Error == null)
             {
                 //pass result to view
@@ -68,6 +67,7 @@ namespace Obdeno.SCMClient.Data.presenters
             }
             else
             {
+                ((IMainFormView)this.secureAreasView).HideBusy();
                 //tell the view to display an error
                 ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
