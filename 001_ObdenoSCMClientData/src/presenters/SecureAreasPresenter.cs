@@ -398,7 +398,7 @@ namespace Obdeno.SCMClient.Data.presenters
                     "Dashboard",
                     webSpaceNode,
                     webSpace.Name,
-                    new AreaTreeContext(webSpace.ID, webSpace.ID, SecureAreaTreeContextTypes.securearea),
+                    new AreaTreeContext(0, webSpace.ID, SecureAreaTreeContextTypes.securearea),
                     TreeIcons.SecureArea);
 
                 this.secureAreasView.TreeViewAreas.AddNode(
