@@ -205,6 +205,22 @@ namespace CalneMex
 
 		public void Dispose()
 		{
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					if (m_aEventSinkHelpers != null)
+					{
+						foreach (global::CalneMex.IiManMailScriptObjEvents_SinkHelper helper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+						}
+						m_aEventSinkHelpers = null;
+					}
+					global::System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+				}
+			}
 			global::System.GC.SuppressFinalize(this);
 		}
 	}
