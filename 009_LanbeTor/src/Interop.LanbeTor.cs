@@ -279,6 +279,28 @@ namespace LanbeTor
 		} 
 		public void Dispose()
 		{
+			bool lockTaken = false; 
+			try 
+			{ 
+				System.Threading.Monitor.Enter(this, ref lockTaken); 
+				if (m_ConnectionPoint != null) 
+				{ 
+					int cnt = m_aEventSinkHelpers.Count; 
+					for (int index = 0; index < cnt; index++) 
+					{ 
+						_ICheckinDlgEvents_SinkHelper _ICheckinDlgEvents_SinkHelper = (_ICheckinDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
+						m_ConnectionPoint.Unadvise(_ICheckinDlgEvents_SinkHelper.m_dwCookie); 
+					} 
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint); 
+					m_ConnectionPoint = null; 
+					m_aEventSinkHelpers = null; 
+				} 
+			} 
+			finally 
+			{ 
+				if (lockTaken) 
+					System.Threading.Monitor.Exit(this); 
+			} 
 			GC.SuppressFinalize(this);
 		} 
 	} 
