@@ -489,7 +489,6 @@ namespace Obdeno.SCMClient.Data.presenters
         /// <param name="e">Event arguments.</param>
         private void RefreshFileQueueComplete(object sender, RunWorkerCompletedEventArgs e)
         {
-            // On error the busy display is not hidden here.
             if (e.Error == null)
             {
                 queuesView.QueueFileGrid.GridDataSource = (List<WebSpaceFile>)e.Result;
@@ -501,6 +500,7 @@ namespace Obdeno.SCMClient.Data.presenters
             }
             else
             {
+                queuesView.HideBusy();
                 queuesView.ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
         }

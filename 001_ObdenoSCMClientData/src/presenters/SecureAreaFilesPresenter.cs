@@ -90,6 +90,7 @@ namespace Obdeno.SCMClient.Data.presenters
             }
             else
             {
+                ((IMainFormView)this.secureAreasView).HideBusy();
                 ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
         }

@@ -50,7 +50,7 @@ namespace Obdeno.SCMClient.Data.presenters
         }
 
         /// <summary>
-        /// On success the busy indicator is hidden; on error only the message is shown.
+        /// The busy indicator is hidden on success and on error, where the message is shown too.
         /// </summary>
         private void GetUserListComplete(object sender, RunWorkerCompletedEventArgs e)
         {
@@ -62,6 +62,7 @@ namespace Obdeno.SCMClient.Data.presenters
             }
             else
             {
+                ((IMainFormView)this.secureAreasView).HideBusy();
                 //tell the view to display an error
                 ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
