@@ -220,12 +220,26 @@ namespace IIntegrationDlg
 		}
 			    
 		/// <summary>
-		/// Runs Finalize directly, then suppresses the finalizer so the GC does not repeat the
-		/// cleanup.
+		/// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+		/// the finalizer.
 		/// </summary>
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			lock (this) 
+			{
+				if ((m_ConnectionPoint != null))
+				{
+					int Count = m_aEventSinkHelpers.Count;
+					for (int i = 0; (i < Count); i = (i + 1))
+					{
+						_IDocOpenDlgEvents_SinkHelper EventSink = ((_IDocOpenDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
+						m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 
@@ -423,12 +437,26 @@ namespace IIntegrationDlg
 		}
 			    
 		/// <summary>
-		/// Runs Finalize directly, then suppresses the finalizer so the GC does not repeat the
-		/// cleanup.
+		/// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+		/// the finalizer.
 		/// </summary>
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			lock (this) 
+			{
+				if ((m_ConnectionPoint != null))
+				{
+					int Count = m_aEventSinkHelpers.Count;
+					for (int i = 0; (i < Count); i = (i + 1))
+					{
+						_IImportLinksDlgEvents_SinkHelper EventSink = ((_IImportLinksDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
+						m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 
@@ -628,12 +656,26 @@ namespace IIntegrationDlg
 		}
 			    
 		/// <summary>
-		/// Runs Finalize directly, then suppresses the finalizer so the GC does not repeat the
-		/// cleanup.
+		/// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+		/// the finalizer.
 		/// </summary>
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			lock (this) 
+			{
+				if ((m_ConnectionPoint != null))
+				{
+					int Count = m_aEventSinkHelpers.Count;
+					for (int i = 0; (i < Count); i = (i + 1))
+					{
+						_IAddToFavoritesDlgEvents_SinkHelper EventSink = ((_IAddToFavoritesDlgEvents_SinkHelper)(m_aEventSinkHelpers[i]));
+						m_ConnectionPoint.Unadvise(EventSink.m_dwCookie);
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 

@@ -243,7 +243,23 @@ namespace IIntegrationDlg {
         
         [System.Runtime.InteropServices.ComVisibleAttribute(false)]
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int helperCount = this.m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < helperCount)) {
+                        do {
+                            _IDocListDlgEvents_SinkHelper _SinkHelper = ((_IDocListDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                            this.m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            index = (index + 1);
+                        } 
+                        while ((index < helperCount));
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -412,7 +428,23 @@ namespace IIntegrationDlg {
         
         [System.Runtime.InteropServices.ComVisibleAttribute(false)]
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int helperCount = this.m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < helperCount)) {
+                        do {
+                            _IOrganizeFavoritesDlgEvents_SinkHelper _SinkHelper = ((_IOrganizeFavoritesDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                            this.m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            index = (index + 1);
+                        } 
+                        while ((index < helperCount));
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -584,7 +616,23 @@ namespace IIntegrationDlg {
         
         [System.Runtime.InteropServices.ComVisibleAttribute(false)]
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int helperCount = this.m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    if ((0 < helperCount)) {
+                        do {
+                            _ISaveEmailDlgEvents_SinkHelper _SinkHelper = ((_ISaveEmailDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                            this.m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                            index = (index + 1);
+                        } 
+                        while ((index < helperCount));
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

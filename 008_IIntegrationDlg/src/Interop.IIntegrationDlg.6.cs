@@ -175,11 +175,24 @@ namespace IIntegrationDlg {
             m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pContainer;
         }
         /// <summary>
-        /// Calls Finalize and then suppresses the finalizer, so the GC does not run it a second
-        /// time.
+        /// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+        /// the finalizer.
         /// </summary>
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            System.Threading.Monitor.Enter(this);
+            try {
+                if (m_ConnectionPoint != null) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    for ( ; index < count; index++) {
+                        _IFavoritesDlgEvents_SinkHelper helper = (_IFavoritesDlgEvents_SinkHelper)m_aEventSinkHelpers[index];
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            } finally { System.Threading.Monitor.Exit(this); }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -322,9 +335,22 @@ namespace IIntegrationDlg {
             m_ConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pContainer;
         }
         public void Dispose() {
-            // Same as the favourites Dispose: Finalize runs once, then the finalizer is
-            // suppressed.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Same as the favourites Dispose: unadvises the remaining sinks and releases the
+            // connection point, then suppresses the finalizer.
+            System.Threading.Monitor.Enter(this);
+            try {
+                if (m_ConnectionPoint != null) {
+                    int count = m_aEventSinkHelpers.Count;
+                    int index = 0;
+                    for ( ; index < count; index++) {
+                        _IConfigCommonDlgEvents_SinkHelper helper = (_IConfigCommonDlgEvents_SinkHelper)m_aEventSinkHelpers[index];
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject((object)m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            } finally { System.Threading.Monitor.Exit(this); }
             System.GC.SuppressFinalize(this);
         }
 	}

@@ -182,9 +182,24 @@ namespace IIntegrationDlg
 
 		public void Dispose()
 		{
-			// Finalize runs the cleanup now; SuppressFinalize stops the garbage collector from
-			// running it again.
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			// Unadvises the sinks still subscribed and releases the connection point, then
+			// suppresses the finalizer.
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					int iLast = m_aEventSinkHelpers.Count;
+					for (int i = 0; i < iLast; i++)
+					{
+						_IPortableDocOpenDlgEvents_SinkHelper tmpSinkHelper =
+							(_IPortableDocOpenDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
+						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+					}
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 	}

@@ -179,7 +179,22 @@ namespace IIntegrationDlg
 
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					int iLast = m_aEventSinkHelpers.Count;
+					for (int i = 0; i < iLast; i++)
+					{
+						_ISendOptionsDlgEvents_SinkHelper tmpSinkHelper =
+							(_ISendOptionsDlgEvents_SinkHelper) m_aEventSinkHelpers[i];
+						m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+					}
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 	}

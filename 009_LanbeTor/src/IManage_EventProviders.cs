@@ -168,10 +168,20 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            // Runs the type's cleanup explicitly.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Once cleanup has run, the garbage collector is kept from running the finalizer a
-            // second time.
+            // Unadvises the sinks still subscribed and releases the connection point.
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int cnt = this.m_aEventSinkHelpers.Count;
+                    for (int index = 0; (index < cnt); index = (index + 1)) {
+                        _ISynchronizeDlgEvents_SinkHelper helper = ((_ISynchronizeDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            // Once cleanup has run, the garbage collector is kept from running the finalizer.
             System.GC.SuppressFinalize(this);
         }
     }
@@ -371,7 +381,18 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int cnt = this.m_aEventSinkHelpers.Count;
+                    for (int index = 0; (index < cnt); index = (index + 1)) {
+                        _IHistoryDlgEvents_SinkHelper helper = ((_IHistoryDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -561,7 +582,18 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this) {
+                if ((this.m_ConnectionPoint != null)) {
+                    int cnt = this.m_aEventSinkHelpers.Count;
+                    for (int index = 0; (index < cnt); index = (index + 1)) {
+                        _IUsrGrpSecurityDlgEvents_SinkHelper helper = ((_IUsrGrpSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

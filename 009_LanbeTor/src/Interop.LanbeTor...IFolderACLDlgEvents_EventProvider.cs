@@ -205,7 +205,21 @@ namespace LanbeTor
 
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+			lock (this)
+			{
+				if ((m_ConnectionPoint != null))
+				{
+					int l_iSinkCount = m_aEventSinkHelpers.Count;
+					for (int l_iSinkIndex = 0; (l_iSinkIndex < l_iSinkCount); l_iSinkIndex = (l_iSinkIndex + 1))
+					{
+						_IFolderACLDlgEvents_SinkHelper l_EventSinkHelper = (_IFolderACLDlgEvents_SinkHelper)m_aEventSinkHelpers[l_iSinkIndex];
+						m_ConnectionPoint.Unadvise(l_EventSinkHelper.m_dwCookie);
+					}
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 	}

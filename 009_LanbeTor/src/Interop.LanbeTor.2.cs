@@ -421,11 +421,32 @@ namespace LanbeTor {
         }
 
         /// <summary>
-        /// Runs Finalize on this instance now, then tells the GC not to call it again, so the
-        /// cleanup runs only once.
+        /// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+        /// the finalizer.
         /// </summary>
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            int count;
+            int index;
+            _ICommandEvents_SinkHelper aSink;
+            bool lockTaken = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref lockTaken);
+                if ((m_ConnectionPoint != null)) {
+                    count = m_aEventSinkHelpers.Count;
+                    for (index = 0; (index < count); index = (index + 1)) {
+                        aSink = ((_ICommandEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                        m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (lockTaken) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
@@ -794,8 +815,30 @@ namespace LanbeTor {
         }
 
         public void Dispose() {
-            // Runs Finalize now and suppresses the later GC call, so the cleanup runs once.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises the sinks still subscribed and releases the connection point, then
+            // suppresses the finalizer.
+            int count;
+            int index;
+            _ILoginDlgEvents_SinkHelper aSink;
+            bool lockTaken = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref lockTaken);
+                if ((m_ConnectionPoint != null)) {
+                    count = m_aEventSinkHelpers.Count;
+                    for (index = 0; (index < count); index = (index + 1)) {
+                        aSink = ((_ILoginDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                        m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (lockTaken) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
@@ -1155,8 +1198,30 @@ namespace LanbeTor {
         }
 
         public void Dispose() {
-            // Runs Finalize now and suppresses the later GC call, so the cleanup runs once.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises the sinks still subscribed and releases the connection point, then
+            // suppresses the finalizer.
+            int count;
+            int index;
+            _ISecTemplateDlgEvents_SinkHelper aSink;
+            bool lockTaken = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref lockTaken);
+                if ((m_ConnectionPoint != null)) {
+                    count = m_aEventSinkHelpers.Count;
+                    for (index = 0; (index < count); index = (index + 1)) {
+                        aSink = ((_ISecTemplateDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                        m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (lockTaken) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }

@@ -255,9 +255,32 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Suppressing finalization after the explicit call keeps the finalizer from running
-            // again when the object is collected.
+            int iEventSinkHelperIndex;
+            int limit;
+            _IFindListDlgEvents_SinkHelper oSinkHelper;
+            bool _calllockheld = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref _calllockheld);
+                if ((this.m_ConnectionPoint != null)) {
+                    limit = this.m_aEventSinkHelpers.Count;
+                    iEventSinkHelperIndex = 0;
+                    for (
+                    ; (iEventSinkHelperIndex < limit); 
+                    iEventSinkHelperIndex = (iEventSinkHelperIndex + 1)) {
+                        oSinkHelper = ((_IFindListDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[iEventSinkHelperIndex]));
+                        this.m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (_calllockheld) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
+            // Then keeps the finalizer from running when the object is collected.
             System.GC.SuppressFinalize(this);
         }
     }
@@ -692,8 +715,32 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Stops the finalizer from running again after the explicit call.
+            int iEventSinkHelperIndex;
+            int limit;
+            _INewProfileDlgEvents_SinkHelper oSinkHelper;
+            bool _calllockheld = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref _calllockheld);
+                if ((this.m_ConnectionPoint != null)) {
+                    limit = this.m_aEventSinkHelpers.Count;
+                    iEventSinkHelperIndex = 0;
+                    for (
+                    ; (iEventSinkHelperIndex < limit); 
+                    iEventSinkHelperIndex = (iEventSinkHelperIndex + 1)) {
+                        oSinkHelper = ((_INewProfileDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[iEventSinkHelperIndex]));
+                        this.m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (_calllockheld) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
+            // Then keeps the finalizer from running when the object is collected.
             System.GC.SuppressFinalize(this);
         }
     }
@@ -973,8 +1020,32 @@ namespace LanbeTor {
         }
         
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Stops the finalizer from running again after the explicit call.
+            int iEventSinkHelperIndex;
+            int limit;
+            _ICheckedoutInfoDlgEvents_SinkHelper oSinkHelper;
+            bool _calllockheld = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref _calllockheld);
+                if ((this.m_ConnectionPoint != null)) {
+                    limit = this.m_aEventSinkHelpers.Count;
+                    iEventSinkHelperIndex = 0;
+                    for (
+                    ; (iEventSinkHelperIndex < limit); 
+                    iEventSinkHelperIndex = (iEventSinkHelperIndex + 1)) {
+                        oSinkHelper = ((_ICheckedoutInfoDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[iEventSinkHelperIndex]));
+                        this.m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                if (_calllockheld) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
+            // Then keeps the finalizer from running when the object is collected.
             System.GC.SuppressFinalize(this);
         }
     }

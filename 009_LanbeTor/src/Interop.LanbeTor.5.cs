@@ -889,8 +889,24 @@ namespace LanbeTor
         /// </summary>
         public void Dispose()
         {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Keeps the finalizer from running again later for an instance Dispose has already
+            lock(this)
+            {
+                if ((m_ConnectionPoint != null))
+                {
+                    int count;
+                    count = m_aEventSinkHelpers.Count;
+                    for (int index = 0; (index < count); index = (index + 1))
+                    {
+                        _INewVersionDlgEvents_SinkHelper sinkHelper;
+                        sinkHelper = ((_INewVersionDlgEvents_SinkHelper)(m_aEventSinkHelpers[index]));
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            // Keeps the finalizer from running later for an instance Dispose has already
             // torn down.
             System.GC.SuppressFinalize(this);
         }

@@ -541,6 +541,28 @@ namespace LanbeTor
 		} 
 		public void Dispose() 
 		{ 
+			bool lockTaken = false; 
+			try 
+			{ 
+				System.Threading.Monitor.Enter(this, ref lockTaken); 
+				if (m_ConnectionPoint != null) 
+				{ 
+					int cnt = m_aEventSinkHelpers.Count; 
+					for (int index = 0; index < cnt; index++) 
+					{ 
+						_IPasswordChangeDlgEvents_SinkHelper _IPasswordChangeDlgEvents_SinkHelper = (_IPasswordChangeDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
+						m_ConnectionPoint.Unadvise(_IPasswordChangeDlgEvents_SinkHelper.m_dwCookie); 
+					} 
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint); 
+					m_ConnectionPoint = null; 
+					m_aEventSinkHelpers = null; 
+				} 
+			} 
+			finally 
+			{ 
+				if (lockTaken) 
+					System.Threading.Monitor.Exit(this); 
+			} 
 			GC.SuppressFinalize(this); 
 		} 
 	} 
@@ -778,6 +800,28 @@ namespace LanbeTor
 		} 
 		public void Dispose()
 		{
+			bool lockTaken = false; 
+			try 
+			{ 
+				System.Threading.Monitor.Enter(this, ref lockTaken); 
+				if (m_ConnectionPoint != null) 
+				{ 
+					int cnt = m_aEventSinkHelpers.Count; 
+					for (int index = 0; index < cnt; index++) 
+					{ 
+						_ILocalAppDlgEvents_SinkHelper _ILocalAppDlgEvents_SinkHelper = (_ILocalAppDlgEvents_SinkHelper)m_aEventSinkHelpers[index]; 
+						m_ConnectionPoint.Unadvise(_ILocalAppDlgEvents_SinkHelper.m_dwCookie); 
+					} 
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint); 
+					m_ConnectionPoint = null; 
+					m_aEventSinkHelpers = null; 
+				} 
+			} 
+			finally 
+			{ 
+				if (lockTaken) 
+					System.Threading.Monitor.Exit(this); 
+			} 
 			GC.SuppressFinalize(this);
 		} 
 	} 

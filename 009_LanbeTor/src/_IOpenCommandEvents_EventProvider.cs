@@ -259,12 +259,26 @@ namespace LanbeTor
         } }
 
         /// <summary>
-        /// Runs the cleanup in Finalize now, then tells the GC not to run the finalizer again for
-        /// this object.
+        /// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+        /// the finalizer.
         /// </summary>
         public void Dispose()
         {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this)
+            {
+                if (null != m_ConnectionPoint)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IOpenCommandEvents_SinkHelper _SinkHelper = (_IOpenCommandEvents_SinkHelper)m_aEventSinkHelpers[i];
+                        m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

@@ -584,12 +584,26 @@ namespace LanbeTor
         } }
 
         /// <summary>
-        /// Runs the Finalize cleanup immediately, then stops the GC from finalizing this object a
-        /// second time.
+        /// Unadvises the sinks still subscribed and releases the connection point, then suppresses
+        /// the finalizer.
         /// </summary>
         public void Dispose()
         {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            lock (this)
+            {
+                if (null != m_ConnectionPoint)
+                {
+                    int limit = m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < limit; i++)
+                    {
+                        _IRegisterServerDlgEvents_SinkHelper _SinkHelper = (_IRegisterServerDlgEvents_SinkHelper)m_aEventSinkHelpers[i];
+                        m_ConnectionPoint.Unadvise(_SinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             System.GC.SuppressFinalize(this);
         }
     }

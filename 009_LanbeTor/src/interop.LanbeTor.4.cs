@@ -357,9 +357,27 @@ namespace LanbeTor {
         /// RETURNS VOID
         /// </returns>
         public void Dispose() {
-            // Runs this object's finalization logic now, then tells the GC not to run the
-            // finalizer for it again.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises the sinks still subscribed and releases the connection point, then
+            // suppresses the finalizer.
+            try {
+                System.Threading.Monitor.Enter(this);
+                if ((this.m_ConnectionPoint != null)) {
+                    int tmpAdviseCount = this.m_aEventSinkHelpers.Count;
+                    int tmpIndex = 0;
+                    for (
+                    ; (tmpIndex < tmpAdviseCount); 
+                    tmpIndex = (tmpIndex + 1)) {
+                        _IEditProfileDlgEvents_SinkHelper tmpSinkHelper = ((_IEditProfileDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
+                        this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -787,9 +805,27 @@ namespace LanbeTor {
         /// RETURNS VOID
         /// </returns>
         public void Dispose() {
-            // Runs the finalization logic now, then keeps the GC from running the finalizer a
-            // second time.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises the sinks still subscribed and releases the connection point, then
+            // suppresses the finalizer.
+            try {
+                System.Threading.Monitor.Enter(this);
+                if ((this.m_ConnectionPoint != null)) {
+                    int tmpAdviseCount = this.m_aEventSinkHelpers.Count;
+                    int tmpIndex = 0;
+                    for (
+                    ; (tmpIndex < tmpAdviseCount); 
+                    tmpIndex = (tmpIndex + 1)) {
+                        _IDialogEvents_SinkHelper tmpSinkHelper = ((_IDialogEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
+                        this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
             System.GC.SuppressFinalize(this);
         }
     }
@@ -1210,8 +1246,27 @@ namespace LanbeTor {
         /// RETURNS VOID
         /// </returns>
         public void Dispose() {
-            // Runs the finalization logic now, then stops the GC from running the finalizer again.
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
+            // Unadvises the sinks still subscribed and releases the connection point, then
+            // suppresses the finalizer.
+            try {
+                System.Threading.Monitor.Enter(this);
+                if ((this.m_ConnectionPoint != null)) {
+                    int tmpAdviseCount = this.m_aEventSinkHelpers.Count;
+                    int tmpIndex = 0;
+                    for (
+                    ; (tmpIndex < tmpAdviseCount); 
+                    tmpIndex = (tmpIndex + 1)) {
+                        _ISearchDlgEvents_SinkHelper tmpSinkHelper = ((_ISearchDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[tmpIndex]));
+                        this.m_ConnectionPoint.Unadvise(tmpSinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
             System.GC.SuppressFinalize(this);
         }
     }

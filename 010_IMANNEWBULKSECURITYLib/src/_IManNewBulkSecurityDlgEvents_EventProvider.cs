@@ -218,9 +218,26 @@ namespace IMANNEWBULKSECURITYLib {
         }
 
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
-            // Suppressing finalization after the explicit call keeps the cleanup from running a
-            // second time at collection.
+            int count;
+            int index;
+            IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper oSink;
+            try {
+                System.Threading.Monitor.Enter(this);
+                if ((this.m_ConnectionPoint != null)) {
+                    count = this.m_aEventSinkHelpers.Count;
+                    for (index = 0; (index < count); index = (index + 1)) {
+                        oSink = ((IMANNEWBULKSECURITYLib._IManNewBulkSecurityDlgEvents_SinkHelper)(this.m_aEventSinkHelpers[index]));
+                        this.m_ConnectionPoint.Unadvise(oSink.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
+            // Then keeps the finalizer from running when the object is collected.
             System.GC.SuppressFinalize(this);
         }
     }

@@ -33,7 +33,7 @@ namespace CSharpTests.Interop
         [InlineData(typeof(IIntegrationDlg._IDocListDlgEvents_Event), "OnCancel")]
         [InlineData(typeof(LanbeTor._IDialogEvents_Event), "OnChange")]
         [InlineData(typeof(LanbeTor._IOpenCommandEvents_Event), "DocumentBeforeOpen")]
-        public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveUnadvises(Type events, string name)
+        public void FirstHandlerAdvisesSinkThatForwardsAndLastRemoveOrDisposeUnadvises(Type events, string name)
         {
             var attr = events.GetCustomAttribute<ComEventInterfaceAttribute>();
             var src = new EventSource();
@@ -57,6 +57,11 @@ namespace CSharpTests.Interop
             var e = Record.Exception(() => ev.RemoveEventHandler(provider, handler));
             Assert.Empty(src.Sinks);
             Assert.IsType<ArgumentException>((e as TargetInvocationException)?.InnerException ?? e);
+
+            // Disposing the provider unadvises a sink still subscribed.
+            ev.AddEventHandler(provider, handler);
+            Record.Exception(() => ((IDisposable)provider).Dispose());
+            Assert.Empty(src.Sinks);
         }
     }
 }
