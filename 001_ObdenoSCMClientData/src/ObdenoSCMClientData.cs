@@ -24,13 +24,13 @@ namespace Obdeno.SCMClient.Data
 		public InitDownloadResult(XmlNode resultsXML)
 		{
 			// search for the elements with XPATH
-			this.status = (InitDownloadStatus) Int32.Parse(resultsXML.SelectSingleNode("/Status").InnerText.ToString());
+			this.status = (InitDownloadStatus) Int32.Parse(resultsXML.SelectSingleNode("/Status").InnerText);
 
 			// For invalidFile, Bytes and Path are not read, so FileSize stays 0 and FilePath null.
 			if(this.status != InitDownloadStatus.invalidFile) 
 			{
-				this.fileSize = Int64.Parse(resultsXML.SelectSingleNode("/Bytes").InnerText.ToString());
-				this.filePath = resultsXML.SelectSingleNode("/Path").InnerText.ToString();
+				this.fileSize = Int64.Parse(resultsXML.SelectSingleNode("/Bytes").InnerText);
+				this.filePath = resultsXML.SelectSingleNode("/Path").InnerText;
 			}
 		}
 
@@ -69,15 +69,15 @@ namespace Obdeno.SCMClient.Data
 		public InitUploadResult(XmlNode resultsXML)
 		{
 			// search for the elements with XPATH
-			this.status = (InitUploadStatus) Int32.Parse(resultsXML.SelectSingleNode("/Status").InnerText.ToString());
+			this.status = (InitUploadStatus) Int32.Parse(resultsXML.SelectSingleNode("/Status").InnerText);
 
 			// Only fileExists carries Bytes and Hash; other statuses leave FileSize 0 and FileHash
 			// null.
 			if(this.status == InitUploadStatus.fileExists)
 			{
 				//If the file already exists on the system, get the size and hash as well
-				this.fileSize = Int64.Parse(resultsXML.SelectSingleNode("/Bytes").InnerText.ToString());
-				this.fileHash = resultsXML.SelectSingleNode("/Hash").InnerText.ToString();
+				this.fileSize = Int64.Parse(resultsXML.SelectSingleNode("/Bytes").InnerText);
+				this.fileHash = resultsXML.SelectSingleNode("/Hash").InnerText;
 			}
 		}
 
