@@ -258,9 +258,9 @@ Partial Public Class MainForm
             If bf.ErrCode = 0 Then
                 ' Blowfish in CBC mode needs input in whole 8-byte blocks. PadByte is applied to
                 ' each plaintext before it is encrypted.
-                sEncryptedData = CryptoSysAPI.Blowfish.Encrypt(PadByte(sBFCloudFilerClient, 3), sBFmacau, CryptoSysAPI.Mode.CBC, sBFIV)
+                sEncryptedData = CryptoSysAPI.Blowfish.Encrypt(PadByte(sBFCloudFilerClient, iTopdocsPadScheme), sBFmacau, CryptoSysAPI.Mode.CBC, sBFIV)
                 sTopDocHTTPClientEncoded = CryptoSysAPI.Cnv.ToHex(sEncryptedData)
-                sEncryptedData = CryptoSysAPI.Blowfish.Encrypt(PadByte(sBFAPIPassword, 3), sBFmacau, CryptoSysAPI.Mode.CBC, sBFIV)
+                sEncryptedData = CryptoSysAPI.Blowfish.Encrypt(PadByte(sBFAPIPassword, iTopdocsPadScheme), sBFmacau, CryptoSysAPI.Mode.CBC, sBFIV)
                 sTopDocPasswordEncoded = CryptoSysAPI.Cnv.ToHex(sEncryptedData)
 
 
