@@ -24,7 +24,7 @@ Public Class SCMCCHClass
     Private awebSpaceFolders As ArrayList
     Private aWebspaceFiles As ArrayList = Nothing
     Private _chunkSize As Integer
-    Private _autoSetChunkSoze As Boolean = False
+    Private _autoSetChunkSize As Boolean = False
     Private _includeHashVerification As Boolean
     Private _maxRetries As Integer
     Private _preferredTransferDuration As Object
@@ -307,7 +307,7 @@ Public Class SCMCCHClass
 
             ' These settings are reset before every upload: 48 KB chunks (49152 bytes), hash check
             ' on, and up to 50 failed chunks.
-            Me._autoSetChunkSoze = True
+            Me._autoSetChunkSize = True
             Me._chunkSize = (1024 * 48)
             Me._includeHashVerification = True
             Me._maxRetries = 50
@@ -698,7 +698,7 @@ Public Class SCMCCHClass
 
                                         ' Downloads allow only 3 failed chunks, against 50 for
                                         ' uploads.
-                                        Me._autoSetChunkSoze = True
+                                        Me._autoSetChunkSize = True
                                         Me._chunkSize = (1024 * 48)
                                         Me._includeHashVerification = True
                                         Me._maxRetries = 3
@@ -807,7 +807,7 @@ Public Class SCMCCHClass
             chunkStatStart = DateTime.Now
         End If
 
-        If (Me._autoSetChunkSoze AndAlso (chunkLoopCounter = (chunkLoopCount + 1))) Then
+        If (Me._autoSetChunkSize AndAlso (chunkLoopCounter = (chunkLoopCount + 1))) Then
             Dim durationMilliseconds As Long = CLng(DateTime.Now.Subtract(chunkStatStart).TotalMilliseconds)
             Dim averageDuration As Long = Math.Max(CLng(1), CLng((durationMilliseconds / chunkLoopCount)))
             Me._chunkSize = CInt(Math.Min(CLng(4000000), CLng(((Me._chunkSize * preferredTransferDuration) / averageDuration))))
