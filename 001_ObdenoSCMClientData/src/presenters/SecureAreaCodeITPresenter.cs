@@ -23,7 +23,7 @@ namespace Obdeno.SCMClient.Data.presenters
         /// </summary>
         private void GetCodeITFileList(int secureAreaId)
         {
-            ((IMainFormView)this.secureAreasView).ShowBusy("Getting BankLink file list");
+            this.secureAreasView.ShowBusy("Getting BankLink file list");
 
             //clear the current list content
             this.secureAreasView.CodeITFileList.GridDataSource = null;
@@ -63,13 +63,13 @@ namespace Obdeno.SCMClient.Data.presenters
             {
                 //pass result to view
                 this.secureAreasView.CodeITFileList.GridDataSource = e.Result as DataTable;
-                ((IMainFormView)this.secureAreasView).HideBusy();
+                this.secureAreasView.HideBusy();
             }
             else
             {
-                ((IMainFormView)this.secureAreasView).HideBusy();
+                this.secureAreasView.HideBusy();
                 //tell the view to display an error
-                ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
+                this.secureAreasView.ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
         }
 

@@ -48,7 +48,7 @@ namespace Obdeno.SCMClient.Data.presenters
         /// </summary>
         public void GetFileList(int secureAreaId, int folderId, SecureAreaTreeContextTypes context)
         {
-            ((IMainFormView)this.secureAreasView).ShowBusy("Getting file list");
+            this.secureAreasView.ShowBusy("Getting file list");
             this.secureAreasView.FileList.GridDataSource = null;
 
             var worker = new BackgroundWorker();
@@ -86,12 +86,12 @@ namespace Obdeno.SCMClient.Data.presenters
             if (e.Error == null)
             {
                 this.secureAreasView.FileList.GridDataSource = e.Result as List<WebSpaceFile>;
-                ((IMainFormView)this.secureAreasView).HideBusy();
+                this.secureAreasView.HideBusy();
             }
             else
             {
-                ((IMainFormView)this.secureAreasView).HideBusy();
-                ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
+                this.secureAreasView.HideBusy();
+                this.secureAreasView.ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
         }
 

@@ -23,7 +23,7 @@ namespace Obdeno.SCMClient.Data.presenters
         /// </summary>
         private void GetSecureAreaUserList(int secureAreaId)
         {
-            ((IMainFormView)this.secureAreasView).ShowBusy("Getting user list");
+            this.secureAreasView.ShowBusy("Getting user list");
 
             //clear the current list content
             this.secureAreasView.UsersGrid.GridDataSource = null;
@@ -58,13 +58,13 @@ namespace Obdeno.SCMClient.Data.presenters
             {
                 //pass result to view
                 this.secureAreasView.UsersGrid.GridDataSource = e.Result as DataTable;
-                ((IMainFormView)this.secureAreasView).HideBusy();
+                this.secureAreasView.HideBusy();
             }
             else
             {
-                ((IMainFormView)this.secureAreasView).HideBusy();
+                this.secureAreasView.HideBusy();
                 //tell the view to display an error
-                ((IMainFormView)this.secureAreasView).ShowUserMessage(TraceLevel.Error, e.Error.ToString());
+                this.secureAreasView.ShowUserMessage(TraceLevel.Error, e.Error.ToString());
             }
         }
 
