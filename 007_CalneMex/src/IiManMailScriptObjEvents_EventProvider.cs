@@ -19,7 +19,7 @@ namespace CalneMex
 			// byte-array constructor expects.
 			global::System.Guid riid = new global::System.Guid(new byte[] { 200, 62, 218, 107, 8, 73, 215, 17, 129, 212, 0, 192, 79, 121, 14, 135 });
 			m_ConnectionPointContainer.FindConnectionPoint(ref riid, out point);
-			m_ConnectionPoint = (global::System.Runtime.InteropServices.ComTypes.IConnectionPoint)point;
+			m_ConnectionPoint = point;
 			m_aEventSinkHelpers = new global::System.Collections.ArrayList();
 		}
 

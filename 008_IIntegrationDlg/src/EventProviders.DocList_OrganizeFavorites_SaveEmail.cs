@@ -75,7 +75,7 @@ namespace IIntegrationDlg {
             // container exposes, or FindConnectionPoint fails.
             System.Guid IID__IDocListDlgEvents = new System.Guid(new byte[] {7,44,210,242,208,10,214,17,187,161,0,192,79,97,13,122});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID__IDocListDlgEvents, out pConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pConnectionPoint));
+            this.m_ConnectionPoint = pConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -281,7 +281,7 @@ namespace IIntegrationDlg {
             // exposes.
             System.Guid IID__IOrganizeFavoritesDlgEvents = new System.Guid(new byte[] {183,127,111,213,18,253,211,67,137,106,49,153,155,114,123,185});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID__IOrganizeFavoritesDlgEvents, out pConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pConnectionPoint));
+            this.m_ConnectionPoint = pConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -466,7 +466,7 @@ namespace IIntegrationDlg {
             // match.
             System.Guid IID__ISaveEmailDlgEvents = new System.Guid(new byte[] {219,192,89,106,78,161,212,17,185,105,0,192,79,9,61,35});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID__ISaveEmailDlgEvents, out pConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pConnectionPoint));
+            this.m_ConnectionPoint = pConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

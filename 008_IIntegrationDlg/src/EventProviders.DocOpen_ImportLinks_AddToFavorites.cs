@@ -31,7 +31,7 @@ namespace IIntegrationDlg
 			// Interface ID of the dialog's outgoing event interface that the sinks implement.
 			System.Guid IID_Ievents = new System.Guid(new byte[] {0xa0,0x37,0x26,0xc9,0x02,0xf8,0xd2,0x11,0x81,0x50,0x00,0xc0,0x4f,0x81,0xe1,0x13});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID_Ievents, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             // A fresh list on each Init, so sinks from a released connection point are never
             // reused.
             m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -271,7 +271,7 @@ namespace IIntegrationDlg
 			System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = null;
 			System.Guid IID_Ievents = new System.Guid(new byte[] {0xb9,0xee,0xff,0x38,0xd0,0xff,0xd5,0x11,0xbb,0x9a,0x00,0xc0,0x4f,0x61,0x0d,0x7a});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID_Ievents, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
@@ -489,7 +489,7 @@ namespace IIntegrationDlg
 			System.Runtime.InteropServices.ComTypes.IConnectionPoint pCP = null;
 			System.Guid IID_Ievents = new System.Guid(new byte[] {0xe5,0xb2,0xd0,0x85,0xce,0x86,0xea,0x49,0x88,0x9f,0xc7,0x0b,0x3c,0x3a,0x61,0x28});
             m_ConnectionPointContainer.FindConnectionPoint(ref IID_Ievents, out pCP);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

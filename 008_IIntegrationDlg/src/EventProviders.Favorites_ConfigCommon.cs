@@ -164,7 +164,7 @@ namespace IIntegrationDlg {
             // connection point for it.
             System.Guid tmp = new System.Guid(new byte[] { 0x99, 0x41, 0xc9, 0xb3, 0x01, 0x1a, 0x1e, 0x4a, 0xb7, 0xac, 0x07, 0xc1, 0x60, 0x66, 0x5c, 0xe1 });
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out point);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)point;
+            m_ConnectionPoint = point;
             m_aEventSinkHelpers = new System.Collections.ArrayList( );
         }
         /// <summary>
@@ -328,7 +328,7 @@ namespace IIntegrationDlg {
             // connection point on its container.
             System.Guid tmp = new System.Guid(new byte[] { 0xcd, 0xc8, 0x29, 0x65, 0x89, 0x8a, 0xd5, 0x11, 0xab, 0x6d, 0x00, 0xc0, 0x4f, 0x68, 0x03, 0xd1 });
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out point);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)point;
+            m_ConnectionPoint = point;
             m_aEventSinkHelpers = new System.Collections.ArrayList( );
         }
         public _IConfigCommonDlgEvents_EventProvider(object pContainer ) {

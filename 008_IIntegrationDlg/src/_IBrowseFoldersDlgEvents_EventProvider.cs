@@ -25,8 +25,7 @@ namespace IIntegrationDlg
 				0xD3, 0x11, 0x80, 0xB7, 0x00, 0xC0, 0x4F, 0x61, 0x0E, 0x35 });
 			m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid,
 				out tempConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)
-				tempConnectionPoint;
+			m_ConnectionPoint = tempConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

@@ -24,8 +24,7 @@ namespace IIntegrationDlg
 				0xD4, 0x11, 0x81, 0x52, 0x00, 0xC0, 0x4F, 0x61, 0x0D, 0x7A });
 			m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid,
 				out tempConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)
-				tempConnectionPoint;
+			m_ConnectionPoint = tempConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

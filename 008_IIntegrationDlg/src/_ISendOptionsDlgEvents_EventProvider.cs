@@ -25,8 +25,7 @@ namespace IIntegrationDlg
 				0x41, 0x4C, 0x86, 0xC1, 0xC0, 0x29, 0x9D, 0x13, 0xC1, 0x4C });
 			m_ConnectionPointContainer.FindConnectionPoint(ref tmpGuid,
 				out tempConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)
-				tempConnectionPoint;
+			m_ConnectionPoint = tempConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

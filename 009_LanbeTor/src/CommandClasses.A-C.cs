@@ -577,7 +577,7 @@ namespace LanbeTor
             // If the container has no connection point for that IID, the failing COM call surfaces
             // as an exception. The add that called Init then fails before any sink is advised.
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             // A new list is made on every Init, because the last remove nulls the list together
             // with the connection point.
             m_aEventSinkHelpers = new System.Collections.ArrayList();

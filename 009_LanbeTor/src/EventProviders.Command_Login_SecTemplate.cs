@@ -39,7 +39,7 @@ namespace LanbeTor {
             // m_ConnectionPoint then stays null and no list is created, so the next add tries
             // again.
             m_ConnectionPointContainer.FindConnectionPoint(ref(ICommandEventsGUID), out(aConnectionPoint));
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(aConnectionPoint));
+            m_ConnectionPoint = aConnectionPoint;
             // A fresh list is created together with the connection point, so the two fields are
             // always null or non-null together.
             m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -550,7 +550,7 @@ namespace LanbeTor {
             System.Guid ILoginDlgEventsGUID = new System.Guid(new byte[] {41, 185, 131, 117, 87, 56, 210, 17, 172, 223, 0, 160, 201, 112, 244, 157});
             // A failure here surfaces as an exception and leaves both fields null.
             m_ConnectionPointContainer.FindConnectionPoint(ref(ILoginDlgEventsGUID), out(aConnectionPoint));
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(aConnectionPoint));
+            m_ConnectionPoint = aConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -937,7 +937,7 @@ namespace LanbeTor {
             System.Guid ISecTemplateDlgEventsGUID = new System.Guid(new byte[] {212, 194, 26, 168, 134, 242, 210, 17, 173, 33, 0, 192, 79, 104, 3, 208});
             // A failure here surfaces as an exception and leaves both fields null.
             m_ConnectionPointContainer.FindConnectionPoint(ref(ISecTemplateDlgEventsGUID), out(aConnectionPoint));
-            m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(aConnectionPoint));
+            m_ConnectionPoint = aConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -54,7 +54,7 @@ namespace LanbeTor {
             // If the container does not offer this interface, the call throws. Both fields then
             // stay null, so the next add tries again.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpEventGuid, out tmpConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmpConnectionPoint));
+            this.m_ConnectionPoint = tmpConnectionPoint;
             // Created in the same step as the connection point, so the two fields become non-null
             // together.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -523,7 +523,7 @@ namespace LanbeTor {
             // Throws if the container does not offer this interface, which leaves both fields null
             // for a later retry.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpEventGuid, out tmpConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmpConnectionPoint));
+            this.m_ConnectionPoint = tmpConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -967,7 +967,7 @@ namespace LanbeTor {
                         45});
             // Throws if the container lacks this interface, which leaves both fields null.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpEventGuid, out tmpConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(tmpConnectionPoint));
+            this.m_ConnectionPoint = tmpConnectionPoint;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -39,7 +39,7 @@ namespace LanbeTor {
             // A failing HRESULT surfaces as an exception before either field is assigned, so both
             // stay null and the next add tries again.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             // Created together with the connection point, so both are non-null from here until the
             // last remove clears them.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -392,7 +392,7 @@ namespace LanbeTor {
                 ((byte)(148)), 
                 ((byte)(45)));
             this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             // Created with the connection point so both are non-null until the last remove.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
@@ -820,7 +820,7 @@ namespace LanbeTor {
                 ((byte)(3)), 
                 ((byte)(208)));
             this.m_ConnectionPointContainer.FindConnectionPoint(ref g, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             // Created with the connection point so both are non-null until the last remove.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }

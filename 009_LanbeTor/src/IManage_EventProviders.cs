@@ -26,7 +26,7 @@ namespace LanbeTor {
             System.Guid IID_ISynchronizeDlgEvents = new System.Guid(new byte[] {86, 151, 106, 200, 153, 
                         4, 211, 17, 173, 42, 0, 192, 79, 104, 3, 208});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID_ISynchronizeDlgEvents, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             // A new list is created together with the connection point. An add after a full
             // release therefore starts from an empty list.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -258,7 +258,7 @@ namespace LanbeTor {
             System.Guid IID_IHistoryDlgEvents = new System.Guid(new byte[] {233, 89, 29, 139, 20, 79, 210, 
                         17, 166, 225, 0, 96, 8, 58, 148, 45});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID_IHistoryDlgEvents, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         
@@ -460,7 +460,7 @@ namespace LanbeTor {
             System.Guid IID_IUsrGrpSecurityDlgEvents = new System.Guid(new byte[] {251, 214, 236, 90, 229, 
                         127, 210, 17, 166, 228, 0, 96, 8, 58, 148, 45});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID_IUsrGrpSecurityDlgEvents, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -31,7 +31,7 @@ namespace LanbeTor
 			IConnectionPoint connectionPoint = null;
 			System.Guid eventsGuid = new System.Guid(new byte[]{183, 81, 12, 116, 55, 72, 210, 17, 166, 221, 0, 96, 8, 58, 148, 45});
 			m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out connectionPoint);
-			m_ConnectionPoint = (IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 
 			m_aEventSinkHelpers = new ArrayList();
 		}

@@ -31,7 +31,7 @@ namespace LanbeTor
 			IConnectionPoint connectionPoint = null;
 			System.Guid eventsGuid = new System.Guid(new byte[]{95, 123, 30, 169, 193, 164, 210, 17, 166, 232, 0, 96, 8, 58, 148, 45});
 			m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out connectionPoint);
-			m_ConnectionPoint = (IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 
 			m_aEventSinkHelpers = new ArrayList();
 		}

@@ -32,7 +32,7 @@ namespace LanbeTor
             // The ComTypes signature returns void, so a container that lacks this interface throws
             // here instead of returning a failure code.
             m_ConnectionPointContainer.FindConnectionPoint(ref g, out temp);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)temp;
+            m_ConnectionPoint = temp;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

@@ -151,7 +151,7 @@ namespace LanbeTor
             // The ComTypes signature returns void, so an unsupported interface id throws rather
             // than leaving temp null.
             m_ConnectionPointContainer.FindConnectionPoint(ref g, out temp);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)temp;
+            m_ConnectionPoint = temp;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 

@@ -31,7 +31,7 @@ namespace LanbeTor
 			IConnectionPoint connectionPoint = null;
 			System.Guid eventsGuid = new System.Guid(new byte[]{63, 186, 180, 28, 238, 83, 210, 17, 166, 226, 0, 96, 8, 58, 148, 45});
 			m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out connectionPoint);
-			m_ConnectionPoint = (IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 
 			m_aEventSinkHelpers = new ArrayList();
 		}

@@ -32,7 +32,7 @@ namespace IMANNEWBULKSECURITYLib {
                         155,
                         90});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref IID__IManNewBulkSecurityDlgEvents, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
