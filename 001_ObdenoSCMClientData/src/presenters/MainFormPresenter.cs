@@ -154,22 +154,22 @@ namespace Obdeno.SCMClient.Data.presenters
 
                 try
                 {
-                using (FileStream fStream = new FileStream(e.FullPath, FileMode.Open, FileAccess.Read, FileShare.Read))
-                {
-                    incomingXml.Load(fStream);
-                    fStream.Close();
-                    MemoryStream stream = new MemoryStream();
-                    xslt.Transform(incomingXml, argList, stream);
-                    stream.Position = 0;
-                    handshakeXml.Load(stream);
-                    fStream.Close();
-                }
+                    using (FileStream fStream = new FileStream(e.FullPath, FileMode.Open, FileAccess.Read, FileShare.Read))
+                    {
+                        incomingXml.Load(fStream);
+                        fStream.Close();
+                        MemoryStream stream = new MemoryStream();
+                        xslt.Transform(incomingXml, argList, stream);
+                        stream.Position = 0;
+                        handshakeXml.Load(stream);
+                        fStream.Close();
+                    }
 
-                // The transformed document must contain xml/webspaceid, xml/categoryid and
-                // xml/title; a missing node or non-numeric id throws.
-                webspaceId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/webspaceid").InnerText);
-                categoryId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/categoryid").InnerText);
-                Title = handshakeXml.SelectSingleNode("xml/title").InnerText;
+                    // The transformed document must contain xml/webspaceid, xml/categoryid and
+                    // xml/title; a missing node or non-numeric id throws.
+                    webspaceId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/webspaceid").InnerText);
+                    categoryId = Convert.ToInt32(handshakeXml.SelectSingleNode("xml/categoryid").InnerText);
+                    Title = handshakeXml.SelectSingleNode("xml/title").InnerText;
                 }
                 catch (Exception)
                 {
