@@ -26,7 +26,7 @@ Module DragAndDropModule
             'check if the destination directory exist
             If IO.Directory.Exists(CheckDirectory(inDestinationRootpath)) Then
                 'make the copy
-                ff.CopyTo(CheckDirectory(inDestinationRootpath) & ff.Name)
+                ff.CopyTo(CheckDirectory(inDestinationFullPath) & ff.Name)
             Else
                 'can't do copy because the folder for the company is missing
                 'or CloudFiler.exe cant see the server
