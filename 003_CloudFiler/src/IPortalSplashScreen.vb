@@ -27,7 +27,7 @@ Public NotInheritable Class IPortalSplashScreen
 
         SPORKEVENT = CStr(Fix((Now.Day * Now.Day * Now.Month / 56 * Now.Month * Now.Year / 3) + Now.Year * Now.Year) * 22)
 
-        Me.Version.Text = System.String.Format("Version {0}.{1}.{2}.{3}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build, My.Application.Info.Version.Revision.ToString.Substring(0, 2))
+        Me.Version.Text = System.String.Format("Version {0}.{1}.{2}.{3}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build, Microsoft.VisualBasic.Strings.Left(My.Application.Info.Version.Revision.ToString, 2))
 
         Me.ResumeLayout()
         Validate_Async()
