@@ -64,7 +64,7 @@ Public Class JalvoNixTypeDialog
             LoadJalvoNixOption()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -74,8 +74,13 @@ Public Class JalvoNixTypeDialog
         Else
             gbJalvoNixFolder.Enabled = False
         End If
-        ' No argument is passed, so the saved full path is left to the radio handlers.
+        ' The cached paths are refreshed, then the full path follows the checked folder.
         Me.GetToBeFolderPath()
+        If rbToBeSplitFolder.Checked = True Then
+            sToBeFolderFullPath = sToBeSplitFolderPath
+        ElseIf rbToBeFiledFolder.Checked = True Then
+            sToBeFolderFullPath = sToBeFiledFoldePath
+        End If
     End Sub
 
     Private Sub LoadJalvoNixOption()
@@ -142,6 +147,10 @@ Public Class JalvoNixTypeDialog
         Dim sAppName As String
         Dim sAppSettingsPath As String = ""
 
+        If lbJalvoNixTypes.SelectedItem Is Nothing Then
+            Return ""
+        End If
+
         Try
             Dim sFolders() As String = Directory.GetDirectories(_sBPSDefaultPath)
 
@@ -204,10 +213,15 @@ Public Class JalvoNixTypeDialog
                     ToolTipToBeFolder.SetToolTip(rbToBeFiledFolder, sToBeFiledFoldePath)
 
                 Catch ex As Exception
+                    sToBeSplitFolderPath = ""
+                    sToBeFiledFoldePath = ""
+                    ToolTipToBeFolder.SetToolTip(rbToBeSplitFolder, "")
+                    ToolTipToBeFolder.SetToolTip(rbToBeFiledFolder, "")
+                    MsgBox(ex.Message)
                 End Try
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' This returns the shared value, which may come from an earlier call.
         Return sToBeFolderFullPath
