@@ -619,9 +619,11 @@ Partial Public Class MainForm
                     If Not sCloudPortalPath = "" Then
                         If Not sDMRootNode = "" Then
                             ' The fixed path is the cloud portal path plus the client id. When the
-                            ' id is empty, sParam keeps the value it already held.
+                            ' id is empty, sParam is cleared so the alternate sources are tried.
                             sParam = CheckDirectory(sCloudPortalPath) & sDMRootNode
                             writeReport("Gathering client document(s) from source ..." & sParam)
+                        Else
+                            sParam = ""
                         End If
 
                         writeReport("Validating source: " & sParam & " ...")
@@ -698,6 +700,7 @@ Partial Public Class MainForm
             oDocTopRootNode = Nothing
             ' The status is reset on success and on failure alike.
             SetStatusLabel("Ready ...")
+            Cursor = Cursors.Default
         End Try
 
         Cursor = Cursors.Default
