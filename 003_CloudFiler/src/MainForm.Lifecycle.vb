@@ -183,8 +183,9 @@ Partial Public Class MainForm
                         writeReport("Cleaning preview COM object...", 0)
                         ' Releases the admin tool process started during load, when that path was
                         ' taken.
-                        Marshal.ReleaseComObject(oSystemSettingProcess)
+                        oSystemSettingProcess.Dispose()
                     Catch ex As Exception
+                        writeReport("MainForm_FormClosing - Error system process: " & ex.Message, -1)
                         oSystemSettingProcess = Nothing
                     End Try
                 End If
