@@ -134,7 +134,7 @@ Partial Public Class MainForm
                                 oFile.CopyTo(CheckDirectory(CheckDirectory(_PB_FolderPath)) & _sSelectedFilenameToCopy)
 
                                 'Write to undo list
-                                WriteUndoList(CheckDirectory(oDestNode.FullPath) & oFile.Name)
+                                WriteUndoList(CheckDirectory(CheckDirectory(_PB_FolderPath)) & _sSelectedFilenameToCopy)
                             End If
 
                             'Display message
@@ -357,7 +357,7 @@ Partial Public Class MainForm
                                     My.Computer.FileSystem.CopyDirectory(oFolder.FullName, CheckDirectory(CheckDirectory(_PB_FolderPath)) & _sSelectedFilenameToCopy)
 
                                     'Write to undo list
-                                    WriteUndoList(CheckDirectory(oDestNode.FullPath) & oFolder.Name)
+                                    WriteUndoList(CheckDirectory(CheckDirectory(_PB_FolderPath)) & _sSelectedFilenameToCopy)
                                 End If
 
                             ElseIf _bDisplayIphoneView Then 'Test if this is Iphone view
