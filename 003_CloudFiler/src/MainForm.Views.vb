@@ -317,8 +317,8 @@ Partial Public Class MainForm
 
                     lblCurrentView.Text = sDefaultCloudView
 
-                    lblNumberOfDocument.Text = String.Format(lblNumberOfDocument.Text & " {0}", 0)
-                    lblNumberOfFolders.Text = String.Format(lblNumberOfFolders.Text & " {0}", 0)
+                    lblNumberOfDocument.Text = String.Format("Files(s): {0}", 0)
+                    lblNumberOfFolders.Text = String.Format("Folder(s): {0}", 0)
 
             End Select
 
@@ -327,6 +327,7 @@ Partial Public Class MainForm
 
         Catch ex As Exception
             ' Errors are logged and shown, and the method returns without rethrowing.
+            TableLayoutPanel1.ResumeLayout()
             Call writeReport("SetUpLeftPanelDefaultDisplay - Error: " & ex.Message, Level.Error)
             MsgBox(ex.Message)
 
@@ -364,7 +365,7 @@ Partial Public Class MainForm
     ''' Rebuilds both tree views, and for the directory integration the client list, from scratch
     ''' through InitiateForm while keeping the user's place. The selected client and the expanded
     ''' first-level folders of each tree are saved by FullPath before clearing and applied again
-    ''' afterwards. Every exception is caught and only written to the console.
+    ''' afterwards. Every exception is caught, logged and shown to the user.
     ''' </summary>
     Private Sub RefreshApplication()
 
@@ -550,9 +551,12 @@ Partial Public Class MainForm
             Exit Sub
 
         Catch ex As Exception
-            ' Errors here reach only the console. The user gets no message, and the status bar
-            ' keeps its last text.
+            ' Errors here are written to the console and the log and shown to the user. The
+            ' status bar keeps its last text.
             Console.WriteLine(ex.Message)
+            Me.Cursor = Cursors.Default
+            Call writeReport("RefreshApplication - Error: " & ex.Message, Level.Error)
+            MsgBox(ex.Message)
 
         End Try
 
