@@ -43,6 +43,7 @@ Module XmlModule
             End If
 
         Catch ex As Exception
+            writer.Close()
             MsgBox("XML - WriteHeder, " & ex.Message)
         End Try
     End Sub
@@ -363,17 +364,17 @@ Module XmlModule
                     ' under inNodeAttrbKey.
                     For Each XMLChildElement In (XMLRootElementSource.ChildNodes)
                         childNumber = childNumber + 1
-                        XMLChildElement.RemoveAttribute(inNodeAttrbKey)
-                        XMLChildElement.SetAttribute(inNodeAttrbKey, CStr(childNumber))
+                        If inNodeAttrbKey <> "" Then
+                            XMLChildElement.RemoveAttribute(inNodeAttrbKey)
+                            XMLChildElement.SetAttribute(inNodeAttrbKey, CStr(childNumber))
+                        End If
                     Next
                 End If
             Next
 
             XMLRootElementSource.RemoveAttribute("numberOfChild")
-            If childNumber - 1 = 0 Then
-                childNumber = 1
-            Else
-                childNumber = childNumber - 1
+            If XMLChildNode Is Nothing Then
+                childNumber = numberOfChildTag
             End If
 
             XMLRootElementSource.SetAttribute("numberOfChild", CStr(childNumber))
@@ -505,6 +506,7 @@ Module XmlModule
                     'even if it in a different root node
                     If objectNode.HasChildNodes Then
                         objectToFind = GetNode(objectNode, inNodeToSearch)
+                        If objectToFind IsNot Nothing Then Exit For
                     End If
 
                     If objectToFind Is Nothing Then
