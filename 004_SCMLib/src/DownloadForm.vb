@@ -23,8 +23,10 @@ Public Class DownloadForm
 
                 oScmObj.CommencingDownload()
             Catch ex As Exception
-                ' Failures go to the console only; the form shows nothing.
+                ' Failures go to the console and a message box, and the bar stops animating.
                 Console.WriteLine("error starting download proccess; error: " & ex.Message)
+                ProgressBar1.Style = ProgressBarStyle.Blocks
+                MessageBox.Show("Error starting download: " & ex.Message)
             End Try
         End If
 
@@ -32,14 +34,15 @@ Public Class DownloadForm
 
     Private Sub ButtonBrowse_Click(sender As System.Object, e As System.EventArgs) Handles ButtonBrowse.Click
         Try
-            Dim folderBrowseDialog As New FolderBrowserDialog()
-            folderBrowseDialog.Description = "Select destination folder"
-            folderBrowseDialog.RootFolder = Environment.SpecialFolder.MyComputer
-            folderBrowseDialog.ShowNewFolderButton = True
+            Using folderBrowseDialog As New FolderBrowserDialog()
+                folderBrowseDialog.Description = "Select destination folder"
+                folderBrowseDialog.RootFolder = Environment.SpecialFolder.MyComputer
+                folderBrowseDialog.ShowNewFolderButton = True
 
-            If folderBrowseDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                TextBoxDestinationpath.Text = folderBrowseDialog.SelectedPath
-            End If
+                If folderBrowseDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    TextBoxDestinationpath.Text = folderBrowseDialog.SelectedPath
+                End If
+            End Using
 
         Catch ex As Exception
 
