@@ -21,8 +21,8 @@ Partial Public Class Form1
                     Exit Sub
                 End If
             End If
-            ' This path fills only the keys that are still empty, apart from portal and
-            ' systemsettings.
+            ' This path writes portal and systemsettings, and the other path keys where they
+            ' differ from the file.
             UpdateConfigFile(sConfigPath & "\" & sConfigFile)
         End If
         Me.Close()
@@ -32,6 +32,7 @@ Partial Public Class Form1
     End Sub
     Private Sub SaveToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem1.Click
         Dim fs As FileStream
+        Dim bSaved As Boolean = False
         Try
             ' The folder and an empty file are created first so the INI calls below always find a
             ' file.
@@ -105,11 +106,12 @@ Partial Public Class Form1
             ' SaveConfigFile rewrites every key from the form, whether or not the file already had
             ' a value.
             SaveConfigFile(sConfigPath & "\" & sConfigFile)
+            bSaved = True
 
             If (txtSystemSettings.Text <> "") Then
                 ' Exit Sub inside Try still runs the Finally block, so the refresh or reload
-                ' prompt below appears after this branch too. Every earlier Exit Sub in this
-                ' method passes through Finally as well.
+                ' prompt below appears after this branch too. The earlier Exit Subs pass through
+                ' Finally before the save, so they give no prompt.
                 FinaliseConfig(Path.Combine(txtSystemSettings.Text, sControlFile))
                 Exit Sub
             End If
@@ -120,14 +122,14 @@ Partial Public Class Form1
             fs = Nothing
 
             ' The startup type is the first command-line argument. Only -a and -l produce a
-            ' prompt, and the form closes after the OK.
-            If bLaunchFromApplication And sStartupType = "-a" Then
+            ' prompt, only once the settings were saved, and the form closes after the OK.
+            If bSaved And bLaunchFromApplication And sStartupType = "-a" Then
 
                 If (MsgBox("Click on REFRESH button on Main application to apply the changes", CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Information, MsgBoxStyle), "System Setting changed") = MsgBoxResult.Ok) Then
                     Me.Close()
                 End If
 
-            ElseIf bLaunchFromApplication And sStartupType = "-l" Then
+            ElseIf bSaved And bLaunchFromApplication And sStartupType = "-l" Then
                 If (MsgBox("Please RELOAD Cloud Filer to apply the changes", CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Information, MsgBoxStyle), "System Setting changed") = MsgBoxResult.Ok) Then
                     Me.Close()
                 End If
@@ -161,22 +163,22 @@ Partial Public Class Form1
                 INIWrite(sInFullFilename, "General", "systemsettings", txtSystemSettings.Text)
             End If
 
-            ' Unlike SaveConfigFile, the keys below are written only where the file has no value
-            ' yet. An existing value is kept even if the textbox now differs.
+            ' Unlike SaveConfigFile, the keys below are written only where the file value
+            ' differs from the textbox.
             res = INIRead(sInFullFilename, "General", "mobiledevice", "")
-            If res = "" Then
+            If res <> txtMobileDevice.Text Then
                 INIDelete(sInFullFilename, "General", "mobiledevice", txtMobileDevice.Text)
                 INIWrite(sInFullFilename, "General", "mobiledevice", txtMobileDevice.Text)
             End If
 
             res = INIRead(sInFullFilename, "General", "phonedevice", "")
-            If res = "" Then
+            If res <> txtSmartPhonePath.Text Then
                 INIDelete(sInFullFilename, "General", "phonedevice", txtSmartPhonePath.Text)
                 INIWrite(sInFullFilename, "General", "phonedevice", txtSmartPhonePath.Text)
             End If
 
             res = INIRead(sInFullFilename, "General", "clientfolder", "")
-            If res = "" Then
+            If res <> txtDirectoryStrucPath.Text Then
                 INIDelete(sInFullFilename, "General", "clientfolder", txtDirectoryStrucPath.Text)
                 INIWrite(sInFullFilename, "General", "clientfolder", txtDirectoryStrucPath.Text)
             End If
@@ -401,7 +403,7 @@ Partial Public Class Form1
                 AddAttrribute(sInFullFilename, "Users", "userId", "1")
 
                 File.SetAttributes(sInFullFilename, FileAttributes.Hidden)
-                File.SetAttributes(sInFullFilename, FileAttributes.Encrypted)
+                File.SetAttributes(sInFullFilename, File.GetAttributes(sInFullFilename) Or FileAttributes.Encrypted)
 
             Else
                 objXmDoc.Load(sInFullFilename)
@@ -536,9 +538,9 @@ Partial Public Class Form1
                         txtDirectoryStrucPath.Text = dl.SelectedPath
                     Case Else
                 End Select
+                LaunchFolderPicker = DialogResult.OK
 
             End If
-            LaunchFolderPicker = DialogResult.OK
 
         Catch ex As Exception
             MsgBox("Browse folder - Error: " & ex.Message & " Source Control: " & sControlName)
