@@ -71,7 +71,7 @@ Partial Public Class Form1
                 config.Load(sConfigFile)
                 Dim connList As XmlNodeList = config.SelectNodes("/Params/ConnectionString")
                 For Each node As XmlNode In connList
-                    sConnectionString = node.ChildNodes.Item(0).InnerText
+                    sConnectionString = node.InnerText
                     ' If several ConnectionString nodes match, the String_Value of the last one
                     ' wins. If none match, the field keeps its earlier value, which is Nothing on
                     ' a first call.
@@ -287,7 +287,8 @@ Partial Public Class Form1
             command.CommandText = "SELECT " & headerTable & ".[value] AS cfHeader, " & _
                                                     valueTable & ".[value] AS cfValue " & _
                                                     "FROM " & headerTable & _
-                                                    " INNER JOIN " & valueTable & " ON " & headerTable & ".[ID]=" & valueTable & ".[headerId]"
+                                                    " INNER JOIN " & valueTable & " ON " & headerTable & ".[ID]=" & valueTable & ".[headerId]" & _
+                                                    " ORDER BY " & headerTable & ".[value]"
             Dim streader As OleDbDataReader
             streader = command.ExecuteReader
             Do While streader.Read
@@ -320,8 +321,8 @@ Partial Public Class Form1
                     Case "tableview"
                         ' This test reads the DSN name, login and password already set on the
                         ' form, so the dsn, dsnlogin and dsnpassword rows must come before the
-                        ' tableview row. The query has no ORDER BY, so the row order is whatever
-                        ' Jet returns. A failed test throws, the Catch below shows the message,
+                        ' tableview row. The query orders rows by header name, so those rows
+                        ' are read first. A failed test throws, the Catch below shows the message,
                         ' and every row after it is left unloaded.
                         If Not TestDSNConnection(CStr(cbxDsnName.SelectedItem), txtDsnLogin.Text, txtDsnPassword.Text, True) Then
                             Throw New Exception("Can not connect to database" & vbCrLf & "Connection error")
