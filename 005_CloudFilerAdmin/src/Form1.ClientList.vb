@@ -648,6 +648,9 @@ Partial Public Class Form1
         Catch e As Exception
             Console.WriteLine(e.Message)
             Throw e
+        Finally
+            conn.Close()
+            conn.Dispose()
         End Try
     End Sub
     Private Sub btnClientListAddField_Click(sender As System.Object, e As System.EventArgs) Handles btnClientListAddField.Click
@@ -721,7 +724,8 @@ Partial Public Class Form1
             ' The warning appears only when the client folder path is empty and no DSN is
             ' selected. Having either one is enough to pass.
             If txtDirectoryStrucPath.Text = "" And cbxDsnName.SelectedItem Is Nothing Then
-                If MsgBox("Database (DSN) or Client Folder must be setup when using this feature", MsgBoxStyle.Information, "Setup Required") <> MsgBoxResult.Ok Then
+                If MsgBox("Database (DSN) or Client Folder must be setup when using this feature", MsgBoxStyle.Information, "Setup Required") = MsgBoxResult.Ok Then
+                    bMouseClicked = False
                     CheckBoxUseWithClientList.Checked = False
                 End If
             End If
