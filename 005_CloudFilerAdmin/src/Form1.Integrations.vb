@@ -244,9 +244,10 @@ Partial Public Class Form1
                 MsgBox("Not connected to sharepoint - please check your internet connection and/or your sharepoint connection details")
             End If
         Catch ex As Exception
-
+            MsgBox("Not connected to sharepoint, error: " & ex.Message)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
-        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub txtPortalPath_GotFocus1(sender As Object, e As EventArgs) Handles txtPortalPath.GotFocus
