@@ -41,7 +41,7 @@ Module RegistryModule
                         ' Read Registry Key 
                         If Not RegKey Is Nothing Then
                             '  read the value of key
-                            sRetVal = CStr(Microsoft.Win32.Registry.CurrentUser.GetValue(inKey))
+                            sRetVal = CStr(RegKey.GetValue(inKey))
                             ' Close the registry key
                             RegKey.Close()
                         End If
@@ -63,7 +63,7 @@ Module RegistryModule
                         ' Read Registry Key 
                         If Not RegKey Is Nothing Then
                             '  read the value of key
-                            sRetVal = CStr(Microsoft.Win32.Registry.LocalMachine.GetValue(inKey))
+                            sRetVal = CStr(RegKey.GetValue(inKey))
                             ' Close the registry key
                             RegKey.Close()
                         End If
@@ -159,6 +159,7 @@ Module RegistryModule
                             ' If inSubkey does not exist, then create it
                             RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(inSubKey)
                             RegKey.SetValue(inKey, inValue)
+                            RegKey.Close()
                         End If
                     Else
                         '  set value of inKey
@@ -167,6 +168,7 @@ Module RegistryModule
                             ' creates it otherwise. Either way SetValue has a writable key.
                             RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(inSubKey)
                             RegKey.SetValue(inKey, inValue)
+                            RegKey.Close()
                         End If
                     End If
                 Case HKEY.HKLM
@@ -176,6 +178,7 @@ Module RegistryModule
                             ' If inSubkey does not exist, then create it
                             RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(inSubKey)
                             RegKey.SetValue(inKey, inValue)
+                            RegKey.Close()
                         End If
                     Else
                         '  set value of inKey
@@ -185,6 +188,7 @@ Module RegistryModule
                             ' error is wrapped with code 1002 below.
                             RegKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(inSubKey)
                             RegKey.SetValue(inKey, inValue)
+                            RegKey.Close()
                         End If
                     End If
             End Select
