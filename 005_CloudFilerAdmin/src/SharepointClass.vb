@@ -53,7 +53,7 @@ Partial Public Class SharepointClass
             Dim infilename As String
             Dim finfo As System.IO.FileInfo = New System.IO.FileInfo(inSourceFile)  'usage: is to get folder URI
 
-            inFolderPath = inSourceFile.Replace(inSourceFile, "") 'split string to get folder uri
+            inFolderPath = inSourceFile 'split string to get folder uri
             inFolderPath = Replace(inFolderPath, finfo.Name, "") 'split string to get folder uri
             infilename = finfo.Name
 
@@ -96,17 +96,17 @@ Partial Public Class SharepointClass
                                         If finfo.Length > 3145728 Then ' if file is more than 3 MB then upload as below...
 
                                             Try
-                                                ' FileMode.Open on its own asks for read/write
-                                                ' access. A read-only or locked file therefore fails
-                                                ' here and ends in the SP400 branch.
-                                                Using fileStream As IO.FileStream = New IO.FileStream(inSourceFile, IO.FileMode.Open)
+                                                ' The stream is opened for reading only and shares
+                                                ' the file with other programs.
+                                                Using fileStream As IO.FileStream = New IO.FileStream(inSourceFile, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
 
                                                     Dim bLoopFlag As Boolean = True
                                                     Dim nTriesCount As Integer = 0
                                                     ' Each failed save moves on to the next numbered
                                                     ' name. nTriesCount 0 means the file's own name, 1
                                                     ' gives name(1).ext, 2 gives name(2).ext, and so on.
-                                                    ' The loop stops only when a save succeeds.
+                                                    ' The loop stops when a save succeeds, or when a save
+                                                    ' fails and no remote file holds that name.
                                                     While bLoopFlag
 
                                                         Try
@@ -124,12 +124,15 @@ Partial Public Class SharepointClass
                                                                 bLoopFlag = False
                                                             End If
                                                         Catch exLarge As Exception
+                                                            If Not RemoteFileExists(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + inFolderPath + If(nTriesCount = 0, finfo.Name, finfo.Name.Split(".")(0) + "(" + CStr(nTriesCount) + ")" + finfo.Extension)) Then Throw
                                                             bLoopFlag = True
                                                             nTriesCount = nTriesCount + 1
+                                                            fileStream.Position = 0
                                                         End Try
 
                                                     End While
                                                 End Using
+                                                cError = "SP200"
                                                 ' Continue While skips the nTries increment. Because
                                                 ' bKeepTrying is False, the outer loop ends here and
                                                 ' the small-file path below is not run.
@@ -149,7 +152,7 @@ Partial Public Class SharepointClass
                                         ' FileCreationInformation.Overwrite is left at its default
                                         ' of False, so a name that already exists raises a
                                         ' ServerException that is handled below.
-                                        oFile = oDocumentList.RootFolder.Files.Add(FICI)
+                                        oFile = oTargetFolder.Files.Add(FICI)
                                         _oClientContext.Load(oFile)
                                         _oClientContext.ExecuteQuery()
                                         If Not oFile Is Nothing Then
@@ -183,6 +186,7 @@ Partial Public Class SharepointClass
                                                     bLoopFlag = False
                                                     cError = "SP200"
                                                 Catch exLoop As Exception
+                                                    If Not RemoteFileExists(oTargetFolder.ServerRelativeUrl + "/" + FICI.Url) Then Throw
                                                     bLoopFlag = True
                                                     nTriesCount = nTriesCount + 1
                                                 End Try
@@ -224,6 +228,7 @@ Partial Public Class SharepointClass
             Console.WriteLine(cError)
             Console.WriteLine("Sharepoint - UploadDocument error..." + ex.Message, EventLogEntryType.Error, 12005)
         End Try
+        Return cError = "SP200"
     End Function
 
     ''' <summary>
@@ -264,16 +269,18 @@ Partial Public Class SharepointClass
 
                 ' Both slash kinds split the path, and empty segments are skipped. "\a\\b/c" gives
                 ' "a", "b", "c".
+                Dim sSubPath As String = ""
                 For Each sFolderItem As String In sFolderPath.Split(aSplitParameters, StringSplitOptions.None)
                     If Not sFolderItem.Equals("") Then
+                        sSubPath = sSubPath + "/" + sFolderItem
                         If SharedModule.CheckFolderExist(oNewFolderColl, sFolderItem) Then
                             ' folder is exist ... then proceed to next folder level
                             oDocumentList = _oClientWeb.Lists.GetByTitle("Documents")
                             _oClientContext.Load(oDocumentList.RootFolder)
                             _oClientContext.ExecuteQuery()
-                            ' The URL is built from the library root and this one segment only.
-                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
-                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
+                            ' The URL is built from the library root and every segment walked so far.
+                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
+                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
                             _oClientContext.ExecuteQuery()
@@ -291,17 +298,17 @@ Partial Public Class SharepointClass
                     End If
                 Next
                 oTargetFolder = Nothing
-                ' Only a missing context, a missing local directory or an exception in the outer
-                ' block returns False. Server errors caught in the inner block fall through to the
-                ' True at the end.
+                ' A missing context, a missing local directory or any caught error returns False.
                 Return True
 
             Catch exSP As SP.ServerException
                 Console.WriteLine("Sharepoint - Cannot create folder, please try again later ... error: " + exSP.Message, EventLogEntryType.Error, 12009)
                 oTargetFolder = Nothing
+                Return False
             Catch ex As Exception
                 Console.WriteLine("General sharepoint - error: " + ex.Message, EventLogEntryType.Error, 12009)
                 oTargetFolder = Nothing
+                Return False
             End Try
 
         Catch ex As Exception
@@ -488,6 +495,17 @@ Partial Public Class SharepointClass
         End If
     End Function
 
+    Private Function RemoteFileExists(inUrl As String) As Boolean
+        Dim oRemoteFile As SP.File = _oClientContext.Web.GetFileByServerRelativeUrl(inUrl)
+        _oClientContext.Load(oRemoteFile)
+        Try
+            _oClientContext.ExecuteQuery()
+        Catch exMissing As SP.ServerException
+            Return False
+        End Try
+        Return True
+    End Function
+
     ''' <summary>
     ''' Returns the ServerRelativeUrl of each subfolder of the folder the walk reaches. Nothing is
     ''' returned for a failed connection, a missing segment or any error. An empty path lists the
@@ -535,6 +553,7 @@ Partial Public Class SharepointClass
                             Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
+                            _oClientContext.Load(oNewFolderColl)
                             _oClientContext.ExecuteQuery()
                         Else
                             ' folder is missing

@@ -142,6 +142,7 @@ namespace Microsoft.SharePoint.Client
         internal Web(ClientContext ctx) : base(ctx) { Lists = new ListCollection(ctx); }
         public ListCollection Lists { get; }
         public Folder GetFolderByServerRelativeUrl(string serverRelativeUrl) => new Folder(Ctx, Ctx.ServerRelative(serverRelativeUrl));
+        public File GetFileByServerRelativeUrl(string serverRelativeUrl) => new File(Ctx, Ctx.ServerRelative(serverRelativeUrl));
     }
 
     public class ListCollection : ClientObject
