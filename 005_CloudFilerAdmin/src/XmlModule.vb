@@ -238,6 +238,7 @@ Module XmlModule
                     Exit For
                 End If
                 If searchNode.HasChildNodes Then listNode = GetNode(searchNode, inNodeToSearch)
+                If listNode IsNot Nothing Then Exit For
                 If listNode Is Nothing Then
                     If searchNode.Name = inNodeToSearch Then
                         listNode = searchNode
