@@ -337,7 +337,7 @@ Partial Public Class MainForm
                                     My.Computer.FileSystem.CopyDirectory(oFolder.FullName, CheckDirectory(CheckDirectory(sCloudPortalPath) & oDestNode.FullPath) & _sSelectedFilenameToCopy)
 
                                     'Write to undo list
-                                    WriteUndoList(CheckDirectory(oDestNode.FullPath) & oFolder.Name)
+                                    WriteUndoList(CheckDirectory(CheckDirectory(sCloudPortalPath) & oDestNode.FullPath) & oFolder.Name)
                                 End If
 
                             ElseIf _bDisplayIpadView Then 'Test if this is Ipad View
