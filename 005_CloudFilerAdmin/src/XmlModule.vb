@@ -37,6 +37,7 @@ Module XmlModule
                 Next
             End If
         Catch ex As Exception
+            xtw.Close()
             MsgBox("XML - WriteXMLHeader, " & ex.Message)
         End Try
     End Sub
