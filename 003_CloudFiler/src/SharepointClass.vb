@@ -163,7 +163,7 @@ Partial Public Class SharepointClass
                                             Try
                                                 Console.WriteLine("Uploading using SaveBinaryDirect .... number of try " & iRepeatCount)
                                                 writeReport("Uploading using SaveBinaryDirect .... number of try " & iRepeatCount, ReportType._info)
-                                                Using oFileStream As FileStream = New FileStream(inSourceFile, System.IO.FileMode.Open)
+                                                Using oFileStream As FileStream = New FileStream(inSourceFile, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
                                                     ' The VB array bound gives a 16385-byte buffer. Its
                                                     ' size only sets the read chunk.
                                                     Dim buffer() As Byte = New Byte(16384) {}
@@ -308,19 +308,15 @@ Partial Public Class SharepointClass
                                             Console.WriteLine("Uploading using Folder iteration level 2 ....")
                                             writeReport("Uploading encounter error ....", ReportType._error)
                                             writeReport("Uploading using Folder iteration level 2 ....", ReportType._info)
-                                            ' This loop stops only after a try that throws
-                                            ' nothing, and each failure bumps the counter. A name
-                                            ' without an extension gets the counter before the
-                                            ' source extension: "report" with ".pdf" gives
-                                            ' "report(1).pdf", then "report(2).pdf". A name that
-                                            ' already has an extension keeps the same Url on every
-                                            ' try.
+                                            ' This loop stops after a try that throws nothing, or
+                                            ' after a failure that is not a name clash; each clash
+                                            ' bumps the counter. The counter goes before the source
+                                            ' extension: "report" or "report.pdf" with ".pdf" gives
+                                            ' "report(1).pdf", then "report(2).pdf".
                                             While bSecondIterate
                                                 Try
 
-                                                    If Not System.IO.Path.HasExtension(sFilename) Then
-                                                        newFile.Url = sFilename & "(" & iSecondIterateCount & ")" & sourceFileInfo.Extension
-                                                    End If
+                                                    newFile.Url = System.IO.Path.GetFileNameWithoutExtension(sFilename) & "(" & iSecondIterateCount & ")" & sourceFileInfo.Extension
 
                                                     Console.WriteLine("Uploading file " & newFile.Url & " ....")
                                                     writeReport("Uploading file " & newFile.Url & " ....", ReportType._info)
@@ -342,7 +338,7 @@ Partial Public Class SharepointClass
                                                     bSecondIterate = False
 
                                                 Catch ex1 As Exception
-                                                    bSecondIterate = True
+                                                    bSecondIterate = TypeOf ex1 Is Microsoft.SharePoint.Client.ServerException AndAlso CType(ex1, Microsoft.SharePoint.Client.ServerException).ServerErrorCode = -2130575257
                                                     iSecondIterateCount += 1
                                                 End Try
                                             End While
@@ -504,6 +500,7 @@ Partial Public Class SharepointClass
                                                                                                "/" + sTranslatedFolder)
                             oCheckRootFolderCollection = oCheckRootFolder.Folders
                             _oClientContext.Load(oCheckRootFolder)
+                            _oClientContext.Load(oCheckRootFolderCollection)
                             _oClientContext.ExecuteQuery()
                         Else
                             ' A missing segment is created under the last folder found or created,
@@ -614,6 +611,7 @@ Partial Public Class SharepointClass
 
                             oCheckRootFolderCollection = oCheckRootFolder.Folders
                             _oClientContext.Load(oCheckRootFolder)
+                            _oClientContext.Load(oCheckRootFolderCollection)
                             _oClientContext.ExecuteQuery()
 
                             ' Counts the segments of the original path that were found on the
@@ -715,6 +713,7 @@ Partial Public Class SharepointClass
                             ' The next segment is looked up among this folder's children.
                             oCheckRootFolderCollection = oCheckRootFolder.Folders
                             _oClientContext.Load(oCheckRootFolder)
+                            _oClientContext.Load(oCheckRootFolderCollection)
                             _oClientContext.ExecuteQuery()
                         Else
                             Return False
