@@ -283,6 +283,7 @@ Partial Public Class SharepointClass
                             Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
+                            _oClientContext.Load(oNewFolderColl)
                             _oClientContext.ExecuteQuery()
                         Else
                             ' folder is missing then proceed to create folder
@@ -357,14 +358,16 @@ Partial Public Class SharepointClass
                 Dim aFolderPath As String() = sFolderPath.Split(aSplitParameters, StringSplitOptions.None)
                 Dim aFolderPathRename As String() = sFolderRenamePath.Split(aSplitParameters, StringSplitOptions.None)
 
+                Dim sSubPath As String = ""
                 For Each sFolderItem As String In aFolderPath
                     If Not sFolderItem.Equals("") Then
+                        sSubPath = sSubPath + "/" + sFolderItem
                         If SharedModule.CheckFolderExist(oNewFolderColl, sFolderItem) Then
                             ' folder is exist ... then proceed to next folder level
                             oDocumentList = _oClientWeb.Lists.GetByTitle("Documents")
                             _oClientContext.Load(oDocumentList.RootFolder)
                             _oClientContext.ExecuteQuery()
-                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
+                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
 
                             Try
                                 If nCount < aFolderPath.Length Then
@@ -375,6 +378,7 @@ Partial Public Class SharepointClass
 
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
+                            _oClientContext.Load(oNewFolderColl)
                             _oClientContext.ExecuteQuery()
                             nCount = nCount + 1
                         Else
@@ -443,17 +447,20 @@ Partial Public Class SharepointClass
                 _oClientContext.Load(oNewFolderColl)
                 _oClientContext.ExecuteQuery()
 
+                Dim sSubPath As String = ""
                 For Each sFolderItem As String In sFolderPath.Split(aSplitParameters, StringSplitOptions.None)
                     If Not sFolderItem.Equals("") Then
+                        sSubPath = sSubPath + "/" + sFolderItem
                         If SharedModule.CheckFolderExist(oNewFolderColl, sFolderItem) Then
                             ' folder is exist ... then proceed to next folder level
                             oDocumentList = _oClientWeb.Lists.GetByTitle("Documents")
                             _oClientContext.Load(oDocumentList.RootFolder)
                             _oClientContext.ExecuteQuery()
-                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
-                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
+                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
+                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
+                            _oClientContext.Load(oNewFolderColl)
                             _oClientContext.ExecuteQuery()
                         Else
                             ' folder is missing
@@ -542,15 +549,17 @@ Partial Public Class SharepointClass
                 _oClientContext.ExecuteQuery()
                 Console.WriteLine("Sharepoint - Root folder " & sFolderPath, EventLogEntryType.Information, 12007)
 
+                Dim sSubPath As String = ""
                 For Each sFolderItem As String In sFolderPath.Split(aSplitParameters, StringSplitOptions.None)
                     If Not sFolderItem.Equals("") Then
+                        sSubPath = sSubPath + "/" + sFolderItem
                         If SharedModule.CheckFolderExist(oNewFolderColl, sFolderItem) Then
                             ' folder is exist ... then proceed to next folder level
                             oDocumentList = _oClientWeb.Lists.GetByTitle("Documents")
                             _oClientContext.Load(oDocumentList.RootFolder)
                             _oClientContext.ExecuteQuery()
-                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
-                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + "/" + sFolderItem)
+                            oTargetFolder = _oClientContext.Web.GetFolderByServerRelativeUrl(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
+                            Console.WriteLine(sSPSiteURI + oDocumentList.RootFolder.ServerRelativeUrl + sSubPath)
                             oNewFolderColl = oTargetFolder.Folders
                             _oClientContext.Load(oTargetFolder)
                             _oClientContext.Load(oNewFolderColl)
