@@ -200,11 +200,16 @@ Namespace Admin
                               Assert.Equal({sSettings, "/tmp/cloud", "cpconfig.mdb", "Topdocs"}, {oShown.txtSystemSettings.Text, oShown.txtPortalPath.Text, oShown.lblDatabasename.Text, oShown.cbxIntegrationType.SelectedItem})
                               Assert.Equal(6, oShown.cbxIntegrationType.Items.Count)
                               Assert.Contains("CFClients", oShown.cbxDsnName.Items.Cast(Of String))
+                              ' A save that its checks refuse shows their message only, and the window stays.
+                              oShown.cbxIntegrationType.SelectedItem = "Directory Structure"
+                              oShown.SaveToolStripMenuItem1.PerformClick()
+                              Assert.True(oShown.Visible)
+                              oShown.cbxIntegrationType.SelectedItem = "Topdocs"
                           End Sub)
             oShown.BeginInvoke(Sub() oShown.SaveToolStripMenuItem1.PerformClick())
             Assert.True(oProgram.Join(TimeSpan.FromSeconds(30)))
             oDialogs.Dispose()
-            Assert.Equal({sPrompt}, oDialogs.Seen)
+            Assert.Equal({"Please select Client Folder Path", sPrompt}, oDialogs.Seen)
         End Sub
 
         <Fact>
@@ -249,11 +254,13 @@ Namespace Admin
                 Assert.Equal("127.0.0.1", Field(oAgain, "sFileSiteServer"))
                 Assert.Empty(oDialogs.Seen)
 
-                ' Exit after a change asks to save; Yes writes config.ini again.
+                ' Exit after a change asks to save; Yes writes config.ini again, a changed folder over the one there.
+                File.WriteAllText(Ini(), "[General]" & vbLf & "mobiledevice=/tmp/old" & vbLf)
+                oAgain.txtMobileDevice.Text = "/tmp/tablet2"
                 Run(oAgain, "ExitToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                 Assert.Equal({"You have made changes on some of the settings, would you like to save them?"}, oDialogs.Seen)
             End Using
-            Assert.Equal({sSettings, sClients}, {Ini("systemsettings"), Ini("clientfolder")})
+            Assert.Equal({sSettings, sClients, "/tmp/tablet2"}, {Ini("systemsettings"), Ini("clientfolder"), Ini("mobiledevice")})
         End Sub
 
         <Fact>

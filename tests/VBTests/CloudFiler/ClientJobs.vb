@@ -86,6 +86,7 @@ Namespace CloudFilerApp
                 Dim sControl As String = Path.Combine(s.Settings, "control.xml")
                 ' The Admin's save registered this seat; a second one as the splash registers it.
                 RunIn("XmlModule", "WriteXMLNode", sControl, "Config", "Users", New String() {"UName,ben", "Machine,pc-ben"})
+                RunIn("XmlModule", "WriteXMLNode", sControl, "Config", "Users", New String() {"UName,cy", "Machine,pc-cy"})
                 Globals("bUserExceeds") = True
                 Dim sListed As String = ""
                 s.Dialogs.OnForm = Sub(f)
@@ -96,8 +97,10 @@ Namespace CloudFilerApp
                                        Reach.Run(f, "Cancel_Button_Click", Nothing, EventArgs.Empty)
                                    End Sub
                 s.Show()
-                Assert.Equal(My.User.Name & ",ben", sListed)
+                Assert.Equal(My.User.Name & ",ben,cy", sListed)
                 Assert.DoesNotContain("ben", File.ReadAllText(sControl))
+                ' The seat count follows the two seats left.
+                Assert.Equal("2", CStr(RunIn("XmlModule", "GetAttribute", sControl, "Config", "numberOfChild")))
                 Assert.False(s.Form.Visible)
             End Using
         End Sub

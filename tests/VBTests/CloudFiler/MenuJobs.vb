@@ -181,6 +181,12 @@ Namespace CloudFilerApp
                     Ctl(Of Button)(s.Form, "btnJalvoNix").PerformClick()
                     Assert.Equal("ToBe Filed", s.Tree("FolderTreeView").Nodes(0).Text)
                     Assert.Equal({"scan1.pdf"}, s.Tree("FolderTreeView").Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                    ' The client's letter dropped on the folder is filed there, and Undo takes it back.
+                    s.Click(s.Tree("DocumentDataTreeView"), s.Tree("DocumentDataTreeView").Nodes(0).Nodes(1))
+                    s.Drop(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0))
+                    Assert.Equal("Dear client", File.ReadAllText(Path.Combine(sFolder, "letter.txt")))
+                    s.Item("UToolStripMenuItem").PerformClick()
+                    Assert.False(File.Exists(Path.Combine(sFolder, "letter.txt")))
                 Finally
                     Directory.Delete(sPb, True)
                 End Try

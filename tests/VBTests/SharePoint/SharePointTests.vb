@@ -137,6 +137,10 @@ Namespace SharePoint
                 File.WriteAllText(sFile, "%PDF-new")
                 Assert.True(CBool(Invoke(oSp, "UploadDocument", sFile, "A001\Tax", "old", False, False)))
                 Assert.Equal("%PDF-new", File.ReadAllText(Path.Combine(oSite.Library, "A001", "Tax", "old(1).pdf")))
+                ' A drop passes the file's own name; that taken too, the next free number is used.
+                Dim oUpload As Threading.Tasks.Task(Of Object) = Threading.Tasks.Task.Run(Function() Invoke(oSp, "UploadDocument", sFile, "A001\Tax", "old.pdf", False, False))
+                Assert.True(oUpload.Wait(TimeSpan.FromMinutes(1)) AndAlso CBool(oUpload.Result))
+                Assert.Equal("%PDF-new", File.ReadAllText(Path.Combine(oSite.Library, "A001", "Tax", "old(2).pdf")))
             End Using
         End Sub
 
