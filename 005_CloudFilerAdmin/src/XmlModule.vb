@@ -37,6 +37,7 @@ Module XmlModule
                 Next
             End If
         Catch ex As Exception
+            xtw.Close()
             MsgBox("XML - WriteXMLHeader, " & ex.Message)
         End Try
     End Sub
@@ -238,6 +239,7 @@ Module XmlModule
                     Exit For
                 End If
                 If searchNode.HasChildNodes Then listNode = GetNode(searchNode, inNodeToSearch)
+                If listNode IsNot Nothing Then Exit For
                 If listNode Is Nothing Then
                     If searchNode.Name = inNodeToSearch Then
                         listNode = searchNode
