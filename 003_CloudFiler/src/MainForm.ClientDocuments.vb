@@ -703,7 +703,6 @@ Partial Public Class MainForm
             Cursor = Cursors.Default
         End Try
 
-        Cursor = Cursors.Default
     End Sub
 #End Region
 
