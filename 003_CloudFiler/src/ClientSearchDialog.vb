@@ -78,8 +78,8 @@ Public Class ClientSearchDialog
         ListViewCloud.Items.Clear()
         ListViewLocal.Items.Clear()
 
-        ' An empty client path skips the listing.
-        If _ClientFolderPath <> "" Then
+        ' An empty or missing client path skips the listing.
+        If _ClientFolderPath <> "" AndAlso IO.Directory.Exists(_ClientFolderPath) Then
             aLocalDirectories = IO.Directory.GetDirectories(_ClientFolderPath).ToArray()
         End If
     End Sub

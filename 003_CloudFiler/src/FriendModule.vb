@@ -572,7 +572,8 @@ Module FriendModule
 
         End Try
 
-        Return sReturnValue
+        '// no number read gives 0
+        Return Val(sReturnValue)
 
     End Function
 
@@ -583,7 +584,7 @@ Module FriendModule
             sLastNodeNumber As String,
             sNumberOfChildNodesValue As String
 
-        Dim bReturnValue As String = ""
+        Dim bReturnValue As Boolean = False
 
         Try
 
@@ -618,7 +619,7 @@ Module FriendModule
                 sNumberOfChildNodesValue = GetMaxNumberOfNode(Path.Combine(sPortalLoc, PORTALCONTROLFILE), "Config")
 
                 If sLastNodeNumber = sNumberOfChildNodesValue Then
-                    bReturnValue = sNumberOfChildNodesValue
+                    bReturnValue = True
                 End If
 
             Catch ex As Exception
@@ -1843,9 +1844,10 @@ Module FriendModule
 
             oSqlDataReader.Close()
 
-            If iEmpId = -1 Then
+            If iEmpId = -1 And inPwd = "" Then
 
-                '// if there is no result from the previous method, use the older version of call
+                '// if there is no result from the previous method and no password was given, use the
+                '// older version of call: the login token of a user known by name only
                 oSqlCommand.CommandType = CommandType.Text
                 oSqlCommand.CommandText = "SELECT UserProperties.EmployeeId, Convert(xml, '" & dsn & "' +" _
                                         + " CONVERT(varchar(max), xmldata)) AS XMLValue" _

@@ -38,7 +38,7 @@ Public Interface IShellIconOverlayIdentifier
     ''' <returns>S_OK if the method succeeds.</returns>
     ''' <remarks></remarks>
     <PreserveSig()> _
-    Function GetOverlayInfo(<MarshalAs(UnmanagedType.LPWStr)> ByVal iconFileBuffer As String, ByVal iconFileBufferSize As Integer, ByRef iconIndex As Integer, ByRef flags As UInteger) As Integer
+    Function GetOverlayInfo(ByVal iconFileBuffer As IntPtr, ByVal iconFileBufferSize As Integer, ByRef iconIndex As Integer, ByRef flags As UInteger) As Integer
 
     ''' <summary>
     ''' Request the id priority for this handler

@@ -51,9 +51,9 @@ Partial Public Class MainForm
 
                 Do Until bDone = True
                     ' Probes "(1)", "(2)" and so on until a free name turns up, e.g. report.docx
-                    ' with report(1).docx taken: Replace gives "report" & "(2)", plus ".docx", so
-                    ' the copy becomes report(2).docx.
-                    If Not File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension) Then
+                    ' with report(1).docx taken: the name without its extension gives "report" &
+                    ' "(2)", plus ".docx", so the copy becomes report(2).docx.
+                    If Not File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension) Then
                         bDone = True
                     Else
                         i = i + 1
@@ -63,10 +63,10 @@ Partial Public Class MainForm
                 ' Overwrite is False, so if the probed name appears before this call, CopyTo
                 ' throws, the empty Catch swallows it, and the clipboard and paste state below
                 ' stay as they were.
-                oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension, False)
+                oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension, False)
                 ' Recorded only after CopyTo returns, so the undo list never names a copy that
                 ' failed.
-                WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension)
+                WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension)
 
             Else
                 oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name, False)
@@ -149,32 +149,37 @@ Partial Public Class MainForm
             If Clipboard.ContainsFileDropList Then
                 ' The names come back as the array the copy put there (Mono's GetFileDropList can't cast it).
                 For Each sFileName As String In CType(Clipboard.GetData(DataFormats.FileDrop), String())
-                    Console.WriteLine(sFileName)
-                    Dim oFileInfo As New FileInfo(sFileName)
+                    ' A file that fails to copy is reported and the rest are still pasted.
+                    Try
+                        Console.WriteLine(sFileName)
+                        Dim oFileInfo As New FileInfo(sFileName)
 
-                    If File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name) Then
+                        If File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name) Then
 
-                        ' Reset for every dropped file so each one's numbering starts again at (1)
-                        ' and is checked against its own name.
-                        bDone = False
-                        i = 1
-                        Do Until bDone = True
-                            ' Same numbering rule as the single-file paste: the extension is
-                            ' swapped for "(i)" and then put back on the end.
-                            If Not File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension) Then
-                                bDone = True
-                            Else
-                                i = i + 1
-                            End If
-                        Loop
+                            ' Reset for every dropped file so each one's numbering starts again at (1)
+                            ' and is checked against its own name.
+                            bDone = False
+                            i = 1
+                            Do Until bDone = True
+                                ' Same numbering rule as the single-file paste: "(i)" goes between
+                                ' the name and its extension.
+                                If Not File.Exists(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension) Then
+                                    bDone = True
+                                Else
+                                    i = i + 1
+                                End If
+                            Loop
 
-                        oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension, False)
-                        WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & Replace(oFileInfo.Name, oFileInfo.Extension, "(" & i & ")") & oFileInfo.Extension)
+                            oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension, False)
+                            WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & Path.GetFileNameWithoutExtension(oFileInfo.Name) & "(" & i & ")" & oFileInfo.Extension)
 
-                    Else
-                        oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name, False)
-                        WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name)
-                    End If
+                        Else
+                            oFileInfo.CopyTo(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name, False)
+                            WriteUndoList(CheckDirectory(sDestinationFileCurrentlyCopied) & oFileInfo.Name)
+                        End If
+                    Catch ex As Exception
+                        MsgBox("Paste - Error: " & ex.Message)
+                    End Try
 
                 Next
             End If

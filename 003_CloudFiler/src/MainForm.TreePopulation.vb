@@ -96,13 +96,13 @@ Partial Public Class MainForm
                 End If
                 If lcontinue AndAlso lText <> inNode.Text Then
                     If IsNothing(lParentNode) Then
-                        lfoundNode = inNode.Nodes.Find(lText, True)
+                        lfoundNode = inNode.Nodes.Find(lText, False)
                     Else
-                        lfoundNode = lParentNode.Nodes.Find(lText, True)
+                        lfoundNode = lParentNode.Nodes.Find(lText, False)
                     End If
-                    ' Find looks through every descendant, while Item takes only a direct child
-                    ' whose Name equals the segment. That child is reused instead of a duplicate
-                    ' being added.
+                    ' Find and Item look only at the direct children, so a child whose Name
+                    ' equals the segment is reused instead of a duplicate being added, and a
+                    ' deeper node of that name is not taken for it.
                     If lfoundNode.Length <> 0 Then
                         If IsNothing(lParentNode) Then
                             lParentNode = inNode.Nodes.Item(lText)

@@ -109,24 +109,32 @@ Namespace CloudFilerApp
         End Sub
 
         ''' <summary>Copies the client's letter (document menu) and pastes it into the first folder of the view (folder menu, after a right-click on it).</summary>
-        Private Shared Sub PasteTheLetter(s As Seat)
+        Private Shared Sub PasteTheLetter(s As Seat, Optional sName As String = "letter.txt")
             Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
-            oDocs.SelectedNode = oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "letter.txt")
+            oDocs.SelectedNode = oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = sName)
             s.Run("CopyDocumentToolStripMenuItem_Click", Nothing, EventArgs.Empty)
             s.Click(s.Tree("FolderTreeView"), s.Tree("FolderTreeView").Nodes(0).Nodes(0), MouseButtons.Right)
             s.Run("PasteToolStripMenuItem_Click", Nothing, EventArgs.Empty)
         End Sub
 
-        <Fact>
-        Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy_AndUndoTwiceTakesBothBack()
+        <Theory>
+        <InlineData("letter.txt", "letter(1).txt")>
+        <InlineData("notes", "notes(1)")>
+        Public Sub DocumentCopy_ThenPasteIntoADestinationFolder_TwiceGivesANumberedCopy_AndUndoTwiceTakesBothBack(sName As String, sCopy As String)
             Using s As Seat = Seat.Picked()
+                File.WriteAllText(Path.Combine(s.Clients, "A001", "notes"), "Notes")
+                s.Item("RefreshF5ToolStripMenuItem").PerformClick()
                 Ctl(Of Button)(s.Form, "btnDisplayIpadView").PerformClick()
-                PasteTheLetter(s)
-                PasteTheLetter(s)
-                Assert.Equal({"letter(1).txt", "letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                ' A paste that hangs on the name clash is stopped after a minute.
+                Dim oTest As Threading.Thread = Threading.Thread.CurrentThread
+                Using New Threading.Timer(Sub(o) oTest.Abort(), Nothing, 60000, Threading.Timeout.Infinite)
+                    PasteTheLetter(s, sName)
+                    PasteTheLetter(s, sName)
+                End Using
+                Assert.Equal({sName, sCopy}.OrderBy(Function(f) f), Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
                 ' Each Undo takes back the latest filing still in the undo log.
                 s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
-                Assert.Equal({"letter.txt"}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)))
+                Assert.Equal({sName}, Directory.GetFiles(Path.Combine(s.Tablet, "Board")).Select(Function(f) Path.GetFileName(f)))
                 s.Run("UToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                 Assert.Empty(Directory.GetFiles(Path.Combine(s.Tablet, "Board")))
             End Using
@@ -155,6 +163,11 @@ Namespace CloudFilerApp
                 s.Run("ToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
                 Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "Tax", "minutes.txt")))
                 Assert.False(s.Item("PasteDocumentToolStripMenuItem").Enabled)
+                ' Of several files copied (as a file manager copies them), one that fails is reported and the rest are pasted.
+                Clipboard.SetDataObject(New DataObject(DataFormats.FileDrop, {Path.Combine(s.Tablet, "gone.txt"), sFile}))
+                s.Run("ToolStripMenuItem1_Click", Nothing, EventArgs.Empty)
+                Assert.Equal("Minutes", File.ReadAllText(Path.Combine(s.Clients, "A001", "Tax", "minutes(1).txt")))
+                Assert.StartsWith("Paste - Error: ", s.Dialogs.Seen.Last())
             End Using
         End Sub
 

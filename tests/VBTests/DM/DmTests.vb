@@ -81,11 +81,12 @@ Namespace DM
         End Sub
 
         ''' <summary>
-        ''' A login DM refuses (no such password, no login token) and a user without the permission are
-        ''' both turned away, and the dialog stays open.
+        ''' A login DM refuses (no such password, no login token; a wrong password, whatever the user's
+        ''' token) and a user without the permission are both turned away, and the dialog stays open.
         ''' </summary>
         <Theory>
         <InlineData("bjones", "wrong", "-1")>
+        <InlineData("jsmith", "wrong", "-1")>
         <InlineData("bjones", "letmein", "2")>
         Public Sub UserSettingsRefusesALoginDmRefusesAndAUserWithoutPermission(sUser As String, sPassword As String, sEmployee As String)
             Assert.Equal("User do not have sufficient right in DM, None, employee " & sEmployee, _oDm.Run(Of CloudFilerRun)(Function(r)

@@ -71,12 +71,14 @@ Namespace SharePoint
         Public Sub View_ShowsTheLibraryFolders_DraggedDocumentIsFiledCheckedInAndApproved()
             Using oSite As New Site(), s As New CloudFilerApp.Seat(bShow:=False)
                 File.WriteAllText(Path.Combine(s.Dir("clients", "A001"), "note.txt"), "note")
+                ' Listed before Tax's own old.pdf, a deeper old.pdf must not take its place.
+                File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(oSite.Library, "A001", "Tax", "2023")).FullName, "old.pdf"), "%PDF")
                 ' The library holds a pending status for the coming file, as a moderated library gives it.
                 File.AppendAllText(Path.Combine(oSite.Library, "A001", "Tax", ".spfields"), "note.txt" & vbTab & "_ModerationStatus" & vbTab & "Int32" & vbTab & "2" & vbLf)
                 Dim oTree As TreeView = SharePointView(s)
                 Assert.Equal("Sharepoint", CloudFilerApp.Globals("sCurrentViewDisplay"))
                 Dim oTax As TreeNode = oTree.Nodes(0).Nodes("Tax")
-                Assert.Equal({"A001", "old.pdf"}, {oTree.Nodes(0).Text, oTax.Nodes(0).Text})
+                Assert.Equal({"A001", "2023 old.pdf"}, {oTree.Nodes(0).Text, String.Join(" ", oTax.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))})
 
                 Dim oDocs As TreeView = s.Tree("DocumentDataTreeView")
                 s.Click(oDocs, oDocs.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "note.txt"))
