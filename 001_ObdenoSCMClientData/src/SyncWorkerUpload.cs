@@ -174,11 +174,12 @@ namespace Obdeno.SCMClient.Data
 		}
 
 		/// <summary>
-		/// The argument is not used; the shared progress field is always the one reported.
+		/// The argument is not used; a copy of the shared progress field is reported, as the
+		/// handler reads it later on the UI thread, when the field may have changed.
 		/// </summary>
 		protected void ReportProgress(SyncTransferProgress progress)
 		{
-			ReportProgress(0, this.progress);
+			ReportProgress(0, new SyncTransferProgress { FileTitle = this.progress.FileTitle, CompleteSentBytes = this.progress.CompleteSentBytes, SentBytes = this.progress.SentBytes, FileBytes = this.progress.FileBytes, State = this.progress.State });
 		}
 		/// <summary>
 		/// Processes every queued item in order; any exception stops the rest of the queue and is

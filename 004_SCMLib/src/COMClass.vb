@@ -53,9 +53,10 @@ Public Class COMClass
             Return String.Empty
         Catch ex As Exception
             ' A 417 response while connecting still counts as success. The credentials are stored
-            ' and an empty string is returned, but oSCMCCH stays Nothing, so the next call builds
+            ' and an empty string is returned, but oSCMCCH is cleared, so the next call builds
             ' the client from the stored values.
             If ex.Message.Contains("(417) Expectation failed.") Then
+                oSCMCCH = Nothing
                 _sSiteURI = inSiteURL
                 _sSiteUsername = inSiteUsername
                 _sSitePassword = inSitePassword
@@ -102,7 +103,7 @@ Public Class COMClass
         ' the caller gets no indication.
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
 
             Dim downForm As New DownloadForm
@@ -122,7 +123,7 @@ Public Class COMClass
     Public Function CommencingDownload(ByVal inDestinationRootPath As String, ByVal inFileCategory As String, ByVal inWebSpace As String, ByVal inFilename As String) As String Implements InterfaceClass.CommencingDownload
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
 
             If inDestinationRootPath <> "" Then _sDestinationPath = inDestinationRootPath
@@ -139,7 +140,7 @@ Public Class COMClass
 
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
 
             Return oSCMCCH.CreateNewFolder(inWebSpaceId, FolderName, Descr, ParentId)
@@ -154,7 +155,7 @@ Public Class COMClass
     Public Function CreateUser(ByVal inWebspaceId As String, ByVal inUserEmail As String, ByVal inUserFirstName As String, ByVal inUserLastName As String, ByVal inUsername As String, ByVal inUserPassword As String) As String Implements InterfaceClass.CreateUser
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
 
             Return oSCMCCH.CreateNewUser(inWebspaceId, inUserEmail, inUserFirstName, inUserLastName, inUsername, inUserPassword)
@@ -169,7 +170,7 @@ Public Class COMClass
     Public Function CreateCategory(ByVal inWebspaceId As String, ByVal inCatName As String, ByVal inDescription As String, ByVal inParentId As String) As String Implements InterfaceClass.CreateCategory
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
 
             Return oSCMCCH.CreateNewCategory(inWebspaceId, inCatName, inDescription, inParentId)
@@ -188,7 +189,7 @@ Public Class COMClass
         Try
 
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
             sWebspaceId = oSCMCCH.CreateNewWebSpace(inWebspaceName)
 
@@ -237,7 +238,7 @@ Public Class COMClass
 
         Try
             If oSCMCCH Is Nothing Then
-                oSCMCCH = New SCMCCHClass(SITEURI, SITEUSERNAME, SITEPASSWORD)
+                oSCMCCH = New SCMCCHClass(GetWebSiteUrl(SITEURI), SITEUSERNAME, SITEPASSWORD)
             End If
             bReturn = oSCMCCH.AssignPermission(inUserEmail, inWebSpaceId, inUserFirstname, inUserLastName, inUserUsername, inUserPassword, inCategoryId)
         Catch ex As Exception

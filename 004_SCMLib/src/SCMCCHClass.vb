@@ -176,12 +176,12 @@ Public Class SCMCCHClass
 
     ''' <summary>
     ''' Every call builds a new proxy from the current settings. If construction throws, the message
-    ''' is logged and Nothing is returned.
+    ''' is logged and the exception goes on to the caller.
     ''' </summary>
     Private Function WebService() As ISCMService
         ' The DNS identity and the certificate subject below must match the service's certificate.
         ' The certificate is looked up by subject in the local machine's TrustedPeople store, and
-        ' its absence surfaces as the certificate error handled in ProcessLogin.
+        ' its absence surfaces as the lookup's error, thrown from here to the first call.
         Dim serviceIdentity As EndpointIdentity = EndpointIdentity.CreateDnsIdentity("Obdeno Secure Client Manager")
         Dim serviceEndpoint As EndpointAddress = New EndpointAddress(New Uri(sWebServicePath), serviceIdentity, New System.ServiceModel.Channels.AddressHeaderCollection())
 
@@ -200,6 +200,7 @@ Public Class SCMCCHClass
             End If
         Catch ex As Exception
             Console.WriteLine(ex.Message)
+            Throw
         End Try
         Return factory
     End Function

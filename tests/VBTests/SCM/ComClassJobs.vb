@@ -78,6 +78,12 @@ Namespace SCM
             com.Dispose()
             ' After Dispose the next call builds the client again from the stored site and login.
             Assert.Equal("True", com.GetWebspacesList(ScmSite.TempDir()))
+            ' So it does for a site given without its scheme.
+            Dim oBare As New COMClass()
+            Assert.Equal("", oBare.Initialised(fx.Server.SiteUrl.Substring("http://".Length), "admin", "secret"))
+            oBare.Dispose()
+            Assert.Equal("", oBare.CreateNewWebspace("Dale Ltd", "dale@example.com", "Dale", "Dunn", "daled", "pw"))
+            Assert.NotNull(Listing().SelectSingleNode("/webspaces/webspace[@name='Dale Ltd']"))
         End Sub
     End Class
 End Namespace
