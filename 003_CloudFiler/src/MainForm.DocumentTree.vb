@@ -169,8 +169,6 @@ Partial Public Class MainForm
                                         If oWordApp Is Nothing Then oWordApp = CType(Microsoft.VisualBasic.CreateObject("Word.Application"), Microsoft.Office.Interop.Word.Application)
                                         If oWordApp Is Nothing Then oWordApp = New Microsoft.Office.Interop.Word.Application
 
-                                        oWordDoc = New Microsoft.Office.Interop.Word.Document
-
                                         ' The document is opened before the preview is cleared. If
                                         ' Open throws, the Catch runs and the earlier preview
                                         ' stays on screen.

@@ -659,9 +659,10 @@ Partial Public Class MainForm
         Dim excludedKeys() As Integer = {220, 191, 186, 222, 56, 188, 190}
 
         Try
-            ' A key whose code is in excludedKeys throws deliberately, so the Catch block shows
-            ' the message and reopens the edit.
-            If excludedKeys.Contains(CInt(e.KeyValue.ToString)) Then
+            ' A key that types an invalid character throws deliberately, so the Catch block shows
+            ' the message and reopens the edit: \ and / always, the others of excludedKeys only
+            ' with Shift (* < > : "), as 8 , . ; ' are legal in a folder name.
+            If excludedKeys.Contains(CInt(e.KeyValue.ToString)) AndAlso (e.Shift OrElse e.KeyValue = 220 OrElse e.KeyValue = 191) Then
                 Throw New Exception("Folder name can not contain invalid characters /\:""*?<>|")
             End If
 
@@ -675,7 +676,7 @@ Partial Public Class MainForm
 
             oSelectedNode = FolderTreeView.SelectedNode
 
-            oSelectedNode.BeginEdit()
+            If oSelectedNode IsNot Nothing Then oSelectedNode.BeginEdit()
             ' This records the rejected key for whatever reads the flag after the label edit.
             bInvalidCharDetected = True
 

@@ -37,8 +37,9 @@ Public Class SCMCCHClass
     Private oDisplayForm As DownloadForm
 
     ''' <summary>
-    ''' Login runs inside the constructor. A failure does not throw; it is recorded in oResult and
-    ''' written to the console.
+    ''' Login runs inside the constructor. A refused login or a web error does not throw; it is
+    ''' recorded in oResult and written to the console. Any other failure to reach the web service
+    ''' (an empty service path, a missing certificate, a failed ping) is thrown to the caller.
     ''' </summary>
     Public Sub New(ByVal inSiteUrl As String, ByVal inUser As String, ByVal inPassword As String)
         oLoginProperties = New LoginProperties(inUser, inPassword, inSiteUrl)
@@ -623,11 +624,17 @@ Public Class SCMCCHClass
             Else
                 'Retrieve the folder structure under all webspaces
                 If Me.awebSpaces Is Nothing OrElse Me.awebSpaces.Count > 0 Then
-                    ' Repeats the refresh until it succeeds, with no limit or pause. It runs when
-                    ' no listing is loaded yet, or to refresh a loaded one.
+                    ' Tries the refresh up to three times, 3 seconds apart; a third failure ends
+                    ' the download with an error. It runs when no listing is loaded yet, or to
+                    ' refresh a loaded one.
+                    Dim nTries As Integer = 0
                     While bHasNewWebsapce
                         If RetrieveWebSpaces() Then
                             bHasNewWebsapce = False
+                        Else
+                            nTries += 1
+                            If nTries = 3 Then Throw New Exception("Web space listing could not be retrieved")
+                            Thread.Sleep(3000)
                         End If
                     End While
                 End If

@@ -31,6 +31,24 @@ Namespace CloudFilerApp
         End Sub
 
         <Fact>
+        Public Sub FolderKeys_OnlyThoseOfInvalidCharactersWarn_AlsoWithNoFolderSelected()
+            Using s As Seat = Seat.Picked()
+                Dim oFolders As TreeView = s.Tree("FolderTreeView"), iSeen As Integer = s.Dialogs.Seen.Count
+                oFolders.SelectedNode = Nothing
+                s.Run("FolderTreeView_PreviewKeyDown", oFolders, New PreviewKeyDownEventArgs(Keys.D8 Or Keys.Shift))
+                Assert.Equal({"Folder name can not contain invalid characters /\:""*?<>|"}, s.Dialogs.Seen.Skip(iSeen))
+                oFolders.SelectedNode = oFolders.Nodes(0).Nodes(0)
+                s.Run("NewFolderToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                For Each k As Keys In {Keys.D8, Keys.Oemcomma, Keys.OemPeriod}
+                    s.Run("FolderTreeView_PreviewKeyDown", oFolders, New PreviewKeyDownEventArgs(k))
+                Next
+                Type(oFolders, oFolders.SelectedNode.Nodes(0), "Minutes 8,9.1")
+                Assert.True(Directory.Exists(Path.Combine(s.Cloud, "A001", "Shared", "Minutes 8,9.1")))
+                Assert.Equal(iSeen + 1, s.Dialogs.Seen.Count)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub FolderMenu_NewFolderInTheTabletView_RenameInThePhoneView_WhereTheTreeShows()
             Using s As Seat = Seat.Picked()
                 s.Dir("phone", "Calls")

@@ -24,6 +24,10 @@ Namespace SCM
             Assert.False(File.Exists(Path.Combine(sDir, "folderInfo.xml")))
             Dim com As New COMClass()
             com.Initialised(fx.Server.SiteUrl, "admin", "wrong")
+            ' A download stops with an error after three refreshes, well within a minute.
+            Dim oDownload As Task(Of String) = Task.Run(Function() com.CommencingDownload(sDir, "", "", ""))
+            Assert.True(oDownload.Wait(60000))
+            Assert.Equal("Web space listing could not be retrieved", oDownload.Result)
             Assert.Equal("False", com.GetWebspacesList(sDir))
         End Sub
 
